@@ -1,0 +1,5 @@
+Imports Ixtelix.Data.Extensions
+
+Partial Public Class AcctgPeriodsDataSet
+
+End Class
