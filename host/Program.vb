@@ -13,6 +13,9 @@ Module Program
         Dim rest = args.Skip(1).ToArray()
         Select Case args(0).ToLowerInvariant()
             Case "log" : Return CmdLog(rest)
+            Case "reports" : Return OfficeCommands.Reports(rest)
+            Case "addreport" : Return OfficeCommands.AddReport()
+            Case "copyreport" : Return OfficeCommands.CopyReport(rest)
             Case Else
                 Console.WriteLine("unknown command: " & args(0))
                 Return 1

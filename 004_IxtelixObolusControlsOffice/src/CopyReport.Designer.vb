@@ -73,7 +73,6 @@ Partial Class CopyReport
         '
         'cmdSave
         '
-        Me.cmdSave.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.cmdSave.Location = New System.Drawing.Point(144, 96)
         Me.cmdSave.Name = "cmdSave"
         Me.cmdSave.Size = New System.Drawing.Size(75, 23)

@@ -2,10 +2,6 @@ Public Class CopyReport
     Private oldFileName As String
     Private oldDisplayName As String
     Private extension As String
-    ''' <summary>
-    ''' Set by a rejected Save so that the close triggered by Save's DialogResult is cancelled.
-    ''' </summary>
-    Private err As Boolean = False
 
     Public Sub New()
         MyBase.New()
@@ -17,13 +13,32 @@ Public Class CopyReport
         Me.Text = ResMngr.Format("CopyReportTitle")
     End Sub
 
+    ''' <summary>
+    ''' The report's display name: set it before showing the dialog, read the new one after Save.
+    ''' </summary>
+    Public Property DisplayName As String
+        Get
+            Return Me.txtDisplayName.Text
+        End Get
+        Set(value As String)
+            Me.txtDisplayName.Text = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The report's file name with its extension: set it before showing the dialog, read the new
+    ''' one after Save.
+    ''' </summary>
+    Public Property FileName As String
+        Get
+            Return Me.txtFileName.Text
+        End Get
+        Set(value As String)
+            Me.txtFileName.Text = value
+        End Set
+    End Property
+
     Private Sub CopyReport_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        If err Then
-            e.Cancel = True
-            ' Reset so the next close attempt, such as Cancel, is not blocked.
-            err = False
-            Exit Sub
-        End If
         ' Appends the original extension when it is missing or different, e.g. "Sales2" becomes
         ' "Sales2.xlsx".
         If Not Me.txtFileName.Text.Contains(".") OrElse
@@ -46,7 +61,6 @@ Public Class CopyReport
                             ResMngr.Get("ErrorDisplayNameTitle"),
                             MessageBoxButtons.OK,
                             MessageBoxIcon.Error)
-            err = True
             Exit Sub
         End If
         If String.Equals(txtFileName.Text, Me.oldFileName, StringComparison.OrdinalIgnoreCase) Then
@@ -54,7 +68,9 @@ Public Class CopyReport
                             ResMngr.Get("ErrorFileNameTitle"),
                             MessageBoxButtons.OK,
                             MessageBoxIcon.Error)
-            err = True
+            Exit Sub
         End If
+        ' Closes only here, after both checks passed.
+        Me.DialogResult = DialogResult.OK
     End Sub
 End Class

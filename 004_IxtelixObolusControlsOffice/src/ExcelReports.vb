@@ -42,14 +42,12 @@ Public Class ExcelReports
             cat.EndEdit()
         Next
 
-        'Cargar los datos en la colección
-        Clear()
-        ' Items are copied before the empty check below, so a catalog rebuilt from an empty file
-        ' is saved but reaches this collection only on the next Open.
-        AddRange(lstCat)
-
         'Verificar si hay elementos en la lista
         If lstCat.Count = 0 Then CreateReportsFile(lstCat)
+
+        'Cargar los datos en la colección
+        Clear()
+        AddRange(lstCat)
 
     End Sub
 
@@ -86,8 +84,8 @@ Public Class ExcelReports
     ''' </summary>
     Private Function XmlPath() As String
 
-        ' A missing value yields "none\Reports.xml", a path relative to the current directory.
-        Return CStr(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\IXTELIX\ExcelInterface", "ReportsPath", "none")) & "\Reports.xml"
+        ' A missing value yields the folder "none", relative to the current directory.
+        Return Path.Combine(CStr(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\IXTELIX\ExcelInterface", "ReportsPath", "none")), "Reports.xml")
 
     End Function
 
