@@ -10,9 +10,20 @@ Module Program
             Console.WriteLine("usage: ObolusHost <command> [arguments]   (see README.md)")
             Return 1
         End If
-        Dim rest = args.Skip(1).ToArray()
-        Select Case args(0).ToLowerInvariant()
+        Dim at = 0
+        While at + 1 < args.Length AndAlso args(at).StartsWith("-")
+            Select Case args(at)
+                Case "-p" : ApiSession.ProfileName = args(at + 1)
+                Case "-c" : ApiSession.ClientNumber = CInt(args(at + 1))
+                Case "-y" : ApiSession.BusinessYearNr = CInt(args(at + 1))
+            End Select
+            at += 2
+        End While
+        Dim rest = args.Skip(at + 1).ToArray()
+        Select Case args(at).ToLowerInvariant()
+            Case "profile" : Return ApiSession.WriteProfile(rest)
             Case "log" : Return CmdLog(rest)
+            Case "login" : Return ApiCommands.Login(rest)
             Case "reports" : Return OfficeCommands.Reports(rest)
             Case "addreport" : Return OfficeCommands.AddReport()
             Case "copyreport" : Return OfficeCommands.CopyReport(rest)

@@ -99,7 +99,7 @@ namespace Ixtelix.Obolus.Dal
         {
         }
 
-        protected Table(TManager manager, object[] dbArgs, string filterExpression, string sort)
+        protected Table(TManager manager, object[] dbArgs = null, string filterExpression = null, string sort = null)
             : base(manager, dbArgs, filterExpression, sort, noLoadData: false, failSilently: false)
         {
         }

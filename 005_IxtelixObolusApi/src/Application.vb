@@ -984,7 +984,7 @@ Public Class Application
 			' Each flag name in the combined enum text becomes one "(Type = ...)" term, and
 			' the terms are joined with OR. Enum.TryParse ignores the blank that follows each
 			' comma.
-			Dim types As String() = type.ToString.Split(",", StringSplitOptions.RemoveEmptyEntries)
+			Dim types As String() = type.ToString.Split(",".ToCharArray(), StringSplitOptions.RemoveEmptyEntries)
 			Dim strCrit As String = ""
 			Dim t As AccountTypes
 			For Each s As String In types

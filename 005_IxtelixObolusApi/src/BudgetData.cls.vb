@@ -27,7 +27,7 @@ Public Class BudgetData
   ''' </summary>
   ''' <param name="key">Primary key of the item which is to be retrieved </param>
   ''' <exception cref="NotInCollectionException">If no item is found for the given <paramref name="key"/> </exception>
-  Public Shadows ReadOnly Property ItemByKey(key As String) As BudgetDataValue Implements IBudgetData.Item
+  Public Shadows ReadOnly Property ItemByKey(key As String) As BudgetDataValue Implements IBudgetData.ItemByKey
     Get
       Return FindByKey(key)
     End Get

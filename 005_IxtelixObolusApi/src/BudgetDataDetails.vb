@@ -41,10 +41,9 @@ Public Class BudgetDataDetails
 	End Function
 
 	''' <summary>
-	''' This member and the index-based Item both implement IBudgetDataDetails.Item. Which one a
-	''' caller reaches depends on whether it passes a key or an index.
+	''' This member implements IBudgetDataDetails.ItemByKey, the index-based Item implements Item.
 	''' </summary>
-	Public Shadows ReadOnly Property ItemByKey(ByVal key As String) As BudgetDataDetail Implements IBudgetDataDetails.Item
+	Public Shadows ReadOnly Property ItemByKey(ByVal key As String) As BudgetDataDetail Implements IBudgetDataDetails.ItemByKey
 		Get
 			Return FindByKey(key)
 		End Get

@@ -206,7 +206,7 @@ Public Class BusinessYears
         If String.IsNullOrWhiteSpace(key) Then
             Return Nothing
         End If
-        For Each item In Me
+        For Each item As BusinessYear In Me
             If item.Key IsNot Nothing AndAlso item.Key.Equals(key, StringComparison.OrdinalIgnoreCase) Then
                 Return item
             End If
@@ -220,7 +220,7 @@ Public Class BusinessYears
         If id <= 0 Then
             Return Nothing
         End If
-        For Each item In Me
+        For Each item As BusinessYear In Me
             If item.Id = id Then
                 Return item
             End If

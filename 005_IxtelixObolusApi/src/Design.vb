@@ -203,7 +203,7 @@ Public Class Design
 		End Get
 	End Property
 
-	Public ReadOnly Property NodesFromView(ByVal view As DesignView) As DesignNodes Implements IDesign.Item
+	Public ReadOnly Property NodesFromView(ByVal view As DesignView) As DesignNodes Implements IDesign.NodesFromView
 		Get
 			' The view is checked on every call, even when a collection is already cached.
 			If view Is Nothing Then
@@ -433,7 +433,7 @@ Public Class Design
 
 		' Unknown node types create nothing and return Nothing, so callers must handle a null
 		' result.
-		If Type = DesignNodeTypes.Unknown Then
+		If Type = DesignNodeTypes.None Then
 			Return Nothing
 		End If
 

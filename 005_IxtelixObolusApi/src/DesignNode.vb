@@ -733,7 +733,7 @@ Public Class DesignNode
 		End Get
 	End Property
 
-	Private Default ReadOnly Property NodesFromView(designView As DesignView) As DesignNodes
+	Private ReadOnly Property NodesFromView(designView As DesignView) As DesignNodes
 		Get
 			If designView Is Nothing Then Throw New ArgumentNullException("view")
 

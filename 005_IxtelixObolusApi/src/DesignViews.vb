@@ -225,7 +225,7 @@ Public Class DesignViews
         If String.IsNullOrWhiteSpace(name) Then
             Return Nothing
         End If
-        For Each item In Me
+        For Each item As DesignView In Me
             If Not item.Name Is Nothing AndAlso item.Name.Equals(name, StringComparison.OrdinalIgnoreCase) Then
                 Return item
             End If
@@ -241,7 +241,7 @@ Public Class DesignViews
         If String.IsNullOrWhiteSpace(key) Then
             Return Nothing
         End If
-        For Each item In Me
+        For Each item As DesignView In Me
             If item.Key IsNot Nothing AndAlso item.Key.Equals(key, StringComparison.OrdinalIgnoreCase) Then
                 Return item
             End If
@@ -254,7 +254,7 @@ Public Class DesignViews
         If id <= 0 Then
             Return Nothing
         End If
-        For Each item In Me
+        For Each item As DesignView In Me
             If item.Id = id Then
                 Return item
             End If

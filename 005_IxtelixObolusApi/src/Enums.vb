@@ -266,3 +266,13 @@ Public Enum FormulaTypes
     GroupTotal = 1
     Both = 2
 End Enum
+
+''' <summary>
+''' Codes of IAccount.TransferCode (Feld kkon_upd).
+''' </summary>
+<ComVisible(True)>
+<Guid("393E0AF4-E298-4C16-B7CD-805764AF1E3E")>
+Public Enum TransferCodes
+    <Description("übernommen")>
+    TaxCodeExport = 1
+End Enum

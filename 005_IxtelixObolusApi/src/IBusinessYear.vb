@@ -115,7 +115,7 @@ Public Interface IBusinessYear
     ''' <param name="periodicity"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Function GetAvailablePeriods(ByVal periodicity As Periodicity) As Dal.Periods
+    Function GetAvailablePeriods(ByVal periodicity As Periodicity) As Periods
 
     ''' <summary>
     ''' Gibt das Enum-Name als string zurück.
@@ -123,7 +123,7 @@ Public Interface IBusinessYear
     ''' <param name="period"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Function GetEnumName(ByVal period As Dal.Periods) As String
+    Function GetEnumName(ByVal period As Periods) As String
 
     ''' <summary>
     ''' Gibt entsprechend der gewählten Period das Datum zurück.
@@ -132,5 +132,5 @@ Public Interface IBusinessYear
     ''' <param name="IsStart">True wenn Start-, False wenn Enddatum von einem Quartal.</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Function PeriodToDate(ByVal period As Dal.Periods, ByVal IsStart As Boolean) As Date
+    Function PeriodToDate(ByVal period As Periods, ByVal IsStart As Boolean) As Date
 End Interface

@@ -20,33 +20,17 @@ Public Interface IMethod
     Property Name As String
 
     <DisplayName("Verf.Typ"), Description("Feld: verf_typ. K=Kost Ert=Ertrag N=Neut")>
-    Property Type As Fields.Method.MethodTypes
+    Property Type As MethodTypes
 
-    <DisplayName("Kostenart"), Description("Feld:   kar_Kst=6000    =6000=Kostenart")>
-    Property CostType As String
+    Property Description As String
 
-    <DisplayName("Ref-Ktro"), Description("Feld: fik_tru_kre. Kreditor-Kostenträger")>
-    Property ReferenceCreditorKey As String
-
-    <DisplayName("Ref-Ksto"), Description("Feld: fik_sto_kre. Kreditor-Kostenstelle")>
-    Property ReferenceCreditorCenter As String
-
-    ''' <summary>
-    ''' Factor selects a kind of factor, and FactorValue holds its Double, for example 0.75.
-    ''' </summary>
-    <DisplayName("Mult.Fkt."), Description("Feld: verf_fkt 1 3 4  Multiliktationsfaktor")>
-    Property Factor As Factors
-
-    <DisplayName("Faktor"), Description("Feld: verf_fak Multiplikationswert für den angegebenen Faktor 0,75 0,82 1,15")>
-    Property FactorValue As Double
+    Property Account1Key As String
+    Property Account2Key As String
+    Property JournalisationFlag As Boolean
+    Property FibuFlag As Boolean
+    Property KoreFlag As Boolean
+    Property AnbuFlag As Boolean
 
     ReadOnly Property Application As Application
-
-    ''' <summary>
-    ''' This saves the single record. IMethods.Save is the collection-level counterpart.
-    ''' </summary>
-    <Description("Speichert den aktuellen Datensatz in die Datenbank.")>
-    Function Save() As Boolean
-
 
 End Interface

@@ -5,7 +5,7 @@ Imports System.ComponentModel
 
 ''' <summary>
 ''' This interface carries no ComVisible or Guid attribute, unlike IMethod, and has no default
-''' member and no Application property.
+''' member.
 ''' </summary>
 <Description("Tabelle: def_verf")>
 Public Interface IMethods
@@ -13,6 +13,7 @@ Public Interface IMethods
     ReadOnly Property ItemByKey(ByVal key As String) As Method
     ReadOnly Property Item(ByVal index As Integer) As Method
     ReadOnly Property Count As Integer
+    ReadOnly Property Application As Application
 
     Sub Add(ByVal method As Method)
     Sub Remove(ByVal method As Method)

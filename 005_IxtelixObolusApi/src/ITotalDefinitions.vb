@@ -5,8 +5,7 @@ Imports System.ComponentModel
 <Description("Tabelle: bab_det")>
 Public Interface ITotalDefinitions
     ''' <summary>
-    ''' There is no default member, so index with Item. ItemByUk takes the Id as a String,
-    ''' matching TotalDefinition.Id.
+    ''' There is no default member, so index with Item.
     ''' </summary>
     ReadOnly Property Item(ByVal index As Int32) As TotalDefinition
     ReadOnly Property ItemByKey(ByVal key As String) As TotalDefinition
@@ -15,8 +14,6 @@ Public Interface ITotalDefinitions
 
     Sub Add(ByVal totalDefinition As TotalDefinition)
     Sub Remove(ByVal totalDefinition As TotalDefinition)
-    Function ItemByPk(ByVal pkValue As String) As TotalDefinition
-    Function ItemByUk(ByVal id As String) As TotalDefinition
     Sub Requery()
     Function Save() As Boolean
     Function GetEnumerator() As IEnumerator

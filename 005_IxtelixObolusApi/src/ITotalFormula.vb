@@ -13,20 +13,11 @@ Public Interface ITotalFormula
     <DisplayName("Key"), Description("Feld: det2_key. 1_16_1_5_100_7110")>
     ReadOnly Property Key As String
 
-    <DisplayName("ID"), Description("Feld: det2_num. 100")>
-    ReadOnly Property Id As String
-
-    <DisplayName("Id Alternative"), Description("Feld: rangekey. Teil A des Keys (Bereich A)")>
-    ReadOnly Property IdAlternative As String
-
-    ''' <summary>
-    ''' CostTypeId and CostTypeName are writable independently of each other.
-    ''' </summary>
-    <DisplayName("Kostenart"), Description("Feld: det2_kar. 7110")>
-    Property CostTypeId As String
-
-    <DisplayName("Bezeichnung Kostenart"), Description("Feld: det2_bar. SAP Connect")>
-    Property CostTypeName As String
+    Property DesignId As Integer
+    Property TotalId As String
+    Property Formula As String
+    Property IsCharacteristicValue As Boolean
+    ReadOnly Property Myself As TotalFormula
 
     ReadOnly Property Application As Application
 

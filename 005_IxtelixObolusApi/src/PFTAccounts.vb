@@ -81,7 +81,7 @@ Friend Class PFTAccounts
   ''' <summary>
   ''' Wraps the type and the account assignment into a new PFTAccount row before adding it.
   ''' </summary>
-  Friend Shadows Sub Add(ByVal pfTypeItem As PFType, ByVal typeAccount As PFTypeAccount)
+  Friend Overloads Sub Add(ByVal pfTypeItem As PFType, ByVal typeAccount As PFTypeAccount)
     Dim pfta As New PFTAccount(Manager, pfTypeItem, typeAccount)
     MyBase.Add(pfta)
   End Sub

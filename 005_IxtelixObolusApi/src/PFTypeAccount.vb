@@ -160,13 +160,13 @@ Public Class PFTypeAccount
                 ' Add pfTAccount.
                 Me.PFType.EndEdit()
                 Dim h As New PFTAccount(Manager, PFType, Me)
-                If Me.PFType.PFTypeAccounts.Exists(h) = False Then
+                If Me.PFType.PFTypeAccounts.Exists(Me) = False Then
                     SetPFTAccount(h)
                     Me.PFType.PFTypeAccounts.Add(h)
                 End If
             Else
                 ' PFTAccount exists?
-                If Me.PFType.PFTypeAccounts.Exists(Me.PFTAccount) Then
+                If Me.PFType.PFTypeAccounts.Exists(Me) Then
                     ' Remove item.
                     Me.PFType.PFTypeAccounts.Remove(Me.PFTAccount)
                 End If

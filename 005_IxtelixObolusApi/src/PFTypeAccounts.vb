@@ -22,7 +22,7 @@ Public Class PFTypeAccounts
 
         _pfType = pfType
 
-        For Each item In list
+        For Each item As PFTypeAccount In list
             item.SetPFType(pfType)
         Next
 

@@ -241,11 +241,11 @@ Public Class Total : Inherits Ixtelix.Obolus.Api.DesignNode
     ''' and Category attributes and the ITotal implementation.
     ''' </summary>
     <ComponentModel.Browsable(True), ComponentModel.Category("Status")>
-    Public Overloads Property EarningsOrCosts() As EnumsAndTypes.AccountCategory Implements ITotal.EarningsOrCosts
+    Public Overloads Property EarningsOrCosts() As AccountCategory Implements ITotal.EarningsOrCosts
         Get
             Return MyBase.EarningsOrCosts
         End Get
-        Set(ByVal value As EnumsAndTypes.AccountCategory)
+        Set(ByVal value As AccountCategory)
             MyBase.EarningsOrCosts = value
         End Set
     End Property

@@ -42,7 +42,7 @@ Public Class TotalDefinition
     <EntityMemberMetadata(FieldName:="elum_key", MaxLength:=50, Usage:=Usage.None)> _
     <System.ComponentModel.DataAnnotations.Editable(True)> _
     <Browsable(True)> _
-    Public ReadOnly Property Key() As String
+    Public ReadOnly Property Key() As String Implements ITotalDefinition.Key
         Get
             Return GetRowValue(Of String)("Key", "")
         End Get
@@ -99,7 +99,7 @@ Public Class TotalDefinition
     <EntityMemberMetadata(FieldName:="elum_totnr", IsUnique:=True, Usage:=Usage.None)> _
     <System.ComponentModel.DataAnnotations.Editable(True)> _
     <Browsable(True)> _
-    Public Property Type() As TotalDefinitionType
+    Public Property Type() As TotalDefinitionType Implements ITotalDefinition.Type
         Get
             Return GetRowValue(Of TotalDefinitionType)("Type", TotalDefinitionType.TotalNormally)
         End Get
@@ -177,7 +177,7 @@ Public Class TotalDefinition
     <Browsable(False)> _
     <[ReadOnly](True)> _
     <Obsolete("Bitte verwenden Sie ab sofort das Property ""Manager""!" + vbCrLf + "Please use the ""Manager"" property from now on!")> _
-    Public Shadows ReadOnly Property Application() As Application
+    Public Shadows ReadOnly Property Application() As Application Implements ITotalDefinition.Application
         Get
             Return MyBase.Manager
         End Get
@@ -651,7 +651,7 @@ Public Class TotalDefinitions
     <Browsable(False)> _
     <[ReadOnly](True)> _
     <Obsolete("Bitte verwenden Sie ab sofort das Property ""Manager""!" + vbCrLf + "Please use the ""Manager"" property from now on!")> _
-    Public Shadows ReadOnly Property Application() As Application
+    Public Shadows ReadOnly Property Application() As Application Implements ITotalDefinitions.Application
         Get
             Return MyBase.Manager
         End Get
@@ -767,7 +767,7 @@ Public Class TotalDefinitions
     ''' <param name="key">Key (TotalDefinition.Key)</param>
     ''' <returns>TotalDefinition (When exists)</returns>
     ''' <remarks>Null (Nothing) wenn nicht gefunden</remarks>
-    Public ReadOnly Property ItemByKey(ByVal key As String) As TotalDefinition
+    Public ReadOnly Property ItemByKey(ByVal key As String) As TotalDefinition Implements ITotalDefinitions.ItemByKey
         Get
             Return FindByKey(key)
         End Get

@@ -219,7 +219,7 @@ Public Class TotalFormula
     <Obsolete("Bitte verwenden Sie ab sofort das Property ""Manager""!" & vbCrLf & "Please use the ""Manager"" property from now on!")>
     <Browsable(False)>
     <[ReadOnly](True)>
-    Public ReadOnly Property Application As Application
+    Public ReadOnly Property Application As Application Implements ITotalFormula.Application
         Get
             Return Manager
         End Get

@@ -109,7 +109,7 @@ Public Class TotalFormulas
     <Obsolete("Bitte verwenden Sie ab sofort das Property ""Manager""!" & vbCrLf & "Please use the ""Manager"" property from now on!")>
     <Browsable(False)>
     <[ReadOnly](True)>
-    Public ReadOnly Property Application As Application
+    Public ReadOnly Property Application As Application Implements ITotalFormulas.Application
         Get
             Return Manager
         End Get
