@@ -43,6 +43,18 @@ Public Class FormAccountXmlImport
     ''' Passed to ReadXml and used for the default browse folder, so set it before the form is used.
     ''' </summary>
     Public Property Application As Api.Application
+
+    Private _taskResult As ImportTaskResult
+
+    Friend ReadOnly Property TaskResult As ImportTaskResult
+        Get
+            ' Created on first access, so callers never get Nothing.
+            If _taskResult Is Nothing Then
+                _taskResult = New ImportTaskResult
+            End If
+            Return _taskResult
+        End Get
+    End Property
 #End Region
 
 #Region "Event Handlers"
@@ -241,6 +253,7 @@ Public Class FormAccountXmlImport
     End Sub
     Private Sub BtnImportAccount_Click(sender As Object, e As EventArgs) Handles BtnImportAccount.Click
         Utils.SetWaitCursor()
+        OnImportAccountClick()
         ' This is an Async Sub, so control returns here at its first Await, not when the import
         ' has finished.
         ImportAccountAsync()
@@ -399,6 +412,7 @@ Public Class FormAccountXmlImport
         ' From here on, closing the form asks before cancelling the import.
         ReadXml.CloseWin = False
 
+        Dim startTime As Date = Date.Now
 
         Try
 
@@ -443,6 +457,8 @@ Public Class FormAccountXmlImport
 
             result = Await importReader.StartAccount(CancelToken)
 
+            _taskResult = importReader.TaskResult
+
         Catch ex As Exception
             ' LogDatei Write Exception
             Logs.AddLogCatch(accountLogFile, NameOf(ReadXml.XmlFileToNodeListBooking), ex, Me.GetType.Name)
@@ -462,6 +478,9 @@ Public Class FormAccountXmlImport
         Else
             result = False
         End If
+
+        TaskResult.StartTime = startTime
+        TaskResult.IsSuccessfully = result
 
         'Close screen
         Me.Close()

@@ -179,6 +179,7 @@ Public Class FormBookingXmlImport
     Private Sub BtnImportBooking_Click(sender As Object, e As EventArgs) Handles BtnImportBooking.Click
 
         Utils.SetWaitCursor()
+        OnImportBookingClick()
 
         ' ImportBookingAsync is an Async Sub, so this call returns at its first Await and the next
         ' line runs while the import is still going.

@@ -331,14 +331,15 @@ Public Class ReadXml
                             ' Text1 and Text2 are joined with one space, so an empty Text2 leaves
                             ' a trailing space: "Rent" and "" give "Rent ".
                             booking.Description = String.Format("{0} {1}", bookingImport.Text1, bookingImport.Text2)
-                            booking.CreationDate = bookingImport.CreationDate
+                            booking.CreationDate = Utils.CastCreationDate(bookingImport.CreationDate)
                             booking.LastChangedUserName = bookingImport.LastChangedUserName
                             ' A booking with a blank cost centre, including whitespace only,
-                            ' becomes Primenota; any other cost centre makes it Fibudaten.
+                            ' stays on its cost type; any other cost centre makes it a cost-centre
+                            ' booking.
                             If String.IsNullOrWhiteSpace(bookingImport.CostCenterId) Then
-                                booking.SubType = BookingSubTypes.Primenota
+                                booking.SubType = BookingSubTypes.CostType
                             Else
-                                booking.SubType = BookingSubTypes.Fibudaten
+                                booking.SubType = BookingSubTypes.CostCenter
                             End If
                         Else
                             contIdAccountNotExist = contIdAccountNotExist + 1
@@ -389,12 +390,15 @@ Public Class ReadXml
         SetWaitCursor()
     End Sub
     ''---------------------------------------------------------------Import Account
-    Private Function LongRunningMethodAsyncImportAccount(ByVal ct As CancellationTokenSource, myProgress As IProgress(Of Integer)) As Task(Of String)
+    Private Function LongRunningMethodAsyncImportAccount(ByVal ct As CancellationTokenSource, myProgress As IProgress(Of Integer)) As Task(Of ImportTaskResult)
         Return System.Threading.Tasks.Task.Run(Function() LongRunningMethodImportAccount(ct, myProgress))
     End Function
 
-    Private Function LongRunningMethodImportAccount(ByVal ct As CancellationTokenSource, myProgress As IProgress(Of Integer)) As String
+    Private Function LongRunningMethodImportAccount(ByVal ct As CancellationTokenSource, myProgress As IProgress(Of Integer)) As ImportTaskResult
 
+        Dim ImportTaksResult As New ImportTaskResult
+        Dim contImportAccount As Integer = 0
+        ImportTaksResult.StartTime = DateTime.Now
         Dim listImportAccount As New List(Of AccountImport)
 
         'Kart
@@ -487,11 +491,13 @@ Public Class ReadXml
                         Dim stockAccount As Account = accounts.ItemById(account.Id)
                         stockAccount.Name = account.Name
                         stockAccount.Description = String.Format("{0} {1}", account.Text1, account.Text2)
+                        contImportAccount = contImportAccount + 1
                     Else
                         AddTextToFile(pathLogFile, String.Format("{0} -> Account exists, not imported", account.ToString))
                     End If
                 Else
                     Dim stockAccount As Account = DirectCast(accounts.AddNew, Account)
+                    contImportAccount = contImportAccount + 1
                     AddTextToFile(pathLogFile, String.Format("({0}) | {1} | {2} | {3} |", contAccountNumber, account.Id, account.Name, account.TypeAccountImport))
                     Select Case account.TypeAccountImport
                         Case "KART"
@@ -546,8 +552,12 @@ Public Class ReadXml
             End If
         Next
 
+        ImportTaksResult.Title = String.Format("Gelesene Konten: {0}", listImportAccount.Count)
+        ImportTaksResult.SuccessfullyText = String.Format("{0} übernommen", contImportAccount)
+        ImportTaksResult.NotImportedText = String.Format("{0} nicht übernommen", listImportAccount.Count - contImportAccount)
+        ImportTaksResult.EndTime = DateTime.Now
         listImportAccount = New List(Of AccountImport)
-        Return String.Empty
+        Return ImportTaksResult
     End Function
 
     Private Sub ReportProgressAccount(stepNumber As Integer)
@@ -634,7 +644,7 @@ Public Class ReadXml
     Public Async Function StartAccount(ByVal ct As CancellationTokenSource) As Task(Of Boolean)
         Me.myProgress = New Progress(Of Integer)(AddressOf ReportProgressAccount)
 
-        Await LongRunningMethodAsyncImportAccount(ct, myProgress)
+        _taskResult = Await LongRunningMethodAsyncImportAccount(ct, myProgress)
         Utils.RemoveWaitCursor()
         Me.LastTask(ct)
 

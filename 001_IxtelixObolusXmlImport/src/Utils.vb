@@ -132,6 +132,7 @@ Friend Class Utils
     Public Shared Function ExistFile(path As String) As Boolean
         If System.IO.File.Exists(path) = False Then
             MessageError($"Die Datei ""{path}"" konnte nicht gefunden werden")
+            Return False
         End If
         Return True
     End Function

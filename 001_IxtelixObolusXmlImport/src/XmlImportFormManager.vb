@@ -117,7 +117,9 @@ Public Class XmlImportFormManager
 
         AddHandler _formAccountXmlImport.XmlImportAccountClick, AddressOf OnImportAccountClick
         AddHandler _formAccountXmlImport.FormClosed, AddressOf OnFormClosed
-        Return _formAccountXmlImport.ShowDialog(New WindowWrapper(handle)) = DialogResult.OK
+        Dim isOk As Boolean = _formAccountXmlImport.ShowDialog(New WindowWrapper(handle)) = DialogResult.OK
+        _taskResult = _formAccountXmlImport.TaskResult
+        Return isOk
     End Function
 
     ''' <summary>
