@@ -47,8 +47,7 @@ Public Class TopalImport
     Private oboCostCentersCache As New Dictionary(Of String, Ixtelix.Obolus.Api.Account)
     ''' <summary>
     ''' Maps each Topal code to the design node created for it. AddOboTopalReference rejects a
-    ''' code or node already present, and nothing here clears the map, so it persists across
-    ''' calls on this object.
+    ''' code or node already present; each chart import clears the map before its tree walk.
     ''' </summary>
     Private oboTopalReference As New Dictionary(Of String, Ixtelix.Obolus.Api.DesignNode)
 
@@ -497,6 +496,7 @@ Public Class TopalImport
             Me.status.InfoText = "Kontenplan importieren..."
 
             TempCounterStore = New Dictionary(Of DesignNode, COATreeView)
+            oboTopalReference.Clear()
 
             ImportAccountsTree(currentDesign, parentNode, chartOfAccounts.Nodes)
 
@@ -605,23 +605,23 @@ Public Class TopalImport
                 acc.Id = accountId
                 acc.Name = accountName
 
-                acc.Type = Ixtelix.Obolus.Api.AccountTypes.Aufwand
+                acc.Type = Ixtelix.Obolus.Api.AccountTypes.CostType
                 acc.TransferCode = Ixtelix.Obolus.Api.TransferCodes.TaxCodeExport
                 acc.IsActive = isActive
                 ' Only 3 and 4 reach this method; any other value would leave SubType
                 ' unchanged.
                 Select Case accountType
                     Case 3
-                        acc.SubType = Ixtelix.Obolus.Api.AccountSubTypes.GVKonto
+                        acc.SubType = Ixtelix.Obolus.Api.AccountSubTypes.ExpenseCostType
                     Case 4
-                        acc.SubType = Ixtelix.Obolus.Api.AccountSubTypes.UKonto
+                        acc.SubType = Ixtelix.Obolus.Api.AccountSubTypes.RevenueCostType
                 End Select
 
                 Me.Application.Accounts.Add(acc)
             Else
                 acc.Name = accountName
 
-                acc.Type = Ixtelix.Obolus.Api.AccountTypes.Aufwand
+                acc.Type = Ixtelix.Obolus.Api.AccountTypes.CostType
                 acc.TransferCode = Ixtelix.Obolus.Api.TransferCodes.TaxCodeExport
 
                 ' An account is only ever switched from inactive to isActive, never
@@ -632,9 +632,9 @@ Public Class TopalImport
 
                 Select Case accountType
                     Case 3
-                        acc.SubType = Ixtelix.Obolus.Api.AccountSubTypes.GVKonto
+                        acc.SubType = Ixtelix.Obolus.Api.AccountSubTypes.ExpenseCostType
                     Case 4
-                        acc.SubType = Ixtelix.Obolus.Api.AccountSubTypes.UKonto
+                        acc.SubType = Ixtelix.Obolus.Api.AccountSubTypes.RevenueCostType
                 End Select
             End If
         Catch ex As System.Exception
@@ -697,7 +697,7 @@ Public Class TopalImport
             acc.BalanceType = Ixtelix.Obolus.Api.BalanceTypes.Credit
         End If
 
-        acc.Type = Ixtelix.Obolus.Api.BookingTypes.Original
+        acc.Type = Ixtelix.Obolus.Api.BookingTypes.Fibu
         acc.CreationDate = created
 
         acc.DocumentIndex = CStr(pstId)
@@ -758,11 +758,9 @@ Public Class TopalImport
             Return Me.oboCostCentersCache.Item(accountID)
         End If
 
-        ' This is a case-insensitive prefix match over all accounts, and the first hit in list
-        ' order wins. Code "10" can return account "100" if that comes first. Only hits are
-        ' cached, so a miss queries again on every booking.
-        Dim acc = (From p In Me.Application.Accounts
-                   Where p.Id.StartsWith(accountID, StringComparison.InvariantCultureIgnoreCase)).FirstOrDefault()
+        ' The account whose Id equals the cost code. Only hits are cached, so a miss queries
+        ' again on every booking.
+        Dim acc = Me.Application.Accounts.ItemById(accountID)
 
         If acc Is Nothing Then
             Return Nothing
@@ -792,13 +790,13 @@ Public Class TopalImport
                 acc.IsActive = isActive
 
                 ' Projects become cost units without a subtype; all others become cost centers
-                ' with UStamm.
+                ' with PrimaryCostCenter.
                 If isProject Then
-                    acc.Type = Ixtelix.Obolus.Api.AccountTypes.KostenTraeger
+                    acc.Type = Ixtelix.Obolus.Api.AccountTypes.ProfitCenter
                     acc.SubType = Ixtelix.Obolus.Api.AccountSubTypes.None
                 Else
-                    acc.Type = Ixtelix.Obolus.Api.AccountTypes.KostenStelle
-                    acc.SubType = Ixtelix.Obolus.Api.AccountSubTypes.UStamm
+                    acc.Type = Ixtelix.Obolus.Api.AccountTypes.CostCenter
+                    acc.SubType = Ixtelix.Obolus.Api.AccountSubTypes.PrimaryCostCenter
                 End If
 
                 Me.Application.Accounts.Add(acc)
@@ -813,11 +811,11 @@ Public Class TopalImport
                 End If
 
                 If isProject Then
-                    acc.Type = Ixtelix.Obolus.Api.AccountTypes.KostenTraeger
+                    acc.Type = Ixtelix.Obolus.Api.AccountTypes.ProfitCenter
                     acc.SubType = Ixtelix.Obolus.Api.AccountSubTypes.None
                 Else
-                    acc.Type = Ixtelix.Obolus.Api.AccountTypes.KostenStelle
-                    acc.SubType = Ixtelix.Obolus.Api.AccountSubTypes.UStamm
+                    acc.Type = Ixtelix.Obolus.Api.AccountTypes.CostCenter
+                    acc.SubType = Ixtelix.Obolus.Api.AccountSubTypes.PrimaryCostCenter
                 End If
 
             End If
@@ -851,7 +849,7 @@ Public Class TopalImport
 
                 Design.Name = DesignName
                 Design.Type = DesignType
-                Me.Application.Designs.Add(Design, allocationsCount)
+                Me.Application.Designs.AddWithContrCount(Design, allocationsCount)
                 Me.Application.Designs.Save(False)
             End If
 
@@ -917,8 +915,8 @@ Public Class TopalImport
                                                   hauptbereich.Code & "-1",
                                                   hauptbereich.Name & "-1",
                                                   parentNode,
-                                                  Ixtelix.Obolus.Api.DesignNodeTypes.Haupt,
-                                                  Ixtelix.Obolus.Api.DesignNodeSubTypes.Trenn)
+                                                  Ixtelix.Obolus.Api.DesignNodeTypes.Group,
+                                                  Ixtelix.Obolus.Api.DesignNodeSubTypes.CostType)
 
                         AddOboTopalReference(hauptbereich.Code & "-1", haupt)
 
@@ -940,8 +938,8 @@ Public Class TopalImport
                                                                             tNode.Code,
                                                                             tNode.Name,
                                                                             haupt,
-                                                                            Ixtelix.Obolus.Api.DesignNodeTypes.Konto,
-                                                                            Ixtelix.Obolus.Api.DesignNodeSubTypes.Trenn)
+                                                                            Ixtelix.Obolus.Api.DesignNodeTypes.Account,
+                                                                            Ixtelix.Obolus.Api.DesignNodeSubTypes.CostType)
 
                                         AddOboTopalReference(tNode.Code, node)
                                     End If
@@ -952,8 +950,8 @@ Public Class TopalImport
                                                                                                    tNode.Code,
                                                                                                     tNode.Name, _
                                                                                                     parentNode, _
-                                                                                                    DesignNodeTypes.Zähler, _
-                                                                                                    DesignNodeSubTypes.Sonstiges)
+                                                                                                    DesignNodeTypes.Total, _
+                                                                                                    DesignNodeSubTypes.Total)
                                     AddOboTopalReference(tNode.Code, counterNode)
 
                                     ' Die Zuweisung der Betraege erfolgt erst spaeter... Hierzu mussen wir uns kurz die Zaehler-ID merken und
@@ -982,8 +980,8 @@ Public Class TopalImport
                                                                        tNode.Code,
                                                                        tNode.Name,
                                                                        parentNode,
-                                                                       Ixtelix.Obolus.Api.DesignNodeTypes.Haupt,
-                                                                       Ixtelix.Obolus.Api.DesignNodeSubTypes.Trenn)
+                                                                       Ixtelix.Obolus.Api.DesignNodeTypes.Group,
+                                                                       Ixtelix.Obolus.Api.DesignNodeSubTypes.CostType)
                                     AddOboTopalReference(tNode.Code, hauptbereich1)
 
                                     ImportAccountsTree(oboDesign, hauptbereich1, tNode.Nodes)
@@ -996,8 +994,8 @@ Public Class TopalImport
                                                                                                 tNode.Code,
                                                                                                 tNode.Name, _
                                                                                                 parentNode, _
-                                                                                                DesignNodeTypes.Zähler, _
-                                                                                                DesignNodeSubTypes.Sonstiges)
+                                                                                                DesignNodeTypes.Total, _
+                                                                                                DesignNodeSubTypes.Total)
 
                                 AddOboTopalReference(tNode.Code, counterNode1)
 
@@ -1022,8 +1020,8 @@ Public Class TopalImport
                                                                         tNode.Code,
                                                                         tNode.Name,
                                                                         parentNode,
-                                                                        Ixtelix.Obolus.Api.DesignNodeTypes.Konto,
-                                                                        Ixtelix.Obolus.Api.DesignNodeSubTypes.Trenn)
+                                                                        Ixtelix.Obolus.Api.DesignNodeTypes.Account,
+                                                                        Ixtelix.Obolus.Api.DesignNodeSubTypes.CostType)
 
                                     AddOboTopalReference(tNode.Code, node)
                                 End If
@@ -1034,8 +1032,8 @@ Public Class TopalImport
                                                                        tNode.Code,
                                                                        tNode.Name,
                                                                        parentNode,
-                                                                       Ixtelix.Obolus.Api.DesignNodeTypes.Haupt,
-                                                                       Ixtelix.Obolus.Api.DesignNodeSubTypes.Trenn)
+                                                                       Ixtelix.Obolus.Api.DesignNodeTypes.Group,
+                                                                       Ixtelix.Obolus.Api.DesignNodeSubTypes.CostType)
                                     AddOboTopalReference(tNode.Code, node)
                                 End If
 
@@ -1046,8 +1044,8 @@ Public Class TopalImport
                                                                                                 tNode.Code,
                                                                                                 tNode.Name, _
                                                                                                 parentNode, _
-                                                                                                DesignNodeTypes.Zähler, _
-                                                                                                DesignNodeSubTypes.Sonstiges)
+                                                                                                DesignNodeTypes.Total, _
+                                                                                                DesignNodeSubTypes.Total)
 
                                 AddOboTopalReference(tNode.Code, counterNode)
 
@@ -1093,7 +1091,7 @@ Public Class TopalImport
             Throw New ArgumentNullException("toCounter")
         End If
 
-        ' The cast holds because counter nodes are created with DesignNodeTypes.Zähler.
+        ' The cast holds because counter nodes are created with DesignNodeTypes.Total.
         Dim oboTotal = CType(oboCounter.[Object], Ixtelix.Obolus.Api.Total)
 
         ' Every detail must name a code registered while the chart of accounts was imported.
@@ -1105,9 +1103,9 @@ Public Class TopalImport
             If node IsNot Nothing Then
                 ' State True adds the node's amount to the total; False subtracts it.
                 If tNode.State Then
-                    oboTotal.Definitions.Add(node, Ixtelix.Obolus.Api.Operator.Addition, TotalDefinitionType.Total)
+                    oboTotal.Definitions.Add(node, Ixtelix.Obolus.Api.Operator.Plus, TotalDefinitionType.TotalNormally)
                 Else
-                    oboTotal.Definitions.Add(node, Ixtelix.Obolus.Api.Operator.Subtraktion, TotalDefinitionType.Total)
+                    oboTotal.Definitions.Add(node, Ixtelix.Obolus.Api.Operator.Minus, TotalDefinitionType.TotalNormally)
 
                 End If
             Else
@@ -1182,7 +1180,7 @@ Public Class TopalImport
                 Dim cp As CostCenterImport = cpList(i)
                 ' Cost units are added flat under KTR, with no inactive check and without
                 ' hierarchy.
-                Ixtelix.Obolus.Api.Design.CreateNode(currentDesign, cp.CostCenter.Code, cp.CostCenter.Name, KTR, Ixtelix.Obolus.Api.DesignNodeTypes.Konto, Ixtelix.Obolus.Api.DesignNodeSubTypes.Träger)
+                Ixtelix.Obolus.Api.Design.CreateNode(currentDesign, cp.CostCenter.Code, cp.CostCenter.Name, KTR, Ixtelix.Obolus.Api.DesignNodeTypes.Account, Ixtelix.Obolus.Api.DesignNodeSubTypes.ProfitCenter)
             Next
             currentDesign.Nodes.Save(False)
 
@@ -1212,21 +1210,21 @@ Public Class TopalImport
                       Order By p.Order
 
         ' When groups and plain cost centers share a level, the plain ones go under an extra
-        ' Haupt node named after the first group plus "-1". Example: first group "200" gives
+        ' Group node named after the first group plus "-1". Example: first group "200" gives
         ' "200-1". Groups get their node even when inactive; inactive plain cost centers get
         ' none.
         If itemsGrp.Count > 0 Then
             If items.Count > 0 Then
                 Dim first As CostCenterImport = items(0)
                 Dim firstG As CostCenterImport = itemsGrp.First()
-                Dim nodeParent As Ixtelix.Obolus.Api.DesignNode = Ixtelix.Obolus.Api.Design.CreateNode(oboDesign, firstG.CostCenter.Code & "-1", firstG.CostCenter.Name & "-1", parNode, Ixtelix.Obolus.Api.DesignNodeTypes.Haupt, Ixtelix.Obolus.Api.DesignNodeSubTypes.Sammel)
+                Dim nodeParent As Ixtelix.Obolus.Api.DesignNode = Ixtelix.Obolus.Api.Design.CreateNode(oboDesign, firstG.CostCenter.Code & "-1", firstG.CostCenter.Name & "-1", parNode, Ixtelix.Obolus.Api.DesignNodeTypes.Group, Ixtelix.Obolus.Api.DesignNodeSubTypes.CostCenter)
                 For Each itm As CostCenterImport In items
                     Me.status.Value += 1
                     System.Windows.Forms.Application.DoEvents()
                     System.Windows.Forms.Application.UseWaitCursor = True
 
                     If Not itm.CostCenter.IsInactive Then
-                        Dim node As Ixtelix.Obolus.Api.DesignNode = Ixtelix.Obolus.Api.Design.CreateNode(oboDesign, itm.CostCenter.Code, itm.CostCenter.Name, nodeParent, Ixtelix.Obolus.Api.DesignNodeTypes.Konto, Ixtelix.Obolus.Api.DesignNodeSubTypes.Sammel)
+                        Dim node As Ixtelix.Obolus.Api.DesignNode = Ixtelix.Obolus.Api.Design.CreateNode(oboDesign, itm.CostCenter.Code, itm.CostCenter.Name, nodeParent, Ixtelix.Obolus.Api.DesignNodeTypes.Account, Ixtelix.Obolus.Api.DesignNodeSubTypes.CostCenter)
                     End If
                 Next
             End If
@@ -1236,7 +1234,7 @@ Public Class TopalImport
                 Me.status.Value += 1
                 System.Windows.Forms.Application.DoEvents()
                 System.Windows.Forms.Application.UseWaitCursor = True
-                Dim nodeParent As Ixtelix.Obolus.Api.DesignNode = Ixtelix.Obolus.Api.Design.CreateNode(oboDesign, itm.CostCenter.Code, itm.CostCenter.Name, parNode, Ixtelix.Obolus.Api.DesignNodeTypes.Haupt, Ixtelix.Obolus.Api.DesignNodeSubTypes.Sammel)
+                Dim nodeParent As Ixtelix.Obolus.Api.DesignNode = Ixtelix.Obolus.Api.Design.CreateNode(oboDesign, itm.CostCenter.Code, itm.CostCenter.Name, parNode, Ixtelix.Obolus.Api.DesignNodeTypes.Group, Ixtelix.Obolus.Api.DesignNodeSubTypes.CostCenter)
                 AddCostCentersToDesign(oboDesign, ccList, nodeParent, level + 1, CType(itm.CostCenter, TzDataRow).ID)
             Next
 
@@ -1247,7 +1245,7 @@ Public Class TopalImport
                 System.Windows.Forms.Application.UseWaitCursor = True
 
                 If Not itm.CostCenter.IsInactive Then
-                    Dim node As Ixtelix.Obolus.Api.DesignNode = Ixtelix.Obolus.Api.Design.CreateNode(oboDesign, itm.CostCenter.Code, itm.CostCenter.Name, parNode, Ixtelix.Obolus.Api.DesignNodeTypes.Konto, Ixtelix.Obolus.Api.DesignNodeSubTypes.Sammel)
+                    Dim node As Ixtelix.Obolus.Api.DesignNode = Ixtelix.Obolus.Api.Design.CreateNode(oboDesign, itm.CostCenter.Code, itm.CostCenter.Name, parNode, Ixtelix.Obolus.Api.DesignNodeTypes.Account, Ixtelix.Obolus.Api.DesignNodeSubTypes.CostCenter)
                 End If
             Next
         End If

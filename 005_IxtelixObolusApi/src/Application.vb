@@ -95,7 +95,9 @@ Public Class Application
 	Public ReadOnly Property Accounts As Accounts
 		Get
 			If GetCollection("Accounts") Is Nothing Then
-				SetCollection("Accounts", New Accounts(Me))
+				Dim chart As New Accounts(Me)
+				AddHandler chart.ListChanged, AddressOf Accounts_ListChanged
+				SetCollection("Accounts", chart)
 			End If
 			Return DirectCast(GetCollection("Accounts"), Accounts)
 		End Get

@@ -498,11 +498,11 @@ Public Class Bab
                     value = pf.Value / numOfPeriodsFactor
 
                     For index = 1 To numOfPeriodsFactor
-                        ' pfEntryCounter keeps counting across all entries of an account, so the
-                        ' second quarter of a quarterly source lands in months 4 to 6, not 1 to 3.
-                        ' Example: quarters 900 and 600 give 300 each in months 1-3 and 200 each
-                        ' in months 4-6.
-                        pfEntryCounter += 1
+                        ' The destination slot follows the entry's own period, so the second
+                        ' quarter of a quarterly source lands in months 4 to 6, also when the
+                        ' first quarter has no entry. Example: quarters 900 and 600 give 300 each
+                        ' in months 1-3 and 200 each in months 4-6.
+                        pfEntryCounter = (pf.PeriodValue - 1) * numOfPeriodsFactor + index
                         ReDim Preserve entryValues(counter)
                         entryValues(counter).PeriodVal = index
                         entryValues(counter).Period = ConvertPfEntryPeriodToBabPeriod(destinationPeriodType, pfEntryCounter)
@@ -735,6 +735,13 @@ Public Class Bab
         Else
             Return False
         End If
+    End Function
+
+    ''' <summary>
+    ''' Die Perioden aus availablePeriods (der Periodicity), die noch nicht berechnet wurden
+    ''' </summary>
+    Public Function GetUnCulculatedPeriods(periodicity As Periodicity, availablePeriods As Periods) As Periods
+        Return availablePeriods And Not CalculatedPeriods
     End Function
 
     Protected Overrides Function DeleteReferenceData() As Boolean

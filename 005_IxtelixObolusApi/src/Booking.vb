@@ -812,7 +812,7 @@ Public Class Booking
         End If
 
         If BalanceType = BalanceTypes.None Then
-            SetColumnError("Balance type is not selected", "Type")
+            SetColumnError("Balance type is not selected", "BalanceType")
         End If
 
         If CostType Is Nothing Then

@@ -282,8 +282,9 @@ Public Class BudgetDataValue
       Me.SaveDetail(period.GetPeriodicity, period.GetPeriodNumber, retValue)
       Me.SetValue(period.ToString, value)
       ' Must run before Refresh, because Refresh rebuilds the totals from the month fields that
-      ' this split has just changed.
-      Me.ValueSplit(period, value)
+      ' this split has just changed. Only the change is spread, so the finer periods add up to
+      ' the new value.
+      Me.ValueSplit(period, value - curValue)
       Me.Refresh(period)
     End If
   End Sub
@@ -355,9 +356,9 @@ Public Class BudgetDataValue
     End If
   End Sub
   ''' <summary>
-  ''' Spreads an entered amount onto every finer periodicity. Only periodicities with a larger enum
-  ''' value than the source's are visited. Pairs that ValueSplitTo does not handle give an empty
-  ''' list, so a month spreads nothing.
+  ''' Spreads the change of an entered amount onto every finer periodicity. Only periodicities with
+  ''' a larger enum value than the source's are visited. Pairs that ValueSplitTo does not handle
+  ''' give an empty list, so a month spreads nothing.
   ''' </summary>
   Private Sub ValueSplit(ByVal period As Periods, ByVal value As Double)
     Dim sourcePeriodicity = period.GetPeriodicity
@@ -369,9 +370,9 @@ Public Class BudgetDataValue
       For i = 0 To splits.Count - 1
         Dim fromPeriod = splits(i).Period
         Dim fromValue = Me.Value(fromPeriod)
-        ' Shares are added to what the finer period already holds rather than written over it.
-        ' Entering 300 on Quarter1 over months holding 10, 20 and 30 leaves them at 110, 120 and
-        ' 130.
+        ' Shares of the change are added to what the finer period already holds rather than
+        ' written over it. Entering 300 on Quarter1 over months holding 10, 20 and 30 spreads 240
+        ' and leaves them at 90, 100 and 110.
         Me.SetValue(fromPeriod.ToString, fromValue + splits(i).Value)
       Next i
     Next

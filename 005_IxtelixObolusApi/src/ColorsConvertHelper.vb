@@ -10,11 +10,12 @@ Friend Class ColorsConvertHelper
         End Sub
 
         Friend Shared Function GetColorFromOleColor(oleColor As Integer) As System.Drawing.Color
-            Return AxHost.GetColorFromOleColor(CIntToUInt(oleColor))
+            ' ColorTranslator does AxHost's conversion, which Mono does not implement.
+            Return System.Drawing.ColorTranslator.FromOle(oleColor)
         End Function
 
         Friend Shared Function GetOleColorFromColor(color As System.Drawing.Color) As Integer
-            Dim uiCol As UInteger = AxHost.GetOleColorFromColor(color)
+            Dim uiCol As UInteger = CIntToUInt(System.Drawing.ColorTranslator.ToOle(color))
             Return CUIntToInt(uiCol)
         End Function
 

@@ -1021,9 +1021,9 @@ Public Class DesignNode
 	''' <returns>Kopierte Nodestruktur.</returns>
 	Public Function Copy() As DesignNode
 
-		' The copy gets this node's Design but no row key of its own. Child nodes are not
-		' copied here; CopyTreeFromNode copies them.
-		Dim nodeCopy As New DesignNode(Design)
+		' The copy gets no row key and no Design of its own: it takes the Design of the list it
+		' is added to (by DesignId). Child nodes are not copied here; CopyTreeFromNode copies them.
+		Dim nodeCopy As New DesignNode()
 
 		nodeCopy.ApplyPropertiesFromNode(Me)
 
@@ -1158,8 +1158,10 @@ Public Class DesignNode
 			' handlet, Property nicht kopieren.
 			If Prop.IsReadOnly Then Continue For
 			' ParentNode is skipped because its setter throws on Nothing and on a parent that
-			' is not a Group. The parent comes through ParentId instead.
+			' is not a Group. The parent comes through ParentId instead. DesignId is skipped so
+			' that a node keeps the design it belongs to when it takes over a copied node's data.
 			If String.Equals(Prop.Name, "ParentNode", StringComparison.OrdinalIgnoreCase) Then Continue For
+			If String.Equals(Prop.Name, "DesignId", StringComparison.OrdinalIgnoreCase) Then Continue For
 
 			Prop.SetValue(Me, Prop.GetValue(sourceNode))
 

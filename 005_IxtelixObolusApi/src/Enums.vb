@@ -254,6 +254,7 @@ Public Enum FibuTypes
     Abacus = 5
     Topal = 6
     MirusRest = 7
+    fd3 = 8
 End Enum
 
 <ComVisible(True)>

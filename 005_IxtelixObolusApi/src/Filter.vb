@@ -441,18 +441,12 @@ Public Class Filter
 			' Read-only properties are skipped, which also drops Key, Id, Application and
 			' Myself. Myself always returns Me, so counting it would make every filter look
 			' set. Name is skipped so that a named but otherwise empty filter still counts as
-			' empty.
-			If prop.IsReadOnly OrElse String.Equals(prop.Name, NameOf(Name)) Then Continue For
-			Dim value As Object = prop.GetValue(Me)
-			If prop.PropertyType Is GetType(String) Then
-				' A string counts as set only if it holds a non-blank character. Nothing, ""
-				' and "   " all count as unset.
-				If String.IsNullOrWhiteSpace(CStr(value)) Then Continue For
-				Return True
-			End If
-			' A writable property of any other type counts as set whenever its value is
-			' neither Nothing nor DBNull.
-			If value IsNot Nothing AndAlso Not DBNull.Value.Equals(value) Then Return True
+			' empty. The parameters are the text properties; Module, Operator and the entity's
+			' own flags always hold a value and are skipped too.
+			If prop.IsReadOnly OrElse prop.PropertyType IsNot GetType(String) OrElse String.Equals(prop.Name, NameOf(Name)) Then Continue For
+			' A string counts as set only if it holds a non-blank character. Nothing, "" and
+			' "   " all count as unset.
+			If Not String.IsNullOrWhiteSpace(CStr(prop.GetValue(Me))) Then Return True
 		Next
 		' Reached only when no property counted as set, so the result is False.
 		Return result

@@ -184,7 +184,7 @@ Public Class Format
 
     Public Property FontType As String
         Get
-            Dim fType As String = MyBase.GetRowValue(Of String)("FontType")
+            Dim fType As String = MyBase.GetRowValue(Of String)("FontType", "")
 
             ' Names shorter than two characters, including the empty string, count as unset
             ' and take the global default.

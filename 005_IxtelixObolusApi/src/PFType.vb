@@ -239,8 +239,9 @@ Public Class PFType
     Public ReadOnly Property PFEntries As PFEntries
         Get
             ' _entries is nothing or empty > PFEntries is being read for the first time or after the constructor has loaded PFEntries
-            ' so get PFEntries from DB
-            If _entries Is Nothing OrElse _entries.Count = 0 Then
+            ' so get PFEntries from DB. An empty list whose entries were removed and not yet saved
+            ' is kept, so that saving it deletes them.
+            If _entries Is Nothing OrElse (_entries.Count = 0 AndAlso Not _entries.HasChanges) Then
                 ' Entries may reference the type either by numeric Id or by Key, so both are
                 ' matched.
                 Dim filter As String = "(PFTypeId = '" & Id.ToString & "' OR PFTypeId = '" & Key & "')"

@@ -53,8 +53,8 @@ Public Class FibuConnectionManagerWindow
          .Add(BasicUtility.CreateDateGridColumn("EndeGJ", "BusinessYear.Ending"))
       End With
 
-      Me.control.control_verdichtung.Visibility = Windows.Visibility.Collapsed
-      Me.control.control_nrKreis.Visibility = Windows.Visibility.Collapsed
+      Me.control.control_verdichtung.Visibility = System.Windows.Visibility.Collapsed
+      Me.control.control_nrKreis.Visibility = System.Windows.Visibility.Collapsed
 
       'ControllEvents
       AddHandler Me.control.dgFibuConnection.SelectionChanged, AddressOf Me.OnGjahrSelectionChanged
@@ -66,26 +66,26 @@ Public Class FibuConnectionManagerWindow
 
       ' The password button is shown only for fd3 connections.
       If Me._fibuUI.App.GetFibuType <> Api.FibuTypes.fd3 Then
-         Me.control.btn_password.Visibility = Windows.Visibility.Collapsed
+         Me.control.btn_password.Visibility = System.Windows.Visibility.Collapsed
       End If
 
    End Sub
 
-   Private Sub ClickedAppend(ByVal sender As Object, ByVal e As Windows.RoutedEventArgs)
+   Private Sub ClickedAppend(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs)
       Me._FibuUI.SetupManGjahr()
    End Sub
 
-   Private Sub ClickedDelete(ByVal sender As Object, ByVal e As Windows.RoutedEventArgs)
+   Private Sub ClickedDelete(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs)
       Me.FibuConns.Remove(Me.currItem)
       ' The removal is persisted immediately; there is no separate confirm or undo step.
       Me.FibuConns.Save()
    End Sub
 
-   Private Sub ClickedClose(ByVal sender As Object, ByVal e As Windows.RoutedEventArgs)
-      Windows.Window.GetWindow(Me).Close()
+   Private Sub ClickedClose(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs)
+      System.Windows.Window.GetWindow(Me).Close()
    End Sub
 
-   Private Sub OnGjahrSelectionChanged(ByVal sender As Object, ByVal e As Windows.Controls.SelectionChangedEventArgs)
+   Private Sub OnGjahrSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Controls.SelectionChangedEventArgs)
       Me.currItem = TryCast((Me.control.dgFibuConnection.SelectedItem), Api.FibuConnection)
       Me.EnableButtons((Me.currItem IsNot Nothing))
    End Sub

@@ -150,10 +150,10 @@ Public Class FibuHandler
 		Dim kstRoot = newDesign.FindNodeById("kst")
 		If kstRoot Is Nothing Then Throw New InvalidOperationException("kst-Node nicht gefunden.")
 
-		Dim hKstRoot = Api.Design.CreateNode(newDesign, "HKST", "Hauptkostenstellen", kstRoot, Api.DesignNodeTypes.Group, Api.DesignNodeSubTypes.HKST)
+		Dim hKstRoot = Api.Design.CreateNode(newDesign, "HKST", "Hauptkostenstellen", kstRoot, Api.DesignNodeTypes.Group, Api.DesignNodeSubTypes.CostCenter)
 
 		For Each kostenstelle In kostenstellen
-			Api.Design.CreateNode(newDesign, kostenstelle.Id, kostenstelle.Name, hKstRoot, Api.DesignNodeTypes.Key, Api.DesignNodeSubTypes.HKST)
+			Api.Design.CreateNode(newDesign, kostenstelle.Id, kostenstelle.Name, hKstRoot, Api.DesignNodeTypes.Account, Api.DesignNodeSubTypes.CostCenter)
 		Next
 	End Sub
 

@@ -48,12 +48,12 @@ Public Class ImportBookingsWindow
 
 #Region "private"
 
-   Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As Windows.RoutedEventArgs) Handles cmdCancel.Click
+   Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles cmdCancel.Click
       Me.DialogResult = False
       Me.Close()
    End Sub
 
-   Private Sub cmdImport_Click(ByVal sender As Object, ByVal e As Windows.RoutedEventArgs) Handles cmdImport.Click
+   Private Sub cmdImport_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles cmdImport.Click
       If Me.FibuHandler Is Nothing Then
          Throw New InvalidOperationException("FibuHandler nicht gesetzt.")
       End If
@@ -64,7 +64,7 @@ Public Class ImportBookingsWindow
       Me.ImportBookings(False)
    End Sub
 
-   Private Sub cmdImportAndDistribute_Click(ByVal sender As Object, ByVal e As Windows.RoutedEventArgs) Handles cmdImportAndDistribute.Click
+   Private Sub cmdImportAndDistribute_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles cmdImportAndDistribute.Click
       If Me.FibuHandler Is Nothing Then
          Throw New InvalidOperationException("FibuHandler nicht gesetzt.")
       End If
@@ -123,7 +123,7 @@ Public Class ImportBookingsWindow
       Me._fibuHandler.App.SelectedBusinessYear.LastDateImportBookings = Date.Now
       ' Stored with the time of day and saved only after a successful import; the next
       ' changes-only import starts from it.
-      Me._fibuHandler.App.SelectedBusinessYear.Save()
+      Me._fibuHandler.App.SelectedBusinessYear.Save(False)
 
       'beenden
       BasicUtility.DeactivateWaitCursor()

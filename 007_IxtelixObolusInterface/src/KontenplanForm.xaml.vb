@@ -39,16 +39,16 @@ Public Class KontenplanForm
 #Region "private"
 
    ''' <summary>
-   ''' "BAB" maps to BalanceAndPerfomancePlan, "Budget" to PerfomancePlan, and "BAB und Budget" to
-   ''' BabAndPPlan. Throws when no option is checked.
+   ''' "BAB" maps to BabDesign, "Budget" to BudgetDesign, and "BAB und Budget" to
+   ''' BabBudgetDesign. Throws when no option is checked.
    ''' </summary>
    Private Function GetCheckedTyp() As DesignType
       If rBabBudgetDesign.IsChecked Then
-         Return DesignType.BabAndPPlan
+         Return DesignType.BabBudgetDesign
       ElseIf rBabDesign.IsChecked Then
-         Return DesignType.BalanceAndPerfomancePlan
+         Return DesignType.BabDesign
       ElseIf rBudgetDesign.IsChecked Then
-         Return DesignType.PerfomancePlan
+         Return DesignType.BudgetDesign
       Else
          Throw New ValueUnavailableException
       End If
@@ -92,17 +92,17 @@ Public Class KontenplanForm
 
 #Region "EventHandlers"
 
-   Private Sub btn_cancel_Click(ByVal sender As Object, ByVal e As Windows.RoutedEventArgs) Handles btn_cancel.Click
+   Private Sub btn_cancel_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles btn_cancel.Click
       Me.DialogResult = False
       Me.Close()
    End Sub
 
-   Private Sub btn_confirm_Click(ByVal sender As Object, ByVal e As Windows.RoutedEventArgs) Handles btn_confirm.Click
+   Private Sub btn_confirm_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles btn_confirm.Click
       If Me.FibuHandler Is Nothing Then
          Throw New InvalidOperationException("FibuHandler nicht gesetzt.")
       End If
       IsEnabled = False
-      Threading.Thread.Sleep(20)
+      System.Threading.Thread.Sleep(20)
       Me.Confirm()
    End Sub
 

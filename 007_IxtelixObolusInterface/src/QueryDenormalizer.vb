@@ -178,7 +178,7 @@ Public Class QueryDenormalizer
            ' Sorting by row keeps each account's values together. The change check below then
            ' emits one set of periods per account; if an account's values were split up, it would
            ' be sent more than once. The caller's sort is restored afterwards.
-           budgets.Sort = "Row"
+           budgets.Sort = "RowId"
            Dim accId As String = ""
            Dim columnIdx As Integer
            For Each bval In budgets

@@ -228,9 +228,10 @@ Public Class AccountData : Inherits ExtendedUserControl
   ''' <param name="e">The <see cref="EventArgs"/>.</param>
   Private Sub cmdNew_Click(sender As Object, e As EventArgs) Handles cmdNew.Click
     Try
-      ' AddNew makes the new item current and raises CurrentChanged, which resets the button to
-      ' Edit and disables all controls, so the save-mode setup below must follow it.
-      _bs.AddNew()
+      ' The new item is made current (not every BindingSource moves there on AddNew), which raises
+      ' CurrentChanged: that resets the button to Edit and disables all controls, so the save-mode
+      ' setup below must follow it.
+      _bs.Position = _bs.IndexOf(_bs.AddNew())
     Catch ex As Exception
       GetLabelsMessages.GetMsg(GetLabelsMessages.ErrorMessages.NewCall, ex.Message)
       Exit Sub
@@ -335,13 +336,13 @@ Public Class AccountData : Inherits ExtendedUserControl
       If _edit Or CurrentAccount.IsNew Then
         Dim accountType As AccountTypes = DirectCast(DirectCast(cboType.SelectedItem, CboItem).Value, AccountTypes)
 
-        If accountType.Equals(AccountTypes.Investition) Then
+        If accountType.Equals(AccountTypes.CostCenter) Then
           cboSubType.Enabled = True
           cboCostCenterLeader.Enabled = False
-        ElseIf accountType.Equals(AccountTypes.Kostenart) Then
+        ElseIf accountType.Equals(AccountTypes.CostType) Then
           cboSubType.Enabled = True
           cboCostCenterLeader.Enabled = True
-        ElseIf accountType.Equals(AccountTypes.KostenstelleKostentraeger) Then
+        ElseIf accountType.Equals(AccountTypes.ProfitCenter) Then
           cboSubType.Enabled = False
           cboCostCenterLeader.Enabled = True
         ElseIf accountType.Equals(AccountTypes.None) Then
@@ -455,7 +456,7 @@ Public Class AccountData : Inherits ExtendedUserControl
       End With
       With cboKstKtr
         ' The Or combines both flags, so the list holds accounts of either type.
-        .DataSource = Accounts.Manager.AccountsFilteredByTypes(AccountTypes.Investition Or AccountTypes.KostenstelleKostentraeger)
+        .DataSource = Accounts.Manager.AccountsFilteredByTypes(AccountTypes.CostCenter Or AccountTypes.ProfitCenter)
         .DisplayMember = "CboDisplayMember"
         .ValueMember = "CboValueMember"
         .DataBindings.Add("SelectedValue", _bs, "DefaultAccount")
@@ -529,12 +530,12 @@ Public Class AccountData : Inherits ExtendedUserControl
     Dim endEnumValue As Integer = 0
     Dim accountSubTypes As New List(Of CboItem)
     Select Case accountType
-      Case AccountTypes.Investition
+      Case AccountTypes.CostCenter
         ' Sub types are chosen by position, not by name: positions 1 to 3 belong to Investition
         ' and 4 to 5 to Kostenart. Reordering AccountSubTypes changes which sub types are offered.
         startEnumValue = 1
         endEnumValue = 3
-      Case AccountTypes.Kostenart
+      Case AccountTypes.CostType
         startEnumValue = 4
         endEnumValue = 5
       ' Other types leave the previous sub type list and its binding in place.
@@ -564,12 +565,12 @@ Public Class AccountData : Inherits ExtendedUserControl
     ' SelectedItem is not Nothing here because the only caller has already checked SelectedValue.
     Dim accountType As AccountTypes = DirectCast(DirectCast(cboType.SelectedItem, CboItem).Value, AccountTypes)
 
-    If accountType.Equals(AccountTypes.Kostenart) Then
+    If accountType.Equals(AccountTypes.CostType) Then
       lblAccountSubType.Text = "Aufwand/Ertrag"
-      LoadAccountSubType(AccountTypes.Kostenart)
-    ElseIf accountType.Equals(AccountTypes.Investition) Then
+      LoadAccountSubType(AccountTypes.CostType)
+    ElseIf accountType.Equals(AccountTypes.CostCenter) Then
       lblAccountSubType.Text = "VK/HK"
-      LoadAccountSubType(AccountTypes.Investition)
+      LoadAccountSubType(AccountTypes.CostCenter)
     Else
       ' The sub type list is not reloaded for other types, only the label is blanked.
       lblAccountSubType.Text = ""
@@ -647,7 +648,7 @@ Public Class AccountData : Inherits ExtendedUserControl
     rbKstKtr.Checked = False
     If cboType.SelectedValue IsNot Nothing Then
       With cboType.SelectedValue
-        If .Equals(AccountTypes.Kostenart) Then
+        If .Equals(AccountTypes.CostType) Then
           ' Enable radiobuttons, uncheck last and check Method as default by comboboxes
           rbMethod.Enabled = True
           rbKstKtr.Enabled = True
@@ -659,7 +660,7 @@ Public Class AccountData : Inherits ExtendedUserControl
             rbMethod.Checked = True
           End If
         ' These types only allow a method, so Kst/Ktr stays disabled.
-        ElseIf .Equals(AccountTypes.Investition) OrElse .Equals(AccountTypes.KostenstelleKostentraeger) Then
+        ElseIf .Equals(AccountTypes.CostCenter) OrElse .Equals(AccountTypes.ProfitCenter) Then
           ' Enable & check radiobutton for Method as only oe possibility
           rbMethod.Enabled = True
           rbMethod.Checked = True

@@ -165,27 +165,27 @@ Public Class AccountDetails
             ' Each single box and each pair of boxes has its own filter value. All three checked
             ' falls through to the final Else.
             If chbxKst.Checked And Not chbxKtr.Checked And Not chbxKar.Checked Then
-                _bs.DataSource = Accounts.FilterByAccountTypes(AccountTypes.CostCenterOnly)
+                _bs.DataSource = Accounts.FilterByAccountTypes(AccountTypes.CostCenter)
                 dgvAccounts.DataSource = _bs
                 AccountData.BindingSource = _bs
             ElseIf Not chbxKst.Checked And chbxKtr.Checked And Not chbxKar.Checked Then
-                _bs.DataSource = Accounts.FilterByAccountTypes(AccountTypes.UndertakingOnly)
+                _bs.DataSource = Accounts.FilterByAccountTypes(AccountTypes.ProfitCenter)
                 dgvAccounts.DataSource = _bs
                 AccountData.BindingSource = _bs
             ElseIf Not chbxKst.Checked And Not chbxKtr.Checked And chbxKar.Checked Then
-                _bs.DataSource = Accounts.FilterByAccountTypes(AccountTypes.AccountTypeOnly)
+                _bs.DataSource = Accounts.FilterByAccountTypes(AccountTypes.CostType)
                 dgvAccounts.DataSource = _bs
                 AccountData.BindingSource = _bs
             ElseIf chbxKst.Checked And chbxKtr.Checked And Not chbxKar.Checked Then
-                _bs.DataSource = Accounts.FilterByAccountTypes(AccountTypes.CostCenterAndUndertaking)
+                _bs.DataSource = Accounts.FilterByAccountTypes(AccountTypes.CostCenter Or AccountTypes.ProfitCenter)
                 dgvAccounts.DataSource = _bs
                 AccountData.BindingSource = _bs
             ElseIf Not chbxKst.Checked And chbxKtr.Checked And chbxKar.Checked Then
-                _bs.DataSource = Accounts.FilterByAccountTypes(AccountTypes.UndertakingAndAccountType)
+                _bs.DataSource = Accounts.FilterByAccountTypes(AccountTypes.ProfitCenter Or AccountTypes.CostType)
                 dgvAccounts.DataSource = _bs
                 AccountData.BindingSource = _bs
             ElseIf chbxKst.Checked And Not chbxKtr.Checked And chbxKar.Checked Then
-                _bs.DataSource = Accounts.FilterByAccountTypes(AccountTypes.CostCenterAndAccountType)
+                _bs.DataSource = Accounts.FilterByAccountTypes(AccountTypes.CostCenter Or AccountTypes.CostType)
                 dgvAccounts.DataSource = _bs
                 AccountData.BindingSource = _bs
             ElseIf Not chbxKst.Checked And Not chbxKtr.Checked And Not chbxKar.Checked Then
@@ -193,7 +193,7 @@ Public Class AccountDetails
                 AccountData.BindingSource = Nothing
                 AccountData.Enabled = False
             Else
-                _bs.DataSource = Accounts.FilterByAccountTypes(AccountTypes.All)
+                _bs.DataSource = Accounts.FilterByAccountTypes(AccountTypes.CostCenter Or AccountTypes.CostType Or AccountTypes.ProfitCenter)
                 dgvAccounts.DataSource = _bs
                 AccountData.BindingSource = _bs
             End If

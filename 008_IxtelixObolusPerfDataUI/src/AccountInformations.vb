@@ -97,10 +97,9 @@ Public Class AccountInformations
     End Sub
 
     Private Sub AccountInformations_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
-        ' Keeps the window open while the account data fails validation.
-        If Me.AccountDetails1.AccountData.Validating() = False Then
-            e.Cancel = True
-        End If
+        ' Keeps the window open while the account data fails validation, and only then: the
+        ' account data alone decides, not the validation of the other bound controls.
+        e.Cancel = Not Me.AccountDetails1.AccountData.Validating()
     End Sub
 
     Private Sub AccountInformations_Shown(sender As Object, e As EventArgs) Handles Me.Shown

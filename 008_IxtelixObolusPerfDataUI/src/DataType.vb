@@ -118,7 +118,7 @@ Public Class DataType
 
     Private Sub DataType_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         ' An application-wide wait cursor is cleared only once the form is visible.
-        Application.UseWaitCursor = False
+        System.Windows.Forms.Application.UseWaitCursor = False
         txtName.Focus()
     End Sub
 

@@ -152,11 +152,11 @@ Partial Public Class EntriesControl
             If rbYear.Checked = True Then
                 _bsEntries.DataSource = Entries.FilterByPeriodicityAndAccount(Ixtelix.Obolus.Api.Periodicity.Year, CurrentAccount)
             ElseIf rbSemesteral.Checked = True Then
-                _bsEntries.DataSource = Entries.FilterByPeriodicityAndAccount(Ixtelix.Obolus.Api.Periodicity.HalfYear, CurrentAccount)
+                _bsEntries.DataSource = Entries.FilterByPeriodicityAndAccount(Ixtelix.Obolus.Api.Periodicity.Semester, CurrentAccount)
             ElseIf rbQuartal.Checked = True Then
-                _bsEntries.DataSource = Entries.FilterByPeriodicityAndAccount(Ixtelix.Obolus.Api.Periodicity.Quarter, CurrentAccount)
+                _bsEntries.DataSource = Entries.FilterByPeriodicityAndAccount(Ixtelix.Obolus.Api.Periodicity.Quarterly, CurrentAccount)
             ElseIf rbMonthly.Checked = True Then
-                _bsEntries.DataSource = Entries.FilterByPeriodicityAndAccount(Ixtelix.Obolus.Api.Periodicity.Month, CurrentAccount)
+                _bsEntries.DataSource = Entries.FilterByPeriodicityAndAccount(Ixtelix.Obolus.Api.Periodicity.Monthly, CurrentAccount)
             ElseIf rbYear.Checked = False And rbSemesteral.Checked = False And rbQuartal.Checked = False And rbMonthly.Checked = False Then
                 dgvEntries.DataSource = Nothing
             End If
@@ -191,9 +191,9 @@ Partial Public Class EntriesControl
 
         ' In a single-line If, every colon-separated statement belongs to the Then part.
         If Entries.FilterByPeriodicityAndAccount(Ixtelix.Obolus.Api.Periodicity.Year, CurrentAccount).Count > 0 Then rbYear.Enabled = True : rbYear.BackColor = Color.Green
-        If Entries.FilterByPeriodicityAndAccount(Ixtelix.Obolus.Api.Periodicity.HalfYear, CurrentAccount).Count > 0 Then rbSemesteral.Enabled = True : rbSemesteral.BackColor = Color.Green
-        If Entries.FilterByPeriodicityAndAccount(Ixtelix.Obolus.Api.Periodicity.Quarter, CurrentAccount).Count > 0 Then rbQuartal.Enabled = True : rbQuartal.BackColor = Color.Green
-        If Entries.FilterByPeriodicityAndAccount(Ixtelix.Obolus.Api.Periodicity.Month, CurrentAccount).Count > 0 Then rbMonthly.Enabled = True : rbMonthly.BackColor = Color.Green
+        If Entries.FilterByPeriodicityAndAccount(Ixtelix.Obolus.Api.Periodicity.Semester, CurrentAccount).Count > 0 Then rbSemesteral.Enabled = True : rbSemesteral.BackColor = Color.Green
+        If Entries.FilterByPeriodicityAndAccount(Ixtelix.Obolus.Api.Periodicity.Quarterly, CurrentAccount).Count > 0 Then rbQuartal.Enabled = True : rbQuartal.BackColor = Color.Green
+        If Entries.FilterByPeriodicityAndAccount(Ixtelix.Obolus.Api.Periodicity.Monthly, CurrentAccount).Count > 0 Then rbMonthly.Enabled = True : rbMonthly.BackColor = Color.Green
 
         ' Checks the first available period in the order year, half-year, quarter, month; if none
         ' is available, nothing is checked.

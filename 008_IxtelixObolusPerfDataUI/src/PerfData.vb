@@ -51,7 +51,7 @@ Imports Ixtelix.TextTranslation
                 Try
                     Windows.Forms.Application.UseWaitCursor = True
                     uiForm.App = Application
-                    uiForm.BindingSource = New BindingSource(_app.Accounts, Nothing)
+                    uiForm.BindingSource = New BindingSource(_app.Accounts, "")
 
                     uiForm.SelectAccountById = selectAccountById
                     uiForm.PerformanceDataActivated = PerformanceDataActivated
@@ -88,7 +88,7 @@ Imports Ixtelix.TextTranslation
                     Try
                         Windows.Forms.Application.UseWaitCursor = True
                         UiForm.App = Application
-                        UiForm.BindingSource = New BindingSource(_app.Accounts, Nothing)
+                        UiForm.BindingSource = New BindingSource(_app.Accounts, "")
 
                         UiForm.PerformanceData1.BindingSource = New BindingSource(_app.PFTypes, Nothing)
 
@@ -139,12 +139,13 @@ Imports Ixtelix.TextTranslation
             Using UiForm As New DataType
                 Try
                     Windows.Forms.Application.UseWaitCursor = True
-                    UiForm.BindingSource = New BindingSource(_app.PFTypes, Nothing)
-                    UiForm.ViewOnly = Application.IsViewOnly
-
                     ' Find returns -1 when no entry has this id; an exception from the search ends
-                    ' in message 18 and no dialog.
-                    UiForm.BindingSource.Position = UiForm.BindingSource.Find("id", kto)
+                    ' in message 18 and no dialog. The position is set before the form gets the
+                    ' source, so that the form's accounts list is the one of this type.
+                    Dim bsPFTypes As New BindingSource(_app.PFTypes, Nothing)
+                    bsPFTypes.Position = bsPFTypes.Find("id", kto)
+                    UiForm.BindingSource = bsPFTypes
+                    UiForm.ViewOnly = Application.IsViewOnly
 
                     UiForm.ShowDialog(New Utilities.WindowWrapper(handle))
                 Catch ex As Win32Exception

@@ -82,7 +82,7 @@ Public Class PerformanceData : Inherits ExtendedUserControl
     Private Sub cmdDefine_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdDefine.Click
 
         Me.Cursor = Cursors.WaitCursor
-        Application.UseWaitCursor = True
+        System.Windows.Forms.Application.UseWaitCursor = True
         Try
             If Not Me.dgvEntries.DataSource Is Nothing Then
                 Me.dgvEntries.EndEdit()
@@ -128,7 +128,7 @@ Public Class PerformanceData : Inherits ExtendedUserControl
         Finally
 
             Me.Cursor = Cursors.Default
-            Application.UseWaitCursor = False
+            System.Windows.Forms.Application.UseWaitCursor = False
         End Try
     End Sub
 
@@ -305,7 +305,7 @@ Public Class PerformanceData : Inherits ExtendedUserControl
         'Get data for grid
         If Not CurrentType Is Nothing AndAlso
              Me.dgvEntries.ColumnCount <> 0 Then
-            Application.UseWaitCursor = True
+            System.Windows.Forms.Application.UseWaitCursor = True
             Me.dgvEntries.DataSource = CurrentType.DataTableForEntries
             Me.dgvEntries.Columns("dgvtxtAccountId").HeaderText = GetLabel(10, 1, "Konto-Nr")
             Me.dgvEntries.Columns("dgvtxtAccountName").HeaderText = GetLabel(10, 2, "Bezeichnung")
@@ -322,7 +322,7 @@ Public Class PerformanceData : Inherits ExtendedUserControl
             For i As Integer = 3 To Me.dgvEntries.ColumnCount - 1
                 Me.dgvEntries.Columns(i).Width = 90
             Next
-            Application.UseWaitCursor = False
+            System.Windows.Forms.Application.UseWaitCursor = False
         End If
     End Sub
 

@@ -148,5 +148,14 @@ Public Class BabViewModels
         End If
         Return index
     End Function
+
+    ''' <summary>
+    ''' Removes the items whose key names no BAB of the given list.
+    ''' </summary>
+    Friend Sub RemoveWithNonExistingBab(babs As Babs)
+        For i As Integer = Count - 1 To 0 Step -1
+            If babs.ItemByKey(Items(i).BabKey) Is Nothing Then RemoveAt(i)
+        Next
+    End Sub
 #End Region
 End Class

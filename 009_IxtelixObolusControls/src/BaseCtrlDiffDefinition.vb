@@ -47,6 +47,9 @@ Partial Friend Class BaseCtrlDiffDefinition
 
         ' Only the designer columns are used. The handlers depend on their indexes 0 to 5.
         dgvDiff.AutoGenerateColumns = False
+        ' The grid gets the real list at once: Mono's grid leaves its columns unbound when the
+        ' list first arrives while a tab switch shows it.
+        DiffDefinitionsBindingSource.DataSource = New DiffDefinitions
         dgvDiff.DataSource = DiffDefinitionsBindingSource
         ' Aggiungere le eventuali istruzioni di inizializzazione dopo la chiamata a InitializeComponent().
 

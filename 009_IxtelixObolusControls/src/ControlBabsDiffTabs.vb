@@ -475,6 +475,7 @@ Imports System.Resources
             ' 100) and 3 difference columns, the list allows at most 97 checked items.
             ctrlBabsList.MaxCheckedItems = iMaxCheckedItems - ctrlBabsDiff.DiffCollection.Count
         End If
+        OnTabChanged()
 
 
     End Sub

@@ -17,7 +17,7 @@ Partial Friend Class ControlBabsList
     Private _xmlDef As String = "<?xml version=""1.0"" encoding=""utf-16""?>" & "<BS xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance"" xmlns:xsd=""http://www.w3.org/2001/XMLSchema"">"
     Private _masterBab As Bab
     Private _oboApp As Application
-    Private _xlsResource As XlsResource
+    Private _xlsResource As XlsResource = XlsResource.GetInstance()
 
 #End Region
 
@@ -124,8 +124,6 @@ Partial Friend Class ControlBabsList
     <SRDescription(GetType(ResMngr), "XlsResourceItemDescription")> _
     Public ReadOnly Property Resource() As XlsResource
         Get
-            ' _xlsResource is assigned only here, so Resource must have been read before
-            ' ErrorText, FillDataGrid or the selection handler look up texts through the field.
             If _xlsResource Is Nothing Then _xlsResource = XlsResource.GetInstance()
             Return _xlsResource
         End Get
@@ -299,9 +297,9 @@ Partial Friend Class ControlBabsList
         End If
         Dim xmlSer As New XmlSerializer(GetType(BabViewModels))
         'Ist der XmlDef im Content enthalten? Über strReader einlesen, sonst reinprotzen:-Schluessel Bab muss anscheinend ignoriert werden
-        If Not prop.Contains(_xmlDef) Then
+        If Not prop.Contains("<?xml") Then
             ' The header and root start tag removed when saving are put back so the serializer
-            ' sees a whole document.
+            ' sees a whole document. A value that kept its declaration is read as is.
             prop = _xmlDef & prop
         End If
 
@@ -315,7 +313,7 @@ Partial Friend Class ControlBabsList
     Public Sub ClearControl()
         _babsList.Clear()
         dgvBabs.DataSource = _babsList
-        ctrlPeriods.Init(Periods.NoPeriod, Periods.NoPeriod, CtrlPeriodsMaskType.FromToComboboxes)
+        ctrlPeriods.Init(Periods.None, Periods.None, CtrlPeriodsMaskType.FromToComboboxes)
     End Sub
 
     Private Sub FillDataGrid()
@@ -419,7 +417,7 @@ Partial Friend Class ControlBabsList
         Dim uncalculatedPeriods As Periods = babVM.GetUnCulculatedPeriods(MasterBab.Periodicity, _oboApp.SelectedBusinessYear.GetAvailablePeriods(MasterBab.Periodicity))
         ' The bottom hint appears when any period of the master's periodicity in that year is not
         ' calculated yet.
-        If uncalculatedPeriods <> Periods.NoPeriod Then
+        If uncalculatedPeriods <> Periods.None Then
             ctrlPeriods.AddLabelOnBottom("lblNonCalc", _xlsResource("ControlBabsListBottomLabelText"))
         Else
             ctrlPeriods.RemoveLabelOnBottom()

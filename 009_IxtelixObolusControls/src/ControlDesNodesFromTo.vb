@@ -71,6 +71,7 @@ Partial Public Class ControlDesNodesFromTo
         End Get
         Set(ByVal value As Ixtelix.Obolus.Api.Application)
             ctrlDesNodesFrom.OboApp = value
+            ctrlDesNodesTo.OboApp = value
         End Set
     End Property
 
@@ -390,11 +391,11 @@ Partial Public Class ControlDesNodesFromTo
         ' WM_SETFOCUS and a left or right button press inside a child both raise Enter. The press
         ' raises it only when focus is not already inside the control, so Enter does not fire
         ' twice.
-        If (m.Msg = WindowsMessages.WM_SETFOCUS) Then
+        If (m.Msg = ActiveXControlHelpers.WM_SETFOCUS) Then
             OnEnter(New EventArgs())
         Else
-            If (m.Msg = WindowsMessages.WM_PARENTNOTIFY) Then
-                If m.WParam.ToInt32 = WindowsMessages.WM_LBUTTONDOWN OrElse m.WParam.ToInt32 = WindowsMessages.WM_RBUTTONDOWN Then
+            If (m.Msg = ActiveXControlHelpers.WM_PARENTNOTIFY) Then
+                If m.WParam.ToInt32 = ActiveXControlHelpers.WM_LBUTTONDOWN OrElse m.WParam.ToInt32 = ActiveXControlHelpers.WM_RBUTTONDOWN Then
                     If Not Me.ContainsFocus Then
                         OnEnter(New EventArgs())
                     End If
@@ -402,7 +403,7 @@ Partial Public Class ControlDesNodesFromTo
             Else
                 ' Disposes when the host destroys the window. The guard skips this when disposal
                 ' is already under way, because Dispose itself destroys the handle.
-                If m.Msg = WindowsMessages.WM_DESTROY Then
+                If m.Msg = ActiveXControlHelpers.WM_DESTROY Then
                     If Not Me.IsDisposed AndAlso Not Me.Disposing Then
                         MyBase.Dispose()
                     End If

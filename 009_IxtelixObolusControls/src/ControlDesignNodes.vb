@@ -63,7 +63,7 @@ Partial Public Class ControlDesignNodes
                     ' Filter is a System.Linq.Dynamic predicate string, and the result is sorted
                     ' by Order. value(0) is read for its Design, so a filtered assignment needs at
                     ' least one node in value.
-                    Dim res = value.Where(Filter)
+                    Dim res = value.AsQueryable().Where(Filter)
                     res = res.OrderBy(NameOf(DesignNode.Order), res.ToArray())
                     _designNodes = New DesignNodes(OboApp, value(0).Design, res.AsEnumerable())
                 End If
@@ -98,7 +98,7 @@ Partial Public Class ControlDesignNodes
                 ' Matching is by reference, not by Id. A node that is not in the list gives a
                 ' default TreeItem with no ValueMember.
                 Dim item As TreeItem = _list.Where(Function(i) i.ValueMember Is value).FirstOrDefault()
-                cboDesignNodes.SelectedValue = item
+                cboDesignNodes.SelectedItem = item
             Else
                 ' Nothing selects the empty entry, which FillCbo always appends last. Without
                 ' EmptyValue the selection stays unchanged.

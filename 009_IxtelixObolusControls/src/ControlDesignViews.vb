@@ -322,7 +322,7 @@ ProgId("Obolus.ControlDesignViews")>
     ''' Handles the WM_SETFOCUS, WM_PARENTNOTIFY and WM_DESTROY messages and
     ''' raises the Enter event or disposes the control accordingly.
     ''' </summary>
-    <Security.Permissions.SecurityPermission(Security.Permissions.SecurityAction.LinkDemand, Flags:=Security.Permissions.SecurityPermissionFlag.UnmanagedCode)>
+    <System.Security.Permissions.SecurityPermission(System.Security.Permissions.SecurityAction.LinkDemand, Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)>
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         Const WM_SETFOCUS As Integer = &H7
         Const WM_PARENTNOTIFY As Integer = &H210

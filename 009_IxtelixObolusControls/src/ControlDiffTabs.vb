@@ -41,6 +41,20 @@ End Sub
 #Region "Properties"
 
 ''' <summary>
+''' The application the selector builds its node lists with; set it before DesignNodes.
+''' </summary>
+<Browsable(False), Localizable(False), Bindable(True), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden),
+SRDescription(GetType(ResMngr), "ControlDesignNodesOboApp")>
+Public Property OboApp() As Api.Application
+  Get
+    Return ctrlSelNodesDiff.OboApp
+  End Get
+  Set(value As Api.Application)
+    ctrlSelNodesDiff.OboApp = value
+  End Set
+End Property
+
+''' <summary>
 ''' Hidden from the designer and not serialized, so runtime data such as node collections is never
 ''' written into a host form's InitializeComponent.
 ''' </summary>
@@ -523,6 +537,7 @@ Private Sub ctrlTab_SelectedIndexChanged(sender As Object, e As EventArgs) Handl
     ctrlSelNodesDiff.MaxCheckedItems = CurSelNodesDiffCount - ctrlDiffDefinition.DiffCollection.Count
 
   End If
+  OnTabChanged()
 End Sub
 
 #End Region

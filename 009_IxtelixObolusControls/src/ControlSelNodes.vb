@@ -20,7 +20,7 @@ Partial Public Class ControlSelNodes
     Private Const BitmapId As Integer = 113
 
     Private nodesList As DesignNodes
-    Private _design As Design
+    Private _design As Api.Design
     Private _docProperty As String
     Dim _clicked As Boolean = False
     Private _OboApp As Api.Application
@@ -58,8 +58,9 @@ Partial Public Class ControlSelNodes
                 Dim parts() As String = item.ToString.Split({"("c, ")"c}, StringSplitOptions.RemoveEmptyEntries)
                 ' Every id, including the last, is followed by a comma. FillCheckedListBox only
                 ' reads ids that end in a comma, so "abg,ub," restores both nodes, while "abg,ub"
-                ' restores only abg. An empty list gives "".
-                _docProperty &= parts(1).ToString & ","
+                ' restores only abg. An empty list gives "". Entries without "(Id)", such as
+                ' "Diff. Betrag", have no parts(1) and give no id.
+                If parts.Length > 1 Then _docProperty &= parts(1).ToString & ","
             Next
             Return _docProperty
         End Get
@@ -106,7 +107,7 @@ Partial Public Class ControlSelNodes
             If nodesList Is Nothing Then
                 ' The result is cached until FillCheckedListBox clears it. The filter keeps
                 ' horizontal nodes that are either Autosum nodes or have the id abg or ub.
-                nodesList = New DesignNodes(OboApp, _design, "Orientation = '" & DesignNode.ConvertOrientation(Api.Orientation.Horizontal) & "' and (Type = " & DesignNode.ConvertType(DesignNodeTypes.Autosum).ToString & " or (Id = 'abg' or Id = 'ub'))")
+                nodesList = New DesignNodes(OboApp, _design, "Orientation = '" & DesignNode.ConvertOrientation(Api.Orientation.Horizontal) & "' and (Type = " & DesignNode.ConvertType(DesignNodeTypes.Total).ToString & " or (Id = 'abg' or Id = 'ub'))")
             End If
             Return nodesList
         End Get
@@ -129,7 +130,7 @@ Partial Public Class ControlSelNodes
             For Each item As Object In lstDesignNodes.CheckedItems
                 Dim parts() As String = item.ToString.Split({"("c, ")"c}, StringSplitOptions.RemoveEmptyEntries)
                 ' This reads the cached nodesList, which is only built once Design has been set.
-                Dim node As DesignNode = nodesList.ItemById(parts(1))
+                Dim node As DesignNode = If(parts.Length > 1, nodesList.ItemById(parts(1)), Nothing)
                 If node IsNot Nothing Then listnodes.Add(node)
             Next
             ' The order follows the list, so it keeps the order the user arranged.

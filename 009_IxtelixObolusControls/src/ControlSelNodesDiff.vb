@@ -99,9 +99,9 @@ Public Class ControlSelNodesDiff
         'Data prepare
         Dim xmlSerial As New XmlSerializer(GetType(DesignNodeViewModels))
         ' The stored text has this prefix stripped by GetDocProperty, so it is put back before
-        ' parsing. The check only matches when the stored value starts with the exact same
-        ' declaration and root start tag.
-        If Not prop.Contains(_xmlDef) Then prop = _xmlDef & prop
+        ' parsing. A stored value that still holds its declaration (GetDocProperty keeps the
+        ' whole document when the serializer wrote the root start tag differently) is read as is.
+        If Not prop.Contains("<?xml") Then prop = _xmlDef & prop
         Dim strReader As New StringReader(prop)
         Dim xmlReader As New XmlTextReader(strReader)
         ' A DTD in the stored text makes reading throw instead of being processed.
@@ -167,7 +167,7 @@ Public Class ControlSelNodesDiff
                 ' The Filter string is a Dynamic LINQ predicate over the nodes. The design is
                 ' taken from the first node of the unfiltered set, so value must hold at least one
                 ' node.
-                Dim filteredDesignNodeList = value.Where(Filter)
+                Dim filteredDesignNodeList = value.AsQueryable().Where(Filter)
                 _designNodes = New DesignNodes(OboApp, value.Item(0).Design, filteredDesignNodeList.AsEnumerable)
             End If
             FillCheckedListBox()
@@ -801,7 +801,7 @@ Public Class ControlSelNodesDiff
             chkBoxCell.Style.ForeColor = Color.Black
         Else
             ' Disabling always clears the flag, so a locked cell never keeps a stale True.
-            chkBoxCell.Value = False
+            If CBool(chkBoxCell.Value) Then chkBoxCell.Value = False
             chkBoxCell.FlatStyle = FlatStyle.Flat
             chkBoxCell.Style.ForeColor = Color.DarkGray
         End If
@@ -1003,7 +1003,7 @@ Public Class ControlSelNodesDiff
     ' handling support.  This emulates many VB6 MSCOM control focus behaviors.
     ' You can remove this code if this is not required, and you would like
     ' WinForms focus handling.
-    <Security.Permissions.SecurityPermission(Security.Permissions.SecurityAction.LinkDemand, Flags:=Security.Permissions.SecurityPermissionFlag.UnmanagedCode)>
+    <System.Security.Permissions.SecurityPermission(System.Security.Permissions.SecurityAction.LinkDemand, Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)>
     Protected Overrides Sub WndProc(ByRef m As Message)
         Const WM_SETFOCUS As Integer = &H7
         Const WM_PARENTNOTIFY As Integer = &H210

@@ -53,7 +53,7 @@ Public Class DiffDefinition
         End Set
     End Property
     <SRDescription(GetType(ResMngr), "DiffDefinitionDiffTypeDescription")>
-    <XmlAttribute("d")> <DefaultValue(DiffTypes.nn)>
+    <XmlAttribute("d")> <DefaultValue(DiffTypes.DiffValue)>
     Public Property DiffType As DiffTypes Implements IDiffDefinition.DiffType
         Get
             Return MyBase.GetData(Of DiffTypes)("DiffType")

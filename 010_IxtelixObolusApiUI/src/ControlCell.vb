@@ -18,12 +18,12 @@ Public Class ControlCell
 
             Case BorderLineTypes.Thin
                 Me.ControlLineLeftOne.Visible = True
-            Case BorderLineTypes.DoubleLine
+            Case BorderLineTypes.Double
                 Me.ControlLineLeftOne.Visible = True
                 Me.ControlLineLeftTwo.Visible = True
-            ' Left side example: outer covers x 0-1, inner x 3-4, so DoubleLine leaves a gap at x
+            ' Left side example: outer covers x 0-1, inner x 3-4, so Double leaves a gap at x
             ' 2; the middle line at x 2-3 fills 0-4 solid.
-            Case BorderLineTypes.ThinDoubleInn
+            Case BorderLineTypes.Thick
                 Me.ControlLineLeftOne.Visible = True
                 Me.ControlLineLeftMiddle.Visible = True
                 Me.ControlLineLeftTwo.Visible = True
@@ -34,10 +34,10 @@ Public Class ControlCell
 
             Case BorderLineTypes.Thin
                 Me.ControlLineRightOne.Visible = True
-            Case BorderLineTypes.DoubleLine
+            Case BorderLineTypes.Double
                 Me.ControlLineRightOne.Visible = True
                 Me.ControlLineRightTwo.Visible = True
-            Case BorderLineTypes.ThinDoubleInn
+            Case BorderLineTypes.Thick
                 Me.ControlLineRightOne.Visible = True
                 Me.ControlLineRigthMiddle.Visible = True
                 Me.ControlLineRightTwo.Visible = True
@@ -48,10 +48,10 @@ Public Class ControlCell
 
             Case BorderLineTypes.Thin
                 Me.ControlLineTopOne.Visible = True
-            Case BorderLineTypes.DoubleLine
+            Case BorderLineTypes.Double
                 Me.ControlLineTopOne.Visible = True
                 Me.ControlLineTopTwo.Visible = True
-            Case BorderLineTypes.ThinDoubleInn
+            Case BorderLineTypes.Thick
                 Me.ControlLineTopOne.Visible = True
                 Me.ControlLineTopMiddle.Visible = True
                 Me.ControlLineTopTwo.Visible = True
@@ -63,10 +63,10 @@ Public Class ControlCell
 
             Case BorderLineTypes.Thin
                 Me.ControlLineBottomOne.Visible = True
-            Case BorderLineTypes.DoubleLine
+            Case BorderLineTypes.Double
                 Me.ControlLineBottomOne.Visible = True
                 Me.ControlLineBottomTwo.Visible = True
-            Case BorderLineTypes.ThinDoubleInn
+            Case BorderLineTypes.Thick
                 Me.ControlLineBottomOne.Visible = True
                 Me.ControlLineBottMiddle.Visible = True
                 Me.ControlLineBottomTwo.Visible = True

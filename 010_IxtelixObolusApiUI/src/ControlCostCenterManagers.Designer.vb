@@ -70,28 +70,28 @@ Partial Class ControlCostCenterManagers
 		'FirstNameDataGridViewTextBoxColumn
 		'
 		Me.FirstNameDataGridViewTextBoxColumn.DataPropertyName = "FirstName"
-        Me.FirstNameDataGridViewTextBoxColumn.HeaderText = "Namen"
+        Me.FirstNameDataGridViewTextBoxColumn.HeaderText = "Vorname"
         Me.FirstNameDataGridViewTextBoxColumn.Name = "FirstNameDataGridViewTextBoxColumn"
 		Me.TxtLabelProvider1.SetTxtLabel3(Me.FirstNameDataGridViewTextBoxColumn, New Ixtelix.TextTranslation.Component.TxtLabelKey(47, 2))
 		'
 		'NameDataGridViewTextBoxColumn
 		'
 		Me.NameDataGridViewTextBoxColumn.DataPropertyName = "Name"
-        Me.NameDataGridViewTextBoxColumn.HeaderText = "Telefon"
+        Me.NameDataGridViewTextBoxColumn.HeaderText = "Name"
         Me.NameDataGridViewTextBoxColumn.Name = "NameDataGridViewTextBoxColumn"
 		Me.TxtLabelProvider1.SetTxtLabel3(Me.NameDataGridViewTextBoxColumn, New Ixtelix.TextTranslation.Component.TxtLabelKey(47, 3))
 		'
 		'CommentDataGridViewTextBoxColumn
 		'
 		Me.CommentDataGridViewTextBoxColumn.DataPropertyName = "Comment"
-        Me.CommentDataGridViewTextBoxColumn.HeaderText = "Vorname"
+        Me.CommentDataGridViewTextBoxColumn.HeaderText = "Bemerkung"
         Me.CommentDataGridViewTextBoxColumn.Name = "CommentDataGridViewTextBoxColumn"
 		Me.TxtLabelProvider1.SetTxtLabel3(Me.CommentDataGridViewTextBoxColumn, New Ixtelix.TextTranslation.Component.TxtLabelKey(47, 10))
 		'
 		'PhoneNumberDataGridViewTextBoxColumn
 		'
 		Me.PhoneNumberDataGridViewTextBoxColumn.DataPropertyName = "PhoneNumber"
-        Me.PhoneNumberDataGridViewTextBoxColumn.HeaderText = "Bemerkung"
+        Me.PhoneNumberDataGridViewTextBoxColumn.HeaderText = "Telefon"
         Me.PhoneNumberDataGridViewTextBoxColumn.Name = "PhoneNumberDataGridViewTextBoxColumn"
 		Me.TxtLabelProvider1.SetTxtLabel3(Me.PhoneNumberDataGridViewTextBoxColumn, New Ixtelix.TextTranslation.Component.TxtLabelKey(47, 11))
 		'
@@ -135,7 +135,7 @@ Partial Class ControlCostCenterManagers
         '
         'CostCenterManagersBindingSource
         '
-        Me.CostCenterManagersBindingSource.DataSource = GetType(Ixtelix.Obolus.Api.UI.CostCenterManagers)
+        Me.CostCenterManagersBindingSource.DataSource = GetType(Ixtelix.Obolus.Api.CostCenterManagers)
         '
         'TableLayoutPanel1
         '

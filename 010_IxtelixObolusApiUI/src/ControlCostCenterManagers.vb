@@ -132,11 +132,11 @@ Public Class ControlCostCenterManagers
     ''' during init are applied together at EndInit.
     ''' </summary>
     Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
-        CostCenterManagersBindingSource.BeginInit()
+        CType(CostCenterManagersBindingSource, System.ComponentModel.ISupportInitialize).BeginInit()
     End Sub
 
     Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
-        CostCenterManagersBindingSource.EndInit()
+        CType(CostCenterManagersBindingSource, System.ComponentModel.ISupportInitialize).EndInit()
     End Sub
 
     Private Sub cmdSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdSave.Click
@@ -157,6 +157,18 @@ Public Class ControlCostCenterManagers
         If Not CurrentCostCenterManager Is Nothing Then
             CostCenterManagers.Remove(CurrentCostCenterManager)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' "Konten zuordnen": the accounts of the selected manager, in their own dialog.
+    ''' </summary>
+    Private Sub cmdCustomers_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCustomers.Click
+        If CostCenterManagers Is Nothing Then Return
+        Using frm As New FormCostCenterManagersAndAccounts()
+            frm.ControlCostCenterManagersAndAccounts1.App = CostCenterManagers.Manager
+            frm.ControlCostCenterManagersAndAccounts1.CostCenterManager = CurrentCostCenterManager
+            frm.ShowDialog(FindForm())
+        End Using
     End Sub
 
     Public Sub SaveChangedDialog()

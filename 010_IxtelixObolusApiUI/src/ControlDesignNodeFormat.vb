@@ -38,10 +38,9 @@ Public Class ControlDesignNodeFormat
                 ToolStrip1.Items(3).BackColor = DesignNodeFormat.FontColor
                 ' The sample text shows the family name, matching what the font dialog sets.
                 Label1.Text = DesignNodeFormat.FontType
-                ' First throws if no installed font family has the name in FontType, so FontType
-                ' must name an installed family before the format is assigned.
-                Dim hasFamily As String = (From c In FontFamily.Families Where c.Name = DesignNodeFormat.FontType).First.Name
-                If Not hasFamily Is "" Then Label1.Font = New Font(hasFamily, DesignNodeFormat.FontSize, FontStyle.Regular)
+                ' The sample keeps its font when no installed font family has the name in FontType.
+                Dim hasFamily As String = (From c In FontFamily.Families Where c.Name = DesignNodeFormat.FontType Select c.Name).FirstOrDefault
+                If Not hasFamily Is Nothing Then Label1.Font = New Font(hasFamily, DesignNodeFormat.FontSize, FontStyle.Regular)
             End If
         End Set
     End Property
@@ -131,28 +130,28 @@ Public Class ControlDesignNodeFormat
         ' Borders are cleared first so a single-side choice replaces the previous borders instead
         ' of adding to them; Bottom after Top leaves only the bottom line.
         ClearBorders()
-        DesignNodeFormat.BorderBottom = BorderLineTypes.Single
+        DesignNodeFormat.BorderBottom = BorderLineTypes.Thin
         ControlCell1.SetBorder(DesignNodeFormat.BorderLeft, DesignNodeFormat.BorderRight, DesignNodeFormat.BorderBottom, DesignNodeFormat.BorderTop)
     End Sub
 
     Private Sub tsmiTopBorder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiTopBorder.Click
         tssbBorders.Image = My.Resources.Icons.top
         ClearBorders()
-        DesignNodeFormat.BorderTop = BorderLineTypes.Single
+        DesignNodeFormat.BorderTop = BorderLineTypes.Thin
         ControlCell1.SetBorder(DesignNodeFormat.BorderLeft, DesignNodeFormat.BorderRight, DesignNodeFormat.BorderBottom, DesignNodeFormat.BorderTop)
     End Sub
 
     Private Sub tsmiLeftBorder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiLeftBorder.Click
         tssbBorders.Image = My.Resources.Icons.rahmenlinie_links
         ClearBorders()
-        DesignNodeFormat.BorderLeft = BorderLineTypes.Single
+        DesignNodeFormat.BorderLeft = BorderLineTypes.Thin
         ControlCell1.SetBorder(DesignNodeFormat.BorderLeft, DesignNodeFormat.BorderRight, DesignNodeFormat.BorderBottom, DesignNodeFormat.BorderTop)
     End Sub
 
     Private Sub tsmiRightBorder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiRightBorder.Click
         tssbBorders.Image = My.Resources.Icons.rahmenlinie_rechts
         ClearBorders()
-        DesignNodeFormat.BorderRight = BorderLineTypes.Single
+        DesignNodeFormat.BorderRight = BorderLineTypes.Thin
         ControlCell1.SetBorder(DesignNodeFormat.BorderLeft, DesignNodeFormat.BorderRight, DesignNodeFormat.BorderBottom, DesignNodeFormat.BorderTop)
     End Sub
 
@@ -166,19 +165,19 @@ Public Class ControlDesignNodeFormat
         tssbBorders.Image = My.Resources.Icons.allerahmenlinien
         ' No ClearBorders is needed because all four sides are overwritten; this gives the same
         ' result as Outside Borders.
-        DesignNodeFormat.BorderLeft = BorderLineTypes.Single
-        DesignNodeFormat.BorderRight = BorderLineTypes.Single
-        DesignNodeFormat.BorderTop = BorderLineTypes.Single
-        DesignNodeFormat.BorderBottom = BorderLineTypes.Single
+        DesignNodeFormat.BorderLeft = BorderLineTypes.Thin
+        DesignNodeFormat.BorderRight = BorderLineTypes.Thin
+        DesignNodeFormat.BorderTop = BorderLineTypes.Thin
+        DesignNodeFormat.BorderBottom = BorderLineTypes.Thin
         ControlCell1.SetBorder(DesignNodeFormat.BorderLeft, DesignNodeFormat.BorderRight, DesignNodeFormat.BorderBottom, DesignNodeFormat.BorderTop)
     End Sub
 
     Private Sub tsmiOutsideBorders_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiOutsideBorders.Click
         tssbBorders.Image = My.Resources.Icons.rahmen
-        DesignNodeFormat.BorderLeft = BorderLineTypes.Single
-        DesignNodeFormat.BorderRight = BorderLineTypes.Single
-        DesignNodeFormat.BorderTop = BorderLineTypes.Single
-        DesignNodeFormat.BorderBottom = BorderLineTypes.Single
+        DesignNodeFormat.BorderLeft = BorderLineTypes.Thin
+        DesignNodeFormat.BorderRight = BorderLineTypes.Thin
+        DesignNodeFormat.BorderTop = BorderLineTypes.Thin
+        DesignNodeFormat.BorderBottom = BorderLineTypes.Thin
         ControlCell1.SetBorder(DesignNodeFormat.BorderLeft, DesignNodeFormat.BorderRight, DesignNodeFormat.BorderBottom, DesignNodeFormat.BorderTop)
     End Sub
 
@@ -210,15 +209,15 @@ Public Class ControlDesignNodeFormat
     Private Sub tsmiTopAndBotBorder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiTopAndBotBorder.Click
         tssbBorders.Image = My.Resources.Icons.oben_unten
         ClearBorders()
-        DesignNodeFormat.BorderTop = BorderLineTypes.Single
-        DesignNodeFormat.BorderBottom = BorderLineTypes.Single
+        DesignNodeFormat.BorderTop = BorderLineTypes.Thin
+        DesignNodeFormat.BorderBottom = BorderLineTypes.Thin
         ControlCell1.SetBorder(DesignNodeFormat.BorderLeft, DesignNodeFormat.BorderRight, DesignNodeFormat.BorderBottom, DesignNodeFormat.BorderTop)
     End Sub
 
     Private Sub tsmiTopAndThickBotBorder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiTopAndThickBotBorder.Click
         tssbBorders.Image = My.Resources.Icons.oben_untenfett
         ClearBorders()
-        DesignNodeFormat.BorderTop = BorderLineTypes.Single
+        DesignNodeFormat.BorderTop = BorderLineTypes.Thin
         DesignNodeFormat.BorderBottom = BorderLineTypes.Thick
         ControlCell1.SetBorder(DesignNodeFormat.BorderLeft, DesignNodeFormat.BorderRight, DesignNodeFormat.BorderBottom, DesignNodeFormat.BorderTop)
     End Sub
@@ -226,7 +225,7 @@ Public Class ControlDesignNodeFormat
     Private Sub tsmiTopAndDoubleBotBorder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiTopAndDoubleBotBorder.Click
         tssbBorders.Image = My.Resources.Icons.oben_untendoppelt
         ClearBorders()
-        DesignNodeFormat.BorderTop = BorderLineTypes.Single
+        DesignNodeFormat.BorderTop = BorderLineTypes.Thin
         DesignNodeFormat.BorderBottom = BorderLineTypes.Double
         ControlCell1.SetBorder(DesignNodeFormat.BorderLeft, DesignNodeFormat.BorderRight, DesignNodeFormat.BorderBottom, DesignNodeFormat.BorderTop)
     End Sub

@@ -127,7 +127,7 @@ Partial Class ControlNumberRanges
     '
     'StandartDataGridViewTextBoxColumn
     '
-    Me.StandartDataGridViewTextBoxColumn.DataPropertyName = "Standart"
+    Me.StandartDataGridViewTextBoxColumn.DataPropertyName = "Standard"
     Me.StandartDataGridViewTextBoxColumn.HeaderText = "Standart"
     Me.StandartDataGridViewTextBoxColumn.Name = "StandartDataGridViewTextBoxColumn"
     Me.StandartDataGridViewTextBoxColumn.ReadOnly = True

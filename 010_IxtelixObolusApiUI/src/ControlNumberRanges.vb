@@ -138,16 +138,16 @@ Imports System.ComponentModel
 #Region " ISupportInitialize implementation "
 
   Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-    Me.NumberRangesBindingSource.BeginInit()
+    CType(Me.NumberRangesBindingSource, ISupportInitialize).BeginInit()
   End Sub
 
   Public Sub EndInit() Implements ISupportInitialize.EndInit
-    Me.NumberRangesBindingSource.EndInit()
+    CType(Me.NumberRangesBindingSource, ISupportInitialize).EndInit()
   End Sub
 
 #End Region
 
-  Private Sub DataGridView1_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.SelectionChanged
+  Private Sub DataGridView1_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.SelectionChanged, NumberRangesBindingSource.CurrentChanged
       ' ControlNumberRange must be assigned before the grid raises SelectionChanged.
       ' CurrentNumberRange may pass Nothing to it.
       Me.ControlNumberRange.NumberRange = CurrentNumberRange

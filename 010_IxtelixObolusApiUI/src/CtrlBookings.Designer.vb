@@ -91,7 +91,7 @@ Partial Class CtrlBookings
         '
         'BookingsNotDistributedBindingSource
         '
-        Me.BookingsNotDistributedBindingSource.DataSource = GetType(Ixtelix.Obolus.Api.UI.Bookings)
+        Me.BookingsNotDistributedBindingSource.DataSource = GetType(Ixtelix.Obolus.Api.Bookings)
         '
         'CtrlGridBookings2
         '
@@ -118,7 +118,7 @@ Partial Class CtrlBookings
         '
         'BookingsBindingSource
         '
-        Me.BookingsBindingSource.DataSource = GetType(Ixtelix.Obolus.Api.UI.Bookings)
+        Me.BookingsBindingSource.DataSource = GetType(Ixtelix.Obolus.Api.Bookings)
         '
         'CtrlBookings
         '

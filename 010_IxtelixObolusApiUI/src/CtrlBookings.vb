@@ -238,7 +238,10 @@ Partial Public Class CtrlBookings
             System.Windows.Forms.Application.UseWaitCursor = True
             Cursor.Current = Cursors.WaitCursor
 
+            ' The Reset that Refresh raises would call this method again.
+            Bookings.RaiseListChangedEvents = False
             Bookings.Refresh()
+            Bookings.RaiseListChangedEvents = True
             ' Both sublists are built only after Refresh, so the split reflects fresh data. Every
             ' booking lands in exactly one grid, by its Distributed flag.
             BookingsDistributedBindingSource.DataSource = New Bookings(Bookings.Manager, From itm In Bookings Where itm.Distributed, Nothing, Bookings)

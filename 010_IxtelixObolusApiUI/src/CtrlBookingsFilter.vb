@@ -111,7 +111,7 @@ Public Class CtrlBookingsFilter
     Private Sub cmdReset_Click(sender As Object, e As EventArgs) Handles cmdClear.Click
         ' Requires the control to sit on a form; FindForm returning Nothing throws. The Finally
         ' block re-enables the form whatever happens.
-        Application.UseWaitCursor = True
+        System.Windows.Forms.Application.UseWaitCursor = True
         FindForm.Cursor = Cursors.WaitCursor
         FindForm.Enabled = False
         Try
@@ -130,7 +130,7 @@ Public Class CtrlBookingsFilter
             OnCountUpdate()
             FindForm.Enabled = True
             FindForm.Cursor = Cursors.Default
-            Application.UseWaitCursor = False
+            System.Windows.Forms.Application.UseWaitCursor = False
         End Try
     End Sub
 
@@ -151,7 +151,7 @@ Public Class CtrlBookingsFilter
     End Sub
 
     Private Sub cmdSelect_Click_1(sender As Object, e As EventArgs) Handles cmdSelect.Click
-        Application.UseWaitCursor = True
+        System.Windows.Forms.Application.UseWaitCursor = True
         FindForm.Cursor = Cursors.WaitCursor
         FindForm.Enabled = False
         Try
@@ -160,12 +160,12 @@ Public Class CtrlBookingsFilter
             OnCountUpdate()
             FindForm.Enabled = True
             FindForm.Cursor = Cursors.Default
-            Application.UseWaitCursor = False
+            System.Windows.Forms.Application.UseWaitCursor = False
         End Try
     End Sub
 
     Private Sub cmdFilter_Click(sender As Object, e As EventArgs) Handles cmdFilter.Click
-        Application.UseWaitCursor = True
+        System.Windows.Forms.Application.UseWaitCursor = True
         FindForm.Cursor = Cursors.WaitCursor
         FindForm.Enabled = False
         Try
@@ -176,7 +176,7 @@ Public Class CtrlBookingsFilter
             OnCountUpdate()
             FindForm.Enabled = True
             FindForm.Cursor = Cursors.Default
-            Application.UseWaitCursor = False
+            System.Windows.Forms.Application.UseWaitCursor = False
         End Try
     End Sub
 

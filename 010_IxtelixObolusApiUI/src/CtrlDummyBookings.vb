@@ -226,7 +226,7 @@ Public Class CtrlDummyBookings
         ActiveXControlHelpers.HandleFocus(Me)
     End Sub
 
-    <Security.Permissions.SecurityPermission(Security.Permissions.SecurityAction.LinkDemand, Flags:=Security.Permissions.SecurityPermissionFlag.UnmanagedCode)>
+    <System.Security.Permissions.SecurityPermission(System.Security.Permissions.SecurityAction.LinkDemand, Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)>
     Protected Overrides Sub WndProc(ByRef m As Message)
         ' Message numbers are the standard Win32 values; only these five are inspected, and every
         ' message still reaches the base handler at the end.

@@ -22,7 +22,7 @@ Public Class CtrlLastCreatedBookings
         EnumType1.EnumType = GetType(BookingTypes)
         ' Any EnumValueChanged raised here finds DefaultBookings still Nothing and changes
         ' nothing.
-        EnumType1.EnumValue = BookingTypes.Enrolment
+        EnumType1.EnumValue = BookingTypes.Accrual
 
         ' The suffix and product number must be set before GetLabel below. The value 21 matches
         ' TxtLabelProvider1.ProductNumber.
@@ -182,11 +182,11 @@ Public Class CtrlLastCreatedBookings
         ' DefaultBookings again, so switching types never narrows an already filtered list. Values
         ' other than these two leave the grid unchanged.
         If DefaultBookings IsNot Nothing Then
-            If EnumType1.EnumValue.ToString = BookingTypes.Enrolment.ToString Then
+            If EnumType1.EnumValue.ToString = BookingTypes.Accrual.ToString Then
                 ' Assigning the binding source directly skips the DataSource property, so
                 ' DataSourceChanged is not raised here.
                 LastBookingsBindingSource.DataSource = New Bookings(App, (From b In DefaultBookings Where b.Type.ToString = EnumType1.EnumValue.ToString), Nothing, DefaultBookings)
-            ElseIf EnumType1.EnumValue.ToString = BookingTypes.Undistributed.ToString Then
+            ElseIf EnumType1.EnumValue.ToString = BookingTypes.Import.ToString Then
                 LastBookingsBindingSource.DataSource = New Bookings(App, (From b In DefaultBookings Where b.Type.ToString = EnumType1.EnumValue.ToString), Nothing, DefaultBookings)
             End If
         End If
@@ -200,11 +200,11 @@ Public Class CtrlLastCreatedBookings
     ''' EndInit.
     ''' </summary>
     Public Sub BeginInit() Implements ComponentModel.ISupportInitialize.BeginInit
-        Me.LastBookingsBindingSource.BeginInit()
+        CType(Me.LastBookingsBindingSource, ComponentModel.ISupportInitialize).BeginInit()
     End Sub
 
     Public Sub EndInit() Implements ComponentModel.ISupportInitialize.EndInit
-        Me.LastBookingsBindingSource.EndInit()
+        CType(Me.LastBookingsBindingSource, ComponentModel.ISupportInitialize).EndInit()
     End Sub
 #End Region
 

@@ -474,14 +474,14 @@ Friend NotInheritable Class FilterManager
             FilteredBookings = Bookings
             Dim distributedFiltered As New Bookings(Bookings.Manager, True)
             If type1 Then
-                distributedFiltered.AddRange(From b In FilteredBookings Where b.Type = BookingTypes.Type1 And b.Distributed)
+                distributedFiltered.AddRange(From b In FilteredBookings Where b.Type = BookingTypes.Fibu And b.Distributed)
             End If
             If type2 Then
-                distributedFiltered.AddRange(From b In FilteredBookings Where b.Type = BookingTypes.Type2 And b.Distributed)
+                distributedFiltered.AddRange(From b In FilteredBookings Where b.Type = BookingTypes.Accrual And b.Distributed)
             End If
             If type3 Then
-                ' The third flag selects BookingTypes.TypeAdvance.
-                distributedFiltered.AddRange(From b In FilteredBookings Where b.Type = BookingTypes.TypeAdvance And b.Distributed)
+                ' The third flag selects BookingTypes.Import.
+                distributedFiltered.AddRange(From b In FilteredBookings Where b.Type = BookingTypes.Import And b.Distributed)
             End If
 
             ' With all three flags off, both grids get an empty list.
@@ -496,13 +496,13 @@ Friend NotInheritable Class FilterManager
 
             Dim nonDistributedFiltered As New Bookings(Bookings.Manager, True)
             If type1 Then
-                nonDistributedFiltered.AddRange(From b In FilteredBookings Where b.Type = BookingTypes.Type1 And Not b.Distributed)
+                nonDistributedFiltered.AddRange(From b In FilteredBookings Where b.Type = BookingTypes.Fibu And Not b.Distributed)
             End If
             If type2 Then
-                nonDistributedFiltered.AddRange(From b In FilteredBookings Where b.Type = BookingTypes.Type2 And Not b.Distributed)
+                nonDistributedFiltered.AddRange(From b In FilteredBookings Where b.Type = BookingTypes.Accrual And Not b.Distributed)
             End If
             If type3 Then
-                nonDistributedFiltered.AddRange(From b In FilteredBookings Where b.Type = BookingTypes.TypeAdvance And Not b.Distributed)
+                nonDistributedFiltered.AddRange(From b In FilteredBookings Where b.Type = BookingTypes.Import And Not b.Distributed)
             End If
 
             If Not type1 And Not type2 And Not type3 Then
@@ -520,13 +520,13 @@ Friend NotInheritable Class FilterManager
     Public Function FilterByType(ByVal type1 As Boolean, ByVal type2 As Boolean, ByVal type3 As Boolean, ByVal bookings As Bookings) As Bookings
         Dim distributedFiltered As New Bookings(bookings.Manager, True)
         If type1 Then
-            distributedFiltered.AddRange(From b In bookings Where b.Type = BookingTypes.Type1)
+            distributedFiltered.AddRange(From b In bookings Where b.Type = BookingTypes.Fibu)
         End If
         If type2 Then
-            distributedFiltered.AddRange(From b In bookings Where b.Type = BookingTypes.Type2)
+            distributedFiltered.AddRange(From b In bookings Where b.Type = BookingTypes.Accrual)
         End If
         If type3 Then
-            distributedFiltered.AddRange(From b In bookings Where b.Type = BookingTypes.TypeAdvance)
+            distributedFiltered.AddRange(From b In bookings Where b.Type = BookingTypes.Import)
         End If
         If Not type1 And Not type2 And Not type3 Then
             distributedFiltered.Clear()

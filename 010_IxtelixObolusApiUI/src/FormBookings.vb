@@ -66,6 +66,6 @@ Public Class FormBookings
     ''' Shown fires only on first display, so the application-wide wait cursor is cleared once here.
     ''' </summary>
     Private Sub FormBookings_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Shown
-        Application.UseWaitCursor = False
+        System.Windows.Forms.Application.UseWaitCursor = False
     End Sub
 End Class

@@ -57,7 +57,7 @@ Partial Class FormNumberRanges
         '
         'ControlNumberRanges1
         '
-        Me.ControlNumberRanges1.ControlNumberRange = Nothing
+        Me.ControlNumberRanges1.ControlNumberRange = Me.ControlNumberRange1
         Me.ControlNumberRanges1.DataSource = GetType(NumberRanges)
         Me.ControlNumberRanges1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ControlNumberRanges1.Location = New System.Drawing.Point(3, 3)

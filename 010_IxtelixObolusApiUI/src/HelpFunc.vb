@@ -11,9 +11,9 @@ Friend NotInheritable Class HelpFunc
     Public Shared Function GetWindowIcon() As Icon
         ' If there is no registry value, the path becomes "\obosgstartlic.txt" at the drive root.
         If File.Exists(CStr(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\IXTELIX\Obolus\Projekt", "Prgdir", "")) & "\obosgstartlic.txt") Then
-            Return Icons.Kore
+            Return My.Resources.Icons.Kore
         Else
-            Return Icons.IXTELIX_Obolus_32x32
+            Return My.Resources.Icons.IXTELIX_Obolus_32x32
         End If
     End Function
 

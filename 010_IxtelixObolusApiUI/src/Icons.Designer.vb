@@ -3,6 +3,7 @@ Option Explicit On
 
 Imports System
 
+Namespace My.Resources
 
 '''<summary>
 '''  Eine stark typisierte Ressourcenklasse zum Suchen von lokalisierten Zeichenfolgen usw.
@@ -689,3 +690,4 @@ Friend Class Icons
         End Get
     End Property
 End Class
+End Namespace

@@ -354,7 +354,7 @@ Namespace Ixtelix.Data
 
         ''' <summary>
         ''' Saves entities: validates the added and changed ones (a row is valid when it has no
-        ''' errors), then in one transaction deletes the reference data of the deleted ones, stores
+        ''' errors; an invalid one stays unsaved and the result is False), then in one transaction deletes the reference data of the deleted ones, stores
         ''' the rows (PrepareRowItems first) and saves the reference data of the others. The rows
         ''' take their new state only when all of it succeeded.
         ''' </summary>
@@ -366,9 +366,12 @@ Namespace Ixtelix.Data
                 item.ClearErrors()
                 item.RunValidating()
             Next
-            If kept.Any(Function(i) i.HasErrors) Then Return False
+            ' An entity with errors stays unsaved, with its errors, and the others are written.
+            Dim invalid = kept.Where(Function(i) i.HasErrors).ToList()
+            kept = kept.Where(Function(i) Not i.HasErrors).ToList()
+            If kept.Count + deleted.Count = 0 Then Return False
 
-            Dim rows = items.Select(Function(i) i.DataRow).Distinct().ToList()
+            Dim rows = kept.Concat(deleted).Select(Function(i) i.DataRow).Distinct().ToList()
             BeginTransaction()
             Try
                 For Each item In deleted
@@ -404,7 +407,7 @@ Namespace Ixtelix.Data
             For Each r In rows
                 If r.RowState <> DataRowState.Detached Then r.AcceptChanges()
             Next
-            Return True
+            Return invalid.Count = 0
         End Function
 
 #End Region

@@ -379,9 +379,12 @@ Namespace Ixtelix.Data
             MyBase.InsertItem(Count, item)
         End Sub
 
+        ''' <summary>
+        ''' A new entity goes in as Add puts it, through InsertItem, so a list's InsertItem sees it.
+        ''' </summary>
         Protected Overrides Function AddNewCore() As Object
             Dim item As New T()
-            InsertItemCore(Count, item)
+            InsertItem(Count, item)
             Return item
         End Function
 
@@ -497,7 +500,8 @@ Namespace Ixtelix.Data
             Dim result As New List(Of T)
             For Each item As T In Items.Concat(_removed)
                 Dim row As DataRow = If(item Is Nothing, Nothing, item.DataRow)
-                If row Is Nothing OrElse row.RowState = DataRowState.Unchanged OrElse row.RowState = DataRowState.Detached Then Continue For
+                ' An entity whose edit is not ended yet (bound controls began it) counts as changed.
+                If row Is Nothing OrElse Not item.HasChanges Then Continue For
                 If Not result.Any(Function(i) i Is item) Then result.Add(item)
             Next
             Return result
@@ -513,7 +517,11 @@ Namespace Ixtelix.Data
         ''' successful save.
         ''' </summary>
         Public Function Save(enableRefCollectionUpdater As Boolean) As Boolean
-            If Not SaveItems(ChangedItems()) Then Return False
+            Dim toSave As List(Of T) = ChangedItems()
+            For Each item As T In toSave.Where(Function(i) i.DataRow.HasVersion(DataRowVersion.Proposed))
+                item.EndEdit()
+            Next
+            If Not SaveItems(toSave) Then Return False
             OnAfterSaving(enableRefCollectionUpdater)
             Return True
         End Function
@@ -548,6 +556,7 @@ Namespace Ixtelix.Data
             _removed.Clear()
             For Each item As T In Items.ToList()
                 Dim row As DataRow = If(item Is Nothing, Nothing, item.DataRow)
+                If row IsNot Nothing AndAlso row.HasVersion(DataRowVersion.Proposed) Then row.CancelEdit()
                 If row IsNot Nothing AndAlso (row.RowState = DataRowState.Added OrElse row.RowState = DataRowState.Modified) Then row.RejectChanges()
                 If item IsNot Nothing Then item.ClearErrors()
             Next
