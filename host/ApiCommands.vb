@@ -73,7 +73,7 @@ Module ApiCommands
         For Each kind In kinds
             Console.WriteLine($"{kind}: {year.GetAvailablePeriods(kind)}")
             For Each period In year.GetAvailablePeriodsAsList(kind)
-                Console.WriteLine($"  {year.GetEnumName(period)}  {year.PeriodToDate(period, True):yyyy-MM-dd} - {year.PeriodToDate(period, False):yyyy-MM-dd}")
+                Console.WriteLine($"  {year.GetEnumName(period)}  {PeriodDates(year, period)}")
             Next
         Next
         Return 0
@@ -364,6 +364,14 @@ Module ApiCommands
         Dim manager As ICommonManager = ApiSession.Open()
         Console.WriteLine($"deleted: {manager.DeleteRefData(args(0), args(1))}")
         Return 0
+    End Function
+
+    Private Function PeriodDates(year As BusinessYear, period As Periods) As String
+        Try
+            Return $"{year.PeriodToDate(period, True):yyyy-MM-dd} - {year.PeriodToDate(period, False):yyyy-MM-dd}"
+        Catch ex As ArgumentException
+            Return ex.Message
+        End Try
     End Function
 
     Private Function ParseEnum(Of T)(text As String) As T

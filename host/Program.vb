@@ -84,6 +84,16 @@ Module Program
             Case "perfdataform" : Return PerfDataCommands.PerformanceData(rest)
             Case "pftypesform" : Return PerfDataCommands.DataTypesList(rest)
             Case "pftypeform" : Return PerfDataCommands.DataType(rest)
+            Case "controlbabs" : Return ControlsCommands.ControlBabs(rest)
+            Case "controlbabsdifftabs" : Return ControlsCommands.ControlBabsDiffTabs(rest)
+            Case "controldifftabs" : Return ControlsCommands.ControlDiffTabs(rest)
+            Case "controlselnodes" : Return ControlsCommands.ControlSelNodes(rest)
+            Case "controldesignnodes" : Return ControlsCommands.ControlDesignNodes(rest)
+            Case "controldesnodesfromto" : Return ControlsCommands.ControlDesNodesFromTo(rest)
+            Case "controlchoose" : Return ControlsCommands.ControlChoose(rest)
+            Case "controlperiods" : Return ControlsCommands.ControlPeriods(rest)
+            Case "controlpanels" : Return ControlsCommands.ControlPanels(rest)
+            Case "diffdefinitions" : Return ControlsCommands.DiffDefinitions(rest)
             Case Else
                 Console.WriteLine("unknown command: " & args(0))
                 Return 1

@@ -5,7 +5,7 @@ Imports System.Runtime.InteropServices
 Imports System.Security.Permissions
 Imports Ixtelix.Core
 Imports Ixtelix.Obolus.Api
-Imports Ixtelix.Obolus.Controls.ActiveXControlHelpers
+Imports Ixtelix.Utilities.ActiveXControlHelpers
 Imports Ixtelix.Utilities
 
 ' <remarks>

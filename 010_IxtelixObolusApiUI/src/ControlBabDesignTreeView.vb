@@ -44,6 +44,8 @@ Public Class ControlBabDesignTreeView
     End Sub
 
     Private Shared Sub AddNodes(ByVal target As TreeNodeCollection, ByVal nodes As DesignNodes)
+        ' The children lists are kept by their parents; nodes added since must show too.
+        nodes.Refresh()
         For Each node As DesignNode In nodes.OrderBy(Function(n) n.Order)
             Dim item As TreeNode = target.Add(node.Key, node.ToString())
             item.Tag = node

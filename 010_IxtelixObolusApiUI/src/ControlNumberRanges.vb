@@ -160,6 +160,8 @@ Imports System.ComponentModel
     ' Selects the new row, assuming AddNew appends it at the end. For example, 3 ranges become 4
     ' and Position becomes 3.
     Me.Position = Me.NumberRanges.Count - 1
+    ' Selecting the first row of an empty list raises no change of the selection.
+    Me.ControlNumberRange.NumberRange = CurrentNumberRange
   End Sub
   Public Sub [Save]()
     ' Only the current row is reset here. A new range starts handing out numbers at its first

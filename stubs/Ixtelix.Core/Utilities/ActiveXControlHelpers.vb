@@ -11,6 +11,15 @@ Namespace Ixtelix.Utilities
         End Sub
 
         ''' <summary>
+        ''' Window messages the controls filter in WndProc.
+        ''' </summary>
+        Public Const WM_DESTROY As Integer = &H2
+        Public Const WM_SETFOCUS As Integer = &H7
+        Public Const WM_PARENTNOTIFY As Integer = &H210
+        Public Const WM_LBUTTONDOWN As Integer = &H201
+        Public Const WM_RBUTTONDOWN As Integer = &H204
+
+        ''' <summary>
         ''' The colour as an OLE colour (0x00BBGGRR or a system colour index).
         ''' </summary>
         Public Shared Function GetOleColorFromColor(ByVal color As Color) As Integer
