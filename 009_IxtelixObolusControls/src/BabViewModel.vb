@@ -150,11 +150,12 @@ Public Class BabViewModels
     End Function
 
     ''' <summary>
-    ''' Removes the items whose key names no BAB of the given list.
+    ''' Removes the items of the list's business year whose key names no BAB of it. Items of
+    ''' another or an unknown year are judged when the years are filled.
     ''' </summary>
     Friend Sub RemoveWithNonExistingBab(babs As Babs)
         For i As Integer = Count - 1 To 0 Step -1
-            If babs.ItemByKey(Items(i).BabKey) Is Nothing Then RemoveAt(i)
+            If Items(i).BusinessYearNr = babs.Application.BusinessYearNr AndAlso babs.ItemByKey(Items(i).BabKey) Is Nothing Then RemoveAt(i)
         Next
     End Sub
 #End Region

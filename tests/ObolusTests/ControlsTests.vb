@@ -261,16 +261,23 @@ Public Class ControlsTests
                                           End Sub)
     End Sub
 
-    ''' <summary>A stored selection naming a BAB that no longer exists keeps the others.</summary>
+    ''' <summary>A stored selection naming a BAB that no longer exists keeps the others, those of another year too.</summary>
     <Fact>
     Public Sub BabsDocPropertyDropsBabsThatNoLongerExist()
         Dim app = NewData()
-        Dim doc = $"<BV s=""true"" k=""gone"" /><BV s=""true"" k=""{app.Babs(0).Key}"" /></BS>"
+        Dim current = app.BusinessYearNr
+        app.SetBusinessYear(app.SelectedClient.BusinessYears.Cast(Of BusinessYear)().First(Function(y) y.Id <> current).Id)
+        Dim otherYear = app.Babs(0).Key
+        app.SetBusinessYear(current)
+        Dim doc = $"<BV s=""true"" k=""gone"" /><BV s=""true"" k=""{otherYear}"" /><BV s=""true"" k=""{app.Babs(0).Key}"" /></BS>"
         OnForm(New ControlBabsDiffTabs(), Sub(c)
                                               c.oboApp = app
                                               c.DocProperty = doc
                                               c.Bab = app.Babs(1)
-                                              Assert.Equal(app.Babs(0).Key, c.SelectedBabs.Cast(Of BabViewModel)().Single().BabKey)
+                                              Dim keys = c.SelectedBabs.Cast(Of BabViewModel)().Select(Function(b) b.BabKey).ToList()
+                                              Assert.Equal(2, keys.Count)
+                                              Assert.Contains(otherYear, keys)
+                                              Assert.Contains(app.Babs(0).Key, keys)
                                           End Sub)
     End Sub
 
