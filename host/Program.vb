@@ -94,6 +94,13 @@ Module Program
             Case "controlperiods" : Return ControlsCommands.ControlPeriods(rest)
             Case "controlpanels" : Return ControlsCommands.ControlPanels(rest)
             Case "diffdefinitions" : Return ControlsCommands.DiffDefinitions(rest)
+            Case "fibuinit" : Return InterfaceCommands.Init(rest)
+            Case "fibusetup" : Return InterfaceCommands.Setup(rest)
+            Case "fibuconnections" : Return InterfaceCommands.Connections(rest)
+            Case "fibuaccounts" : Return InterfaceCommands.Accounts(rest)
+            Case "fibubookings" : Return InterfaceCommands.Bookings(rest)
+            Case "fibuchart" : Return InterfaceCommands.Chart(rest)
+            Case "fibubudget" : Return InterfaceCommands.Budget(rest)
             Case Else
                 Console.WriteLine("unknown command: " & args(0))
                 Return 1
