@@ -96,6 +96,7 @@ Namespace Ixtelix.Data
         Public Sub SetRowValue(Of TValue)(name As String, value As TValue, Optional relObjKey As String = Nothing)
             If _row Is Nothing Then
                 If _pending Is Nothing Then _pending = New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+                If _pending.ContainsKey(name) AndAlso Object.Equals(_pending(name), value) Then Return
                 _pending(name) = value
             Else
                 Dim col As DataColumn = GetColumn(name)
