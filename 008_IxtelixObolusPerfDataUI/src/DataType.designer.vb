@@ -207,7 +207,6 @@ Partial Class DataType
         'cmdSave
         '
         Me.cmdSave.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.cmdSave.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.cmdSave.Location = New System.Drawing.Point(782, 383)
         Me.cmdSave.Name = "cmdSave"
         Me.cmdSave.Size = New System.Drawing.Size(75, 23)
