@@ -192,6 +192,17 @@ Public Class FibuConnection
     End Property
 
     ''' <summary>
+    ''' The business year whose connection list holds this connection; the connection manager
+    ''' shows its Beginning and Ending.
+    ''' </summary>
+    Public ReadOnly Property BusinessYear As BusinessYear
+        Get
+            Dim connections = TryCast(MyCollection, FibuConnections)
+            Return If(connections Is Nothing, Nothing, connections.BusinessYear)
+        End Get
+    End Property
+
+    ''' <summary>
     ''' Das aktuelle Objekt.
     ''' </summary>
     ''' <remarks>Dient grundsätzlich nur im Zusammenhang mit VTV-Klassen als Hilfskonstrukt zur
