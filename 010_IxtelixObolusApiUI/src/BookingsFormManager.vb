@@ -27,15 +27,6 @@ Public Class BookingsFormManager
     Public Property App As Application Implements IBookingsFormManager.App
 
     ''' <summary>
-    ''' The open bookings window, Nothing while none is open.
-    ''' </summary>
-    Public ReadOnly Property Form As FormBookings
-        Get
-            Return _form
-        End Get
-    End Property
-
-    ''' <summary>
     ''' Shows the window over the host's window (handle; without one of this process the window
     ''' has no owner); App must be set.
     ''' </summary>

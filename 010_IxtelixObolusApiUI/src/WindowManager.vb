@@ -68,7 +68,7 @@ Public Class WindowManager
     End Sub
 
     Public Sub OpenClientWindow() Implements IWindowManager.OpenClientWindow
-        Ixtelix.Common.UI.WindowManager.OpenWindow(Of Ixtelix.Common.UI.WindowClient)(
+        clientWin = Ixtelix.Common.UI.WindowManager.OpenWindow(Of Ixtelix.Common.UI.WindowClient)(
             (New Ixtelix.Common.UI.ViewModelClient(App)), False, "", Nothing, True)
     End Sub
 
