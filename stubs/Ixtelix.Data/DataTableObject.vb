@@ -259,6 +259,8 @@ Namespace Ixtelix.Data
                 Dim filter As String = ConditionFilter(table, _conditions)
                 If Not String.IsNullOrWhiteSpace(_filter) Then filter = If(filter.Length > 0, filter & " AND (" & _filter & ")", _filter)
                 Dim sort As String = If(String.IsNullOrWhiteSpace(_sort), Metadata.DefaultSort, _sort)
+                ' Without a sort the rows come in the order of their Id, not of their generated Key.
+                If String.IsNullOrWhiteSpace(sort) AndAlso table.Columns.Contains("Id") Then sort = "Id"
                 Dim rows As DataRow() = table.Select(filter, If(sort, ""), DataViewRowState.CurrentRows)
                 newItems = rows.Select(Function(r) GetItem(r)).ToList()
                 Dim shown As New HashSet(Of DataRow)(rows)
