@@ -335,12 +335,31 @@ Namespace Ixtelix.Data
             End If
         End Sub
 
+        ''' <summary>
+        ''' The sort order of the list, set at run time.
+        ''' </summary>
+        Public Property Sort As String
+            Get
+                Return _sort
+            End Get
+            Set(value As String)
+                _sort = value
+                Refresh()
+            End Set
+        End Property
+
 #End Region
 
 #Region "Adding and removing"
 
         Protected Overrides Sub InsertItem(index As Integer, item As T)
             InsertItemCore(index, item)
+        End Sub
+
+        Public Sub AddRange(items As IEnumerable(Of T))
+            For Each item As T In items.ToList()
+                Add(item)
+            Next
         End Sub
 
         ''' <summary>
@@ -611,6 +630,33 @@ Namespace Ixtelix.Data
             If prop Is Nothing Then Throw New ArgumentException(String.Format("{0} hat keine Eigenschaft ""{1}"".", GetType(T).Name, propertyName), NameOf(propertyName))
             Dim wanted As Object = If(value Is Nothing OrElse TypeOf value Is DBNull, Nothing, ValueConverter.ChangeType(value, prop.PropertyType))
             Return Items.FirstOrDefault(Function(i) Object.Equals(prop.GetValue(i), wanted))
+        End Function
+
+        ''' <summary>
+        ''' Searching by a property, as BindingSource.Find asks of its list.
+        ''' </summary>
+        Protected Overrides ReadOnly Property SupportsSearchingCore As Boolean
+            Get
+                Return True
+            End Get
+        End Property
+
+        Protected Overrides Function FindCore(prop As PropertyDescriptor, key As Object) As Integer
+            Return IndexOf(FindItem(prop.Name, key))
+        End Function
+
+        ''' <summary>
+        ''' Checks a value against an entity member's metadata (its MaxLength).
+        ''' </summary>
+        Public Function ValidateValue(propertyName As String, value As Object, throwOnError As Boolean) As Boolean
+            Dim member = GetType(T).GetProperty(propertyName)
+            If member Is Nothing Then Throw New ArgumentException(String.Format("{0} hat keine Eigenschaft {1}.", GetType(T).Name, propertyName), NameOf(propertyName))
+            Dim meta = CType(Attribute.GetCustomAttribute(member, GetType(EntityMemberMetadataAttribute)), EntityMemberMetadataAttribute)
+            Dim fits As Boolean = meta Is Nothing OrElse meta.MaxLength <= 0 OrElse value Is Nothing OrElse CStr(value).Length <= meta.MaxLength
+            If Not fits AndAlso throwOnError Then
+                Throw New ArgumentException(String.Format("{0} ist länger als {1} Zeichen.", propertyName, meta.MaxLength), NameOf(value))
+            End If
+            Return fits
         End Function
 
         Public Function GetParentObj(Of P)(key As String) As P
