@@ -13,25 +13,7 @@ Public Class ApiUITests
 #Region "Data and user"
 
     Private Shared Function NewYear() As Ixtelix.Obolus.Api.Application
-        Dim app = TestDatabase.NewApplication()
-        Dim client As Client = app.AddNewClient()
-        client.Name = "Test AG"
-        Assert.True(app.SaveClients())
-        app.SetClient(client.Id)
-        Dim year As BusinessYear = app.AddNewBusinessYear()
-        year.Beginning = New Date(2024, 1, 1)
-        year.Ending = New Date(2024, 12, 31)
-        Assert.True(app.SaveBusinessYears())
-        app.SetBusinessYear(year.Id)
-        For Each entry In {"3000 CostType", "4000 CostType", "9210 CostCenter", "9220 CostCenter", "9502 ProfitCenter"}
-            Dim parts = entry.Split(" "c)
-            Dim account = app.Accounts.AddNew()
-            account.Id = parts(0)
-            account.Name = "Konto " & parts(0)
-            account.Type = CType([Enum].Parse(GetType(AccountTypes), parts(1)), AccountTypes)
-        Next
-        Assert.True(app.Accounts.Save())
-        Return app
+        Return TestDatabase.NewYear2024("3000 CostType", "4000 CostType", "9210 CostCenter", "9220 CostCenter", "9502 ProfitCenter")
     End Function
 
     Private Shared Sub AddBooking(app As Ixtelix.Obolus.Api.Application, type As BookingTypes, docNum As Integer, costType As String, center As String, total As Double, balance As BalanceTypes, distributed As Boolean)

@@ -13,26 +13,7 @@ Public Class DesignBabTests
 #Region "Data"
 
     Private Shared Function NewYear() As Application
-        Dim app = TestDatabase.NewApplication()
-        Dim client As Client = app.AddNewClient()
-        client.Name = "Test AG"
-        Assert.True(app.SaveClients())
-        app.SetClient(client.Id)
-        Dim year As BusinessYear = app.AddNewBusinessYear()
-        year.Beginning = New Date(2024, 1, 1)
-        year.Ending = New Date(2024, 12, 31)
-        Assert.True(app.SaveBusinessYears())
-        app.SetBusinessYear(year.Id)
-        For Each entry In {"4000 CostType", "3000 CostType", "100 CostCenter", "200 CostCenter", "900 ProfitCenter"}
-            Dim parts = entry.Split(" "c)
-            Dim account = app.Accounts.AddNew()
-            account.Id = parts(0)
-            account.Name = "Konto " & parts(0)
-            account.Type = CType([Enum].Parse(GetType(AccountTypes), parts(1)), AccountTypes)
-            account.EndEdit()
-        Next
-        Assert.True(app.Accounts.Save())
-        Return app
+        Return TestDatabase.NewYear2024("4000 CostType", "3000 CostType", "100 CostCenter", "200 CostCenter", "900 ProfitCenter")
     End Function
 
     ''' <summary>A second session on the same database, which reads everything again.</summary>

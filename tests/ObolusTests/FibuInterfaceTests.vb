@@ -18,16 +18,7 @@ Public Class FibuInterfaceTests
 
     ''' <summary>A client with the business year 2024, Fibu type 'fibu_typ' 7 and the base settings on a copy of the sample folder.</summary>
     Private Shared Function NewApplication(ByRef fibuFolder As String) As Ixtelix.Obolus.Api.Application
-        Dim app = TestDatabase.NewApplication()
-        Dim client As Client = app.AddNewClient()
-        client.Name = "Test AG"
-        Assert.True(app.SaveClients())
-        app.SetClient(client.Id)
-        Dim year As BusinessYear = app.AddNewBusinessYear()
-        year.Beginning = Year2024
-        year.Ending = New Date(2024, 12, 31)
-        Assert.True(app.SaveBusinessYears())
-        app.SetBusinessYear(year.Id)
+        Dim app = TestDatabase.NewYear2024()
         Using con As New OdbcConnection(DirectCast(app, IApplication).ConnectionString)
             con.Open()
             Using cmd As New OdbcCommand("INSERT INTO def_ver (dver_key, dver_num) VALUES (?, ?)", con)
@@ -45,11 +36,7 @@ Public Class FibuInterfaceTests
     End Function
 
     Private Shared Function CopySample() As String
-        Dim source = AppDomain.CurrentDomain.BaseDirectory
-        While Not Directory.Exists(Path.Combine(source, "stubs", "Fibu", "sample"))
-            source = Path.GetDirectoryName(source.TrimEnd(Path.DirectorySeparatorChar))
-        End While
-        source = Path.Combine(source, "stubs", "Fibu", "sample")
+        Dim source = TestDatabase.RepositoryPath("stubs", "Fibu", "sample")
         Dim target = Path.Combine(Path.GetTempPath(), "fibu-test-" & Guid.NewGuid().ToString("N"))
         For Each file In Directory.GetFiles(source, "*", SearchOption.AllDirectories)
             Dim copy = Path.Combine(target, file.Substring(source.Length + 1))

@@ -12,16 +12,7 @@ Public Class PerfDataTests
 
     ''' <summary>Client, year 2024, cost centre 100, cost unit 500, cost type 4000, and the type "Mitarbeiter" (monthly) on 100 and 500.</summary>
     Private Shared Function NewApplication() As Ixtelix.Obolus.Api.Application
-        Dim app = TestDatabase.NewApplication()
-        Dim client As Client = app.AddNewClient()
-        client.Name = "Test AG"
-        Assert.True(app.SaveClients())
-        app.SetClient(client.Id)
-        Dim year As BusinessYear = app.AddNewBusinessYear()
-        year.Beginning = New Date(2024, 1, 1)
-        year.Ending = New Date(2024, 12, 31)
-        Assert.True(app.SaveBusinessYears())
-        app.SetBusinessYear(year.Id)
+        Dim app = TestDatabase.NewYear2024()
         For Each a In {("100", "Verwaltung", AccountTypes.CostCenter), ("500", "Produkt A", AccountTypes.ProfitCenter), ("4000", "Material", AccountTypes.CostType)}
             Dim account = app.Accounts.AddNew()
             account.Id = a.Item1 : account.Name = a.Item2 : account.Type = a.Item3

@@ -29,4 +29,44 @@ Friend NotInheritable Class TestDatabase
         Return app
     End Function
 
+    ''' <summary>
+    ''' The file or folder of the repository at that path, found above the tests' folder.
+    ''' </summary>
+    Friend Shared Function RepositoryPath(ParamArray parts As String()) As String
+        Dim folder = AppDomain.CurrentDomain.BaseDirectory
+        Dim relative = Path.Combine(parts)
+        While Not (File.Exists(Path.Combine(folder, relative)) OrElse Directory.Exists(Path.Combine(folder, relative)))
+            folder = Path.GetDirectoryName(folder.TrimEnd(Path.DirectorySeparatorChar))
+        End While
+        Return Path.Combine(folder, relative)
+    End Function
+
+    ''' <summary>
+    ''' A new database with the client "Test AG" and its business year 2024, both selected, and
+    ''' the accounts given as "Id Type" (named "Konto Id").
+    ''' </summary>
+    Friend Shared Function NewYear2024(ParamArray accounts As String()) As Application
+        Dim app = NewApplication()
+        Dim client As Client = app.AddNewClient()
+        client.Name = "Test AG"
+        Assert.True(app.SaveClients())
+        app.SetClient(client.Id)
+        Dim year As BusinessYear = app.AddNewBusinessYear()
+        year.Beginning = New Date(2024, 1, 1)
+        year.Ending = New Date(2024, 12, 31)
+        Assert.True(app.SaveBusinessYears())
+        app.SetBusinessYear(year.Id)
+        If accounts.Length = 0 Then Return app
+        For Each entry In accounts
+            Dim parts = entry.Split(" "c)
+            Dim account = app.Accounts.AddNew()
+            account.Id = parts(0)
+            account.Name = "Konto " & parts(0)
+            account.Type = CType([Enum].Parse(GetType(AccountTypes), parts(1)), AccountTypes)
+            account.EndEdit()
+        Next
+        Assert.True(app.Accounts.Save())
+        Return app
+    End Function
+
 End Class

@@ -9,7 +9,7 @@ Imports Ixtelix.Obolus.Interface.Topal
 <Collection("WinForms")>
 Public Class TopalImportTests
 
-    Private ReadOnly _app As Ixtelix.Obolus.Api.Application = NewApplication2024()
+    Private ReadOnly _app As Ixtelix.Obolus.Api.Application = TestDatabase.NewYear2024()
     Private ReadOnly _folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "obolus-topal-" & Guid.NewGuid().ToString("N"))).FullName
 
     <Fact>
@@ -107,29 +107,11 @@ Public Class TopalImportTests
         Return New TopalImport With {.Application = _app, .IP = topalFile, .UserName = "admin", .Password = "topal", .FromClient = 1, .FromBusinessYear = 102}
     End Function
 
-    Private Shared Function NewApplication2024() As Ixtelix.Obolus.Api.Application
-        Dim app = TestDatabase.NewApplication()
-        Dim client As Client = app.AddNewClient()
-        client.Name = "Test AG"
-        Assert.True(app.SaveClients())
-        app.SetClient(client.Id)
-        Dim year As BusinessYear = app.AddNewBusinessYear()
-        year.Beginning = New Date(2024, 1, 1)
-        year.Ending = New Date(2024, 12, 31)
-        Assert.True(app.SaveBusinessYears())
-        app.SetBusinessYear(year.Id)
-        Return app
-    End Function
-
     ''' <summary>
     ''' The sample data of the Topal stand-in (stubs/Topal/sample), found above the test's folder.
     ''' </summary>
     Private Shared Function SampleFile() As String
-        Dim folder = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not File.Exists(Path.Combine(folder.FullName, "stubs", "Topal", "sample", "TopalServer.xml"))
-            folder = folder.Parent
-        End While
-        Return Path.Combine(folder.FullName, "stubs", "Topal", "sample", "TopalServer.xml")
+        Return TestDatabase.RepositoryPath("stubs", "Topal", "sample", "TopalServer.xml")
     End Function
 
     ''' <summary>

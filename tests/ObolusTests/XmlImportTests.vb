@@ -5,30 +5,7 @@ Imports Ixtelix.Obolus.XmlImport
 <Collection("WinForms")>
 Public Class XmlImportTests
 
-    Private Shared ReadOnly SampleFolder As String = FindSampleFolder()
-
-    Private Shared Function FindSampleFolder() As String
-        Dim folder = AppDomain.CurrentDomain.BaseDirectory
-        While Not Directory.Exists(Path.Combine(folder, "001_IxtelixObolusXmlImport"))
-            folder = Path.GetDirectoryName(folder.TrimEnd(Path.DirectorySeparatorChar))
-        End While
-        Return Path.Combine(folder, "001_IxtelixObolusXmlImport", "sample")
-    End Function
-
-    ''' <summary>A fresh database with one client and the business year 2024, which the sample dates need.</summary>
-    Private Shared Function NewApplication2024() As Ixtelix.Obolus.Api.Application
-        Dim app = TestDatabase.NewApplication()
-        Dim client As Client = app.AddNewClient()
-        client.Name = "Test AG"
-        Assert.True(app.SaveClients())
-        app.SetClient(client.Id)
-        Dim year As BusinessYear = app.AddNewBusinessYear()
-        year.Beginning = New Date(2024, 1, 1)
-        year.Ending = New Date(2024, 12, 31)
-        Assert.True(app.SaveBusinessYears())
-        app.SetBusinessYear(year.Id)
-        Return app
-    End Function
+    Private Shared ReadOnly SampleFolder As String = TestDatabase.RepositoryPath("001_IxtelixObolusXmlImport", "sample")
 
     ''' <summary>
     ''' Starts the import as the host does and plays the user: fills the dialog, clicks the button
@@ -96,7 +73,7 @@ Public Class XmlImportTests
 
     <Fact>
     Public Sub AccountImportAddsCostTypesOfAreasCAndDAndCostCentresAndUnits()
-        Dim app = NewApplication2024()
+        Dim app = TestDatabase.NewYear2024()
         Using manager As New XmlImportFormManager With {.App = app}
             Dim clicks = 0
             AddHandler manager.ImportAccountClick, Sub(handle) clicks += 1
@@ -120,7 +97,7 @@ Public Class XmlImportTests
 
     <Fact>
     Public Sub BookingImportWritesBookingsOfKnownCostTypesAndLogsTheOthers()
-        Dim app = NewApplication2024()
+        Dim app = TestDatabase.NewYear2024()
         Dim log = Path.Combine(Path.GetTempPath(), "obolus-xml-" & Guid.NewGuid().ToString("N") & ".txt")
         Using manager As New XmlImportFormManager With {.App = app}
             Assert.True(ImportAccounts(manager, Path.Combine(SampleFolder, "accounts.xml"), False))
@@ -149,7 +126,7 @@ Public Class XmlImportTests
 
     <Fact>
     Public Sub RepeatedImportsReplaceBookingsAndKeepExistingAccountsUnlessNamesAreUpdated()
-        Dim app = NewApplication2024()
+        Dim app = TestDatabase.NewYear2024()
         Dim accountsFile = Path.Combine(SampleFolder, "accounts.xml")
         Using manager As New XmlImportFormManager With {.App = app}
             Assert.True(ImportAccounts(manager, accountsFile, False))
@@ -176,7 +153,7 @@ Public Class XmlImportTests
 
     <Fact>
     Public Sub MissingFileIsReportedAndClosingWithoutImportReturnsFalse()
-        Dim app = NewApplication2024()
+        Dim app = TestDatabase.NewYear2024()
         Using manager As New XmlImportFormManager With {.App = app}
             Dim messages As New List(Of String)
             Dim missing = Path.Combine(SampleFolder, "missing.xml")
