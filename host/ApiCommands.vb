@@ -374,10 +374,6 @@ Module ApiCommands
         End Try
     End Function
 
-    Private Function ParseEnum(Of T)(text As String) As T
-        Return CType([Enum].Parse(GetType(T), text, True), T)
-    End Function
-
     Private Function Word(args As String()) As String
         Return If(args.Length = 0, "list", args(0).ToLowerInvariant())
     End Function

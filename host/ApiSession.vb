@@ -40,4 +40,20 @@ Module ApiSession
         Return app
     End Function
 
+    Friend Function ParseEnum(Of T)(text As String) As T
+        Return CType([Enum].Parse(GetType(T), text, True), T)
+    End Function
+
+    Friend Function GetDesign(app As Application, id As String) As Design
+        Dim d = app.Designs.ItemById(CInt(id))
+        If d Is Nothing Then Throw New ArgumentException("no design " & id)
+        Return d
+    End Function
+
+    Friend Function GetBab(app As Application, id As String) As Bab
+        Dim bab = app.Babs.FindById(CInt(id))
+        If bab Is Nothing Then Throw New ArgumentException("no BAB " & id)
+        Return bab
+    End Function
+
 End Module

@@ -226,18 +226,8 @@ Module ControlsCommands
         Return If(index < args.Length, args(index), "")
     End Function
 
-    Private Function ParseEnum(Of T)(text As String) As T
-        Return CType([Enum].Parse(GetType(T), text, True), T)
-    End Function
-
     Private Function Ids(nodes As DesignNodes) As String
         Return If(nodes Is Nothing, "-", String.Join(" ", nodes.Cast(Of DesignNode)().Select(Function(n) n.Id)))
-    End Function
-
-    Private Function GetDesign(app As Ixtelix.Obolus.Api.Application, id As String) As Design
-        Dim d = app.Designs.ItemById(CInt(id))
-        If d Is Nothing Then Throw New ArgumentException("no design " & id)
-        Return d
     End Function
 
     ''' <summary>The node of that id in the nodes or below them (the tree's own instance, which the tree control matches by reference).</summary>
@@ -252,12 +242,6 @@ Module ControlsCommands
 
     Private Function GetNodes(d As Design, kind As String) As DesignNodes
         Return If(kind = "columns", d.Columns, d.Rows)
-    End Function
-
-    Private Function GetBab(app As Ixtelix.Obolus.Api.Application, id As String) As Bab
-        Dim bab = app.Babs.FindById(CInt(id))
-        If bab Is Nothing Then Throw New ArgumentException("no BAB " & id)
-        Return bab
     End Function
 
 #End Region

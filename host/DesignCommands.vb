@@ -340,26 +340,10 @@ Module DesignCommands
 
 #Region "Helpers"
 
-    Private Function ParseEnum(Of T)(text As String) As T
-        Return CType([Enum].Parse(GetType(T), text, True), T)
-    End Function
-
-    Private Function GetDesign(app As Application, id As String) As Design
-        Dim d = app.Designs.ItemById(CInt(id))
-        If d Is Nothing Then Throw New ArgumentException("no design " & id)
-        Return d
-    End Function
-
     Private Function GetNode(d As Design, id As String) As DesignNode
         Dim node = d.FindNodeById(id)
         If node Is Nothing Then Throw New ArgumentException($"no node {id} in design {d.Id}")
         Return node
-    End Function
-
-    Private Function GetBab(app As Application, id As String) As Bab
-        Dim bab = app.Babs.FindById(CInt(id))
-        If bab Is Nothing Then Throw New ArgumentException("no BAB " & id)
-        Return bab
     End Function
 
     Private Function GetPFType(app As Application, nameOrId As String) As PFType
