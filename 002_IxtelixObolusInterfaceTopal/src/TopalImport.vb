@@ -176,9 +176,6 @@ Public Class TopalImport
             System.Windows.Forms.Application.UseWaitCursor = True
 
 
-            ' This runs before login and before any booking is added.
-            Me.Application.Bookings.DeleteFibuRows()
-
             ' List change events stay off during the bulk add. Finally turns them back on for
             ' every exit, including the early Return False.
             Me.Application.Bookings.RaiseListChangedEvents = False
@@ -198,6 +195,9 @@ Public Class TopalImport
             topalManager.LoadAccounts()
             topalManager.LoadCostCenters()
             topalManager.LoadTransactions()
+
+            ' The year's Topal bookings are deleted only once login and fetch have succeeded.
+            Me.Application.Bookings.DeleteFibuRows()
 
             Dim accountID As String = ""
 

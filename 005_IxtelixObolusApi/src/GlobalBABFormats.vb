@@ -98,9 +98,9 @@ Public Class GlobalBABFormats
     End Property
 
     <Description("Hintergrundfarbe der Leerzeile")>
-    Public ReadOnly Property EmptyLineBackColorID As Integer
+    Public ReadOnly Property EmptyLineBackColorID As GlobalFormatActive
         Get
-            Return CInt(Val(_app.Settings.GetFormatValue("EmptyLine.BackColorId")))
+            Return New GlobalFormatActive(_app, "EmptyLine")
         End Get
     End Property
 
@@ -112,9 +112,9 @@ Public Class GlobalBABFormats
     End Property
 
     <Description("Hintergrundfarbe der Leerspalte")>
-    Public ReadOnly Property EmptyColumnBackColorID As Integer
+    Public ReadOnly Property EmptyColumnBackColorID As GlobalFormatActive
         Get
-            Return CInt(Val(_app.Settings.GetFormatValue("EmptyColumn.BackColorId")))
+            Return New GlobalFormatActive(_app, "EmptyColumn")
         End Get
     End Property
 

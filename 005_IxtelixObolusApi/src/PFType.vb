@@ -606,9 +606,7 @@ Public Class PFType
         Next
 
         ' All additions, changes and removals from the loop are written in this single save.
-        PFEntries.Save(False)
-
-        Return True
+        Return PFEntries.Save(False)
 
     End Function
 

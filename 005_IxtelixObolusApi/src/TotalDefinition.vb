@@ -228,7 +228,7 @@ Public Class TotalDefinition
             If MyBase.Manager Is Nothing Then
                 Return Nothing
             Else
-                Return MyBase.Manager.DesignNodes.ItemById(TotalId)
+                Return MyBase.Manager.DesignNodes.FirstOrDefault(Function(itm) itm.Id = TotalId AndAlso itm.DesignId = DesignId)
             End If
         End Get
     End Property

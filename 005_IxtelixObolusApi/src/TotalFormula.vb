@@ -26,9 +26,9 @@ Public Class TotalFormula
         Get
             Try
                 If TotalNode Is Nothing Then Return Nothing
-                ' The total node found by TotalId may sit in another design. In that case the
-                ' design is looked up by DesignId. When TotalId does not resolve, the result is
-                ' Nothing even if DesignId is set.
+                ' TotalNode is looked up within the design of DesignId; should its design have
+                ' another id, the design is looked up by DesignId. When TotalId does not resolve
+                ' there, the result is Nothing even if DesignId is set.
                 If TotalNode.Design.Id <> DesignId Then Return TotalNode.Design.Manager.Designs.ItemById(DesignId)
                 Return TotalNode.Design
             Catch ex As Exception
@@ -39,8 +39,9 @@ Public Class TotalFormula
 
     Public ReadOnly Property TotalNode As DesignNode
         Get
-            ' Looked up again on every access, and Nothing when no node has this TotalId.
-            Return Manager.DesignNodes.ItemById(TotalId)
+            ' Looked up again on every access, within the row's own design, and Nothing when
+            ' that design has no node with this TotalId.
+            Return Manager.DesignNodes.FirstOrDefault(Function(itm) itm.Id = TotalId AndAlso itm.DesignId = DesignId)
         End Get
     End Property
 

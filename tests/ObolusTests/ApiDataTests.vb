@@ -252,6 +252,20 @@ Public Class ApiDataTests
     End Sub
 
     <Fact>
+    Public Sub DeletingReferenceDataMatchesTheRowsOwnClientAndYearNotTheExternalOnes()
+        Dim app = NewClientAndYear()
+        Dim connection = app.SelectedBusinessYear.FibuConnections.AddNew()
+        connection.FibuType = FibuTypes.Topal
+        connection.ExternalClientNumber = 2
+        connection.ExternalBusinessYearNr = 2
+        Assert.True(app.SelectedBusinessYear.FibuConnections.Save())
+        Dim manager As ICommonManager = app
+        Assert.True(manager.DeleteRefData("ClientNumber", 2))
+        Assert.True(manager.DeleteRefData("BusinessYearNr", 2))
+        Assert.Equal("1", Scalar("SELECT COUNT(*) FROM def_extd"))
+    End Sub
+
+    <Fact>
     Public Sub AccountTypeFiltersCombineTypesAndFollowNewAccounts()
         Dim app = NewClientAndYear()
         AddAccount(app, "4000", AccountTypes.CostType)

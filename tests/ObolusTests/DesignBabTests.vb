@@ -269,4 +269,46 @@ Public Class DesignBabTests
 
 #End Region
 
+#Region "Rules the jobs rest on"
+
+    <Fact>
+    Public Sub CopyResolvesTotalsInTheirOwnDesignWhenAnotherHasATotalOfTheSameId()
+        Dim app = NewYear()
+        Dim source = NewDesign(app, "BAB", DesignType.BabDesign)
+        Dim tot2 = CType(source.FindNodeById("tot2").Object, Total)
+        tot2.Definitions.Add(source.FindNodeById("100"), [Operator].Plus, TotalDefinitionType.TotalNormally)
+        Assert.True(tot2.Definitions.Save(False))
+        ' another design with a total tot2 but no node 100
+        DirectCast(app, IApplication).CreateNewDesign("Plan", DesignType.BudgetDesign, 0, "", False)
+
+        Dim copy = Reopen(app).Designs.ItemById(source.Id).Copy("Kopie", DesignType.BudgetDesign)
+
+        Assert.Equal("+kst +ktr +100", String.Join(" ", CType(copy.FindNodeById("tot2").Object, Total).Definitions.Cast(Of TotalDefinition)().Select(Function(t) t.OperatorShort & t.DesignNodeId)))
+    End Sub
+
+    <Fact>
+    Public Sub EmptyRowsAndColumnsTakeTheGlobalEmptyFormatsOnceActive()
+        Dim app = NewYear()
+        Dim d = NewDesign(app, "BAB", DesignType.BabDesign)
+        For Each pair In {"EmptyLine.Active=1", "EmptyLine.Bold=1", "EmptyColumn.Active=1", "Default.FontType=Arial"}
+            app.Settings.SetFormatValue(pair.Split("="c)(0), pair.Split("="c)(1))
+        Next
+        Assert.True(app.Settings.Save(False))
+
+        Assert.True(d.FindNodeById("LZ1").Format.Bold)
+        Assert.False(d.FindNodeById("LS1").Format.Bold)
+        Assert.Equal("Arial", d.FindNodeById("LS1").Format.FontType)
+    End Sub
+
+    <Fact>
+    Public Sub EntriesTheEntryRefusesAreReportedAsNotSaved()
+        Dim pfType = NewPFType(NewYear(), Periodicity.Quarterly, "100")
+        pfType.FillDataTableForEntries()
+        pfType.DataTableForEntries.Rows(0)(2) = 0.5
+
+        Assert.False(pfType.SaveTableWithEntriesForDataGridView())
+    End Sub
+
+#End Region
+
 End Class

@@ -103,6 +103,27 @@ Public Class TopalImportTests
         Assert.Equal("10", Assert.Single(_app.Bookings).CostProfitCenterId)
     End Sub
 
+    <Fact>
+    Public Sub FailedLoginKeepsTheBookingsOfTheLastImport()
+        Dim import = NewImport(SampleFile())
+        import.ImportAccountsAndCostcenter(True, 0)
+        Assert.True(import.ImportBookings(0))
+        _app.Bookings.Requery()
+        Dim count = _app.Bookings.Count
+        Assert.NotEqual(0, count)
+        import.Password = "falsch"
+        ' The user closes the login failure's message box.
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub() System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form)().Where(Function(f) f.Text = "Login failed").ToList().ForEach(Sub(f) f.Close())
+        timer.Start()
+
+        Assert.False(import.ImportBookings(0))
+
+        timer.Dispose()
+        _app.Bookings.Requery()
+        Assert.Equal(count, _app.Bookings.Count)
+    End Sub
+
     Private Function NewImport(topalFile As String) As TopalImport
         Return New TopalImport With {.Application = _app, .IP = topalFile, .UserName = "admin", .Password = "topal", .FromClient = 1, .FromBusinessYear = 102}
     End Function
