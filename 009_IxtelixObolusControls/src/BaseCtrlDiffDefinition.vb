@@ -672,9 +672,29 @@ Partial Friend Class BaseCtrlDiffDefinition
     Private Sub dgvDiff_DataError(ByVal sender As System.Object, _
         ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs) _
         Handles dgvDiff.DataError
+        ' Mono's combo cell can't turn its shown text back into the value: the value chosen in
+        ' the editing combo is taken instead, and the edit ends as after a commit.
+        Dim combo = TryCast(dgvDiff.EditingControl, ComboBox)
+        If combo IsNot Nothing AndAlso combo.SelectedValue IsNot Nothing AndAlso (e.Context And DataGridViewDataErrorContexts.Commit) <> 0 Then
+            dgvDiff.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = combo.SelectedValue
+            dgvDiff.CancelEdit()
+            dgvDiff_CellEndEdit(dgvDiff, New DataGridViewCellEventArgs(e.ColumnIndex, e.RowIndex))
+            Exit Sub
+        End If
         ' A value missing from a combo list is cleared instead of raising the grid's default
         ' error dialog.
         dgvDiff.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Mono's combo cell shows its value: the text of the list entry with that value is shown,
+    ''' as the "n - name" handling of CellBeginEdit expects.
+    ''' </summary>
+    Private Sub dgvDiff_CellFormatting(ByVal sender As Object, ByVal e As DataGridViewCellFormattingEventArgs) Handles dgvDiff.CellFormatting
+        Dim column = TryCast(dgvDiff.Columns(e.ColumnIndex), DataGridViewComboBoxColumn)
+        If column Is Nothing OrElse TypeOf e.Value Is String Then Exit Sub
+        Dim item = DirectCast(column.DataSource, BindingSource).List.OfType(Of CboItem)().FirstOrDefault(Function(itm) Object.Equals(itm.Value, e.Value))
+        If item IsNot Nothing Then e.Value = item.Name : e.FormattingApplied = True
     End Sub
 
     ''' <summary>

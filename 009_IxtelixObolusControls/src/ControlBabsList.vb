@@ -341,7 +341,7 @@ Partial Friend Class ControlBabsList
 
             Dim bbAdded As Boolean = False
 
-            If bbsList Is Nothing Then
+            If bbsList.Count = 0 Then
                 Dim displayName As String = $"{MasterBab.Name} ({_oboApp.SelectedBusinessYear.Name})"
                 bbsList.Add(New BabViewModel(MasterBab, _oboApp.BusinessYearNr, displayName, True))
                 bbAdded = True
@@ -401,7 +401,8 @@ Partial Friend Class ControlBabsList
 
         ' The current year is kept before any switch so it can be restored at the end.
         Dim curBusinessYear As Integer = _oboApp.BusinessYearNr
-        If dgvBabs.SelectedRows.Count < 1 Then Exit Sub
+        ' While MoveItem removes a row, the selection can point one past the list's end.
+        If dgvBabs.SelectedRows.Count < 1 OrElse dgvBabs.SelectedRows(0).Index >= _babsList.Count Then Exit Sub
         Dim babVM As Bab = _babsList(dgvBabs.SelectedRows(0).Index).Bab
         'check periods
         _oboApp.BusinessYearNr = _babsList(dgvBabs.SelectedRows(0).Index).BusinessYearNr

@@ -559,6 +559,9 @@ Public Class ControlSelNodesDiff
                        Where nd.Description Is dgvDesignNodes.SelectedRows(0).Cells("dgvTxtDescription").Value).ToList(0)
 
         If clicked Then
+            ' The click's own pending tick is dropped, so that no EndEdit writes it onto the row
+            ' that the move brings to its place.
+            dgvDesignNodes.CancelEdit()
             selItem.Selected = Not selItem.Selected
         End If
 

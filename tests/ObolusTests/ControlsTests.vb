@@ -51,6 +51,29 @@ Public Class ControlsTests
         Return String.Join(" ", nodes.Cast(Of DesignNode)().Select(Function(n) n.Id))
     End Function
 
+    ''' <summary>The grid of that name inside the control.</summary>
+    Private Shared Function Grid(ctrl As Control, name As String) As DataGridView
+        Return DirectCast(ctrl.Controls.Find(name, True).Single(), DataGridView)
+    End Function
+
+    ''' <summary>Clicks the middle of the grid's cell as the user's mouse does.</summary>
+    Private Shared Sub ClickCell(grid As DataGridView, column As Integer, row As Integer)
+        Dim bounds = grid.GetCellDisplayRectangle(column, row, False)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, bounds.X + bounds.Width \ 2, bounds.Y + bounds.Height \ 2, 0)
+        For Each method In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
+            GetType(DataGridView).GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(grid, {e})
+        Next
+    End Sub
+
+    ''' <summary>Picks the entry at that index in the combo of the grid's cell, as the user does, and leaves the cell.</summary>
+    Private Shared Sub PickInCell(grid As DataGridView, column As Integer, row As Integer, index As Integer)
+        ' The grid edits on entering a cell.
+        grid.CurrentCell = grid.Rows(row).Cells(column)
+        DirectCast(grid.EditingControl, ComboBox).SelectedIndex = index
+        grid.EndEdit()
+        Assert.False(grid.IsCurrentCellInEditMode)
+    End Sub
+
 #End Region
 
 #Region "One test per job"
@@ -291,6 +314,68 @@ Public Class ControlsTests
                                           c.DesignNodes = app.Designs(0).Columns
                                           Assert.Equal(DiffTypes.DiffValue, c.DiffCollection(0).DiffType)
                                           Assert.DoesNotContain(" d=", c.DiffDocProperty)
+                                      End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BabsListStartsWithTheMasterBabTickedWithoutASavedSelection()
+        Dim app = NewData()
+        OnForm(New ControlBabsDiffTabs(), Sub(c)
+                                              c.oboApp = app
+                                              c.Bab = app.Babs(0)
+                                              Assert.Equal({app.Babs(0).Key}, c.SelectedBabs.Cast(Of BabViewModel)().Select(Function(b) b.BabKey))
+                                          End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TickingABabInTheThirdRowMovesItUpUnderTheTickedOnes()
+        Dim app = NewData()
+        OnForm(New ControlBabsDiffTabs(), Sub(c)
+                                              c.oboApp = app
+                                              c.Bab = app.Babs(0)
+                                              Dim babs = Grid(c, "dgvBabs")
+                                              Dim third = CType(babs.Rows(2).DataBoundItem, BabViewModel).BabKey
+
+                                              ClickCell(babs, 0, 2)
+
+                                              Assert.Equal({app.Babs(0).Key, third}, c.SelectedBabs.Cast(Of BabViewModel)().Select(Function(b) b.BabKey))
+                                          End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TickingARowsBoxTicksThatRowAlone()
+        Dim app = NewData()
+        Dim columns = app.Designs(0).Columns
+        OnForm(New ControlSelNodesDiff(), Sub(c)
+                                              c.OboApp = app
+                                              c.DesignNodes = columns
+                                              Dim nodes = Grid(c, "dgvDesignNodes")
+                                              Dim fifth = CType(nodes.Rows(4).DataBoundItem, DesignNodeViewModel).DesignNodeId
+
+                                              ClickCell(nodes, 0, 4)
+
+                                              Assert.Equal(fifth, Ids(c.SelectedDesignNodes))
+                                          End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DifferenceColumnIsEnteredInTheGridAndHandedBack()
+        Dim app = NewData()
+        OnForm(New ControlDiffTabs(), Sub(c)
+                                          c.OboApp = app
+                                          c.StartupCheckedItems = 2
+                                          c.DesignNodes = app.Designs(0).Columns
+                                          DirectCast(c.Controls.Find("ctrlTab", True).Single(), TabControl).SelectedIndex = 1
+                                          Dim diffs = Grid(c, "dgvDiff")
+                                          diffs.Rows(0).Cells(0).Value = True
+
+                                          PickInCell(diffs, 2, 0, 1)
+                                          PickInCell(diffs, 3, 0, 1)
+                                          PickInCell(diffs, 4, 0, 2)
+                                          PickInCell(diffs, 5, 0, 3)
+
+                                          Dim diff = c.DiffCollection.Cast(Of DiffDefinition)().Single()
+                                          Assert.Equal({"DiffPerc", "1", "2", "3"}, {diff.DiffType.ToString(), CStr(diff.Position), CStr(diff.ColumnFrom), CStr(diff.ColumnTo)})
                                       End Sub)
     End Sub
 
