@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports Ixtelix.Obolus.Api
 Imports Ixtelix.Obolus.Api.UI
@@ -71,14 +70,6 @@ Public Class ApiUITests
         Return (GetType(T), Sub(f) act(CType(f, T)))
     End Function
 
-    Private Shared Function Find(Of T As Control)(parent As Control, name As String) As T
-        Return CType(parent.Controls.Find(name, True)(0), T)
-    End Function
-
-    ''' <summary>Raises a protected event method of a control as the user's mouse or keyboard would.</summary>
-    Private Shared Sub Raise(target As Control, method As String, e As EventArgs)
-        target.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
-    End Sub
 
 #End Region
 

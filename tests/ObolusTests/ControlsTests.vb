@@ -51,17 +51,12 @@ Public Class ControlsTests
         Return String.Join(" ", nodes.Cast(Of DesignNode)().Select(Function(n) n.Id))
     End Function
 
-    ''' <summary>The grid of that name inside the control.</summary>
-    Private Shared Function Grid(ctrl As Control, name As String) As DataGridView
-        Return DirectCast(ctrl.Controls.Find(name, True).Single(), DataGridView)
-    End Function
-
     ''' <summary>Clicks the middle of the grid's cell as the user's mouse does.</summary>
     Private Shared Sub ClickCell(grid As DataGridView, column As Integer, row As Integer)
         Dim bounds = grid.GetCellDisplayRectangle(column, row, False)
         Dim e As New MouseEventArgs(MouseButtons.Left, 1, bounds.X + bounds.Width \ 2, bounds.Y + bounds.Height \ 2, 0)
         For Each method In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
-            GetType(DataGridView).GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(grid, {e})
+            Raise(grid, method, e)
         Next
     End Sub
 
@@ -333,7 +328,7 @@ Public Class ControlsTests
         OnForm(New ControlBabsDiffTabs(), Sub(c)
                                               c.oboApp = app
                                               c.Bab = app.Babs(0)
-                                              Dim babs = Grid(c, "dgvBabs")
+                                              Dim babs = Find(Of DataGridView)(c, "dgvBabs")
                                               Dim third = CType(babs.Rows(2).DataBoundItem, BabViewModel).BabKey
 
                                               ClickCell(babs, 0, 2)
@@ -349,7 +344,7 @@ Public Class ControlsTests
         OnForm(New ControlSelNodesDiff(), Sub(c)
                                               c.OboApp = app
                                               c.DesignNodes = columns
-                                              Dim nodes = Grid(c, "dgvDesignNodes")
+                                              Dim nodes = Find(Of DataGridView)(c, "dgvDesignNodes")
                                               Dim fifth = CType(nodes.Rows(4).DataBoundItem, DesignNodeViewModel).DesignNodeId
 
                                               ClickCell(nodes, 0, 4)
@@ -365,8 +360,8 @@ Public Class ControlsTests
                                           c.OboApp = app
                                           c.StartupCheckedItems = 2
                                           c.DesignNodes = app.Designs(0).Columns
-                                          DirectCast(c.Controls.Find("ctrlTab", True).Single(), TabControl).SelectedIndex = 1
-                                          Dim diffs = Grid(c, "dgvDiff")
+                                          Find(Of TabControl)(c, "ctrlTab").SelectedIndex = 1
+                                          Dim diffs = Find(Of DataGridView)(c, "dgvDiff")
                                           diffs.Rows(0).Cells(0).Value = True
 
                                           PickInCell(diffs, 2, 0, 1)

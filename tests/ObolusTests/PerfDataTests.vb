@@ -41,10 +41,6 @@ Public Class PerfDataTests
         Return form
     End Function
 
-    Private Shared Function Find(Of T As Control)(root As Control, name As String) As T
-        Return CType(root.Controls.Find(name, True)(0), T)
-    End Function
-
     ''' <summary>
     ''' Runs the action, which opens modal windows, while a timer plays the user: each window that
     ''' appears is handed to play once; a message box is answered Yes, or OK, and counted. After

@@ -31,7 +31,7 @@ Public Class XmlImportTests
                         seen = messages.Count
                         fill(form)
                         ' Clicked outside the tick, so that the timer goes on while a message box is open.
-                        If click IsNot Nothing Then form.BeginInvoke(New MethodInvoker(Sub() Control(Of Button)(form, click).PerformClick()))
+                        If click IsNot Nothing Then form.BeginInvoke(New MethodInvoker(Sub() Find(Of Button)(form, click).PerformClick()))
                     Else
                         messages.Add(form.Text)
                         form.Close()
@@ -46,28 +46,24 @@ Public Class XmlImportTests
         End Try
     End Function
 
-    Private Shared Function Control(Of T As Control)(form As Form, name As String) As T
-        Return CType(form.Controls.Find(name, True)(0), T)
-    End Function
-
     Private Shared Function ImportAccounts(manager As XmlImportFormManager, file As String, updateNames As Boolean) As Boolean
         Return RunDialog(manager, True,
             Sub(form)
-                Control(Of CheckBox)(form, "CkKart").Checked = True
-                Control(Of CheckBox)(form, "CkKst").Checked = True
-                Control(Of CheckBox)(form, "CkUpdateNames").Checked = updateNames
-                Control(Of CheckBox)(form, "CkLogFileAccount").Checked = False
-                Control(Of TextBox)(form, "TxtPathImportKart").Text = file
-                Control(Of TextBox)(form, "TxtPathImportKst").Text = file
+                Find(Of CheckBox)(form, "CkKart").Checked = True
+                Find(Of CheckBox)(form, "CkKst").Checked = True
+                Find(Of CheckBox)(form, "CkUpdateNames").Checked = updateNames
+                Find(Of CheckBox)(form, "CkLogFileAccount").Checked = False
+                Find(Of TextBox)(form, "TxtPathImportKart").Text = file
+                Find(Of TextBox)(form, "TxtPathImportKst").Text = file
             End Sub, "BtnImportAccount", New List(Of String))
     End Function
 
     Private Shared Function ImportBookings(manager As XmlImportFormManager, file As String, logFile As String, messages As List(Of String)) As Boolean
         Return RunDialog(manager, False,
             Sub(form)
-                Control(Of TextBox)(form, "txtPathImportBooking").Text = file
-                Control(Of CheckBox)(form, "CkLogFileBooking").Checked = logFile IsNot Nothing
-                If logFile IsNot Nothing Then Control(Of TextBox)(form, "TxtLogFileBooking").Text = logFile
+                Find(Of TextBox)(form, "txtPathImportBooking").Text = file
+                Find(Of CheckBox)(form, "CkLogFileBooking").Checked = logFile IsNot Nothing
+                If logFile IsNot Nothing Then Find(Of TextBox)(form, "TxtLogFileBooking").Text = logFile
             End Sub, "BtnImportBooking", messages)
     End Function
 
@@ -159,7 +155,7 @@ Public Class XmlImportTests
             Dim missing = Path.Combine(SampleFolder, "missing.xml")
             ' The dialog stays open after the message; the user then closes it.
             Assert.False(RunDialog(manager, False,
-                Sub(form) Control(Of TextBox)(form, "txtPathImportBooking").Text = missing,
+                Sub(form) Find(Of TextBox)(form, "txtPathImportBooking").Text = missing,
                 Nothing, messages))
             Assert.False(manager.TaskResult.IsSuccessfully)
             Assert.Empty(messages)
