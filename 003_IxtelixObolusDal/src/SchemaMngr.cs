@@ -33,9 +33,9 @@ namespace Ixtelix.Obolus.Dal
                         throw new System.InvalidOperationException("Schema für die Tabelle wurde nicht gefunden!");
                     }
 
-                    // The text is encoded with the system default code page and read back as XML
-                    // from the stream; characters that page cannot represent may not survive.
-                    Encoding encoding = System.Text.Encoding.Default;
+                    // The text is encoded as UTF-8 and read back as XML from the stream, which
+                    // the XML reader decodes as UTF-8.
+                    Encoding encoding = System.Text.Encoding.UTF8;
                     ms.Write(encoding.GetBytes(schemaStr), 0, encoding.GetBytes(schemaStr).Length);
                     ms.Seek(0, SeekOrigin.Begin);
 
