@@ -3,11 +3,11 @@ Imports Ixtelix.Common.UI
 Imports Ixtelix.Obolus.Api
 
 ''' <summary>
-''' A1-A10, A19-A22: the Api's data jobs.
+''' The Api's data jobs.
 ''' </summary>
 Module ApiCommands
 
-    ''' <summary>A1 login: logs in on the profile, shows profile and connection string, logs out.</summary>
+    ''' <summary>login: logs in on the profile, shows profile and connection string, logs out.</summary>
     Function Login(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim api As IApplication = app
@@ -18,7 +18,7 @@ Module ApiCommands
         Return 0
     End Function
 
-    ''' <summary>A2/A3 clients list | add NAME [TEXT] | select ID | delete ID (with its reference data): through ICommonManager as the client window does.</summary>
+    ''' <summary>clients list | add NAME [TEXT] | select ID | delete ID (with its reference data): through ICommonManager as the client window does.</summary>
     Function Clients(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim manager As ICommonManager = app
@@ -42,7 +42,7 @@ Module ApiCommands
         Return 0
     End Function
 
-    ''' <summary>A2/A3 years list | add BEGIN END | select ID (in the client of -c): through ICommonManager as the business-year window does.</summary>
+    ''' <summary>years list | add BEGIN END | select ID (in the client of -c): through ICommonManager as the business-year window does.</summary>
     Function Years(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim manager As ICommonManager = app
@@ -63,7 +63,7 @@ Module ApiCommands
         Return 0
     End Function
 
-    ''' <summary>A4 periods [Monthly|Quarterly|Semester|Year]: the period calendar of the business year of -c/-y with its counts.</summary>
+    ''' <summary>periods [Monthly|Quarterly|Semester|Year]: the period calendar of the business year of -c/-y with its counts.</summary>
     Function Periods(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim year = app.SelectedBusinessYear
@@ -79,7 +79,7 @@ Module ApiCommands
         Return 0
     End Function
 
-    ''' <summary>A5 accounts list [TYPES] | filter TYPES | add ID NAME TYPE [SUBTYPES] | edit ID NAME [MANAGERID] | delete ID (TYPES e.g. CostCenter,ProfitCenter).</summary>
+    ''' <summary>accounts list [TYPES] | filter TYPES | add ID NAME TYPE [SUBTYPES] | edit ID NAME [MANAGERID] | delete ID (TYPES e.g. CostCenter,ProfitCenter).</summary>
     Function Accounts(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim list = app.Accounts
@@ -110,7 +110,7 @@ Module ApiCommands
         Return 0
     End Function
 
-    ''' <summary>A5 ranges list | add FROM TO TYPE [1=numeric] | check ACCOUNTID: the account ranges.</summary>
+    ''' <summary>ranges list | add FROM TO TYPE [1=numeric] | check ACCOUNTID: the account ranges.</summary>
     Function Ranges(args As String()) As Integer
         Dim app = ApiSession.Open()
         Select Case Word(args)
@@ -130,7 +130,7 @@ Module ApiCommands
         Return 0
     End Function
 
-    ''' <summary>A6 managers list | add CODE NAME [FIRSTNAME] [PHONE] [EMAIL] | delete ID: the cost-centre managers.</summary>
+    ''' <summary>managers list | add CODE NAME [FIRSTNAME] [PHONE] [EMAIL] | delete ID: the cost-centre managers.</summary>
     Function Managers(args As String()) As Integer
         Dim app = ApiSession.Open()
         Select Case Word(args)
@@ -151,7 +151,7 @@ Module ApiCommands
         Return 0
     End Function
 
-    ''' <summary>A7 methods list | add ID NAME TYPE [ACCOUNT1] [ACCOUNT2] | window METHODID FROM TO: methods and their time windows.</summary>
+    ''' <summary>methods list | add ID NAME TYPE [ACCOUNT1] [ACCOUNT2] | window METHODID FROM TO: methods and their time windows.</summary>
     Function Methods(args As String()) As Integer
         Dim app = ApiSession.Open()
         Select Case Word(args)
@@ -180,7 +180,7 @@ Module ApiCommands
         Return 0
     End Function
 
-    ''' <summary>A8 bookings list | add TYPE DOCNR DATE COSTTYPE KSTKTR METHOD TOTAL Debit|Credit [TEXT] ("-" for none) | find DOCNR [KSTKTR COSTTYPE] | delete ID | deletefibu.</summary>
+    ''' <summary>bookings list | add TYPE DOCNR DATE COSTTYPE KSTKTR METHOD TOTAL Debit|Credit [TEXT] ("-" for none) | find DOCNR [KSTKTR COSTTYPE] | delete ID | deletefibu.</summary>
     Function Bookings(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim list As IEnumerable(Of Booking) = app.Bookings
@@ -212,7 +212,7 @@ Module ApiCommands
         Return 0
     End Function
 
-    ''' <summary>A9 fibu list | add FIBUTYPE CONNECTIONINFO [EXTCLIENT] [EXTYEAR] | options: the Fibu connections of the business year and the options of def_ver.</summary>
+    ''' <summary>fibu list | add FIBUTYPE CONNECTIONINFO [EXTCLIENT] [EXTYEAR] | options: the Fibu connections of the business year and the options of def_ver.</summary>
     Function Fibu(args As String()) As Integer
         Dim app = ApiSession.Open()
         Select Case Word(args)
@@ -236,7 +236,7 @@ Module ApiCommands
         Return 0
     End Function
 
-    ''' <summary>A10 settings list | set NAME VALUE [CLIENT YEAR] | get NAME [CLIENT YEAR]: the key/value settings.</summary>
+    ''' <summary>settings list | set NAME VALUE [CLIENT YEAR] | get NAME [CLIENT YEAR]: the key/value settings.</summary>
     Function Settings(args As String()) As Integer
         Dim app = ApiSession.Open()
         Select Case Word(args)
@@ -253,7 +253,7 @@ Module ApiCommands
         Return 0
     End Function
 
-    ''' <summary>A10 filters list | add MODULE NAME [DOCFROM DOCTO DATEFROM DATETO TOTALFROM TOTALTO] | clear ID: the saved booking filters.</summary>
+    ''' <summary>filters list | add MODULE NAME [DOCFROM DOCTO DATEFROM DATETO TOTALFROM TOTALTO] | clear ID: the saved booking filters.</summary>
     Function Filters(args As String()) As Integer
         Dim app = ApiSession.Open()
         Select Case Word(args)
@@ -281,7 +281,7 @@ Module ApiCommands
         Return 0
     End Function
 
-    ''' <summary>A10 numberranges list | add DESCRIPTION FROM TO [standard]: the document number ranges.</summary>
+    ''' <summary>numberranges list | add DESCRIPTION FROM TO [standard]: the document number ranges.</summary>
     Function NumberRanges(args As String()) As Integer
         Dim app = ApiSession.Open()
         Select Case Word(args)
@@ -300,7 +300,7 @@ Module ApiCommands
         Return 0
     End Function
 
-    ''' <summary>A19 licence [APPLOGIN]: reads the licence (the stand-in refuses) and shows what the Api reports then.</summary>
+    ''' <summary>licence [APPLOGIN]: reads the licence (the stand-in refuses) and shows what the Api reports then.</summary>
     Function Licence(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim mode = app.ReadLicense()
@@ -321,7 +321,7 @@ Module ApiCommands
         Return 0
     End Function
 
-    ''' <summary>A20 zip ZIPFILE ROOTFOLDER FILE...: writes the files into a zip archive.</summary>
+    ''' <summary>zip ZIPFILE ROOTFOLDER FILE...: writes the files into a zip archive.</summary>
     Function Zip(args As String()) As Integer
         Dim app = ApiSession.Open()
         app.CreateZip(args.Skip(2).ToArray(), args(0), args(1))
@@ -329,7 +329,7 @@ Module ApiCommands
         Return 0
     End Function
 
-    ''' <summary>A20 unzip ZIPFILE FOLDER: extracts the archive into the folder (emptied first).</summary>
+    ''' <summary>unzip ZIPFILE FOLDER: extracts the archive into the folder (emptied first).</summary>
     Function Unzip(args As String()) As Integer
         Dim app = ApiSession.Open()
         Console.WriteLine($"extracted: {app.ExtractZip(args(0), args(1))}")
@@ -339,7 +339,7 @@ Module ApiCommands
         Return 0
     End Function
 
-    ''' <summary>A21 language CODE (F, I, E, D): switches the display language and shows the culture.</summary>
+    ''' <summary>language CODE (F, I, E, D): switches the display language and shows the culture.</summary>
     Function Language(args As String()) As Integer
         Dim app = ApiSession.Open()
         app.SetDisplayLanguage(args(0))
@@ -347,7 +347,7 @@ Module ApiCommands
         Return 0
     End Function
 
-    ''' <summary>A22 sql scalar|exec STATEMENT: runs the statement on the Api's data set.</summary>
+    ''' <summary>sql scalar|exec STATEMENT: runs the statement on the Api's data set.</summary>
     Function Sql(args As String()) As Integer
         ApiSession.Open()
         Dim ds = Ixtelix.Obolus.Dal.OboDataSet.GetInstance
@@ -359,7 +359,7 @@ Module ApiCommands
         Return 0
     End Function
 
-    ''' <summary>A22 refdata COLUMNPART VALUE: deletes the rows of every table whose column matches, through ICommonManager.DeleteRefData.</summary>
+    ''' <summary>refdata COLUMNPART VALUE: deletes the rows of every table whose column matches, through ICommonManager.DeleteRefData.</summary>
     Function RefData(args As String()) As Integer
         Dim manager As ICommonManager = ApiSession.Open()
         Console.WriteLine($"deleted: {manager.DeleteRefData(args(0), args(1))}")

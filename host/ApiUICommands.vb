@@ -3,11 +3,11 @@ Imports Ixtelix.Obolus.Api
 Imports Ixtelix.Obolus.Api.UI
 
 ''' <summary>
-''' U1-U9: the Api.UI windows and dialogs, on the client and year chosen with -c/-y.
+''' The Api.UI windows and dialogs, on the client and year chosen with -c/-y.
 ''' </summary>
 Module ApiUICommands
 
-    ''' <summary>U1 bookingsform: the bookings window through IBookingsFormManager; prints the click events it raises until it is closed.</summary>
+    ''' <summary>bookingsform: the bookings window through IBookingsFormManager; prints the click events it raises until it is closed.</summary>
     Function BookingsForm(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim manager As New BookingsFormManager()
@@ -28,7 +28,7 @@ Module ApiUICommands
         Return 0
     End Function
 
-    ''' <summary>U2 bookingdetails bookingId: the details dialog of one booking.</summary>
+    ''' <summary>bookingdetails bookingId: the details dialog of one booking.</summary>
     Function BookingDetails(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim booking = app.Bookings.ItemById(CInt(args(0)))
@@ -40,7 +40,7 @@ Module ApiUICommands
         Return 0
     End Function
 
-    ''' <summary>U3 doccol: the collective voucher through IBookingsFormManager.OpenDocCol (its "Belegliste" opens the last created bookings); prints the bookings after.</summary>
+    ''' <summary>doccol: the collective voucher through IBookingsFormManager.OpenDocCol (its "Belegliste" opens the last created bookings); prints the bookings after.</summary>
     Function DocCol(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim api As IBookingsFormManager = New BookingsFormManager()
@@ -50,7 +50,7 @@ Module ApiUICommands
         Return 0
     End Function
 
-    ''' <summary>U4 numberrangesform: the number-range dialog on Application.NumberRanges; prints the stored ranges after.</summary>
+    ''' <summary>numberrangesform: the number-range dialog on Application.NumberRanges; prints the stored ranges after.</summary>
     Function NumberRangesForm(args As String()) As Integer
         Dim app = ApiSession.Open()
         Using dialog As New FormNumberRanges()
@@ -64,7 +64,7 @@ Module ApiUICommands
         Return 0
     End Function
 
-    ''' <summary>U5 managersform: the cost-centre manager dialog on Application.CostCenterManagers ("Konten zuordnen" opens the account assignment); prints the managers after.</summary>
+    ''' <summary>managersform: the cost-centre manager dialog on Application.CostCenterManagers ("Konten zuordnen" opens the account assignment); prints the managers after.</summary>
     Function ManagersForm(args As String()) As Integer
         Dim app = ApiSession.Open()
         Using dialog As New FormCostCenterManagers()
@@ -75,7 +75,7 @@ Module ApiUICommands
         Return 0
     End Function
 
-    ''' <summary>U5 manageraccounts: the dialog assigning accounts to cost-centre managers; prints the assignments after.</summary>
+    ''' <summary>manageraccounts: the dialog assigning accounts to cost-centre managers; prints the assignments after.</summary>
     Function ManagerAccounts(args As String()) As Integer
         Dim app = ApiSession.Open()
         Using dialog As New FormCostCenterManagersAndAccounts()
@@ -86,7 +86,7 @@ Module ApiUICommands
         Return 0
     End Function
 
-    ''' <summary>U6 nodeformat designId nodeId: the format editor of a design node on a plain form; the node is saved when the form closes and its format printed.</summary>
+    ''' <summary>nodeformat designId nodeId: the format editor of a design node on a plain form; the node is saved when the form closes and its format printed.</summary>
     Function NodeFormat(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim node = app.Designs.ItemById(CInt(args(0))).FindNodeById(args(1))
@@ -103,7 +103,7 @@ Module ApiUICommands
         Return 0
     End Function
 
-    ''' <summary>U6 colorselect: the colour dialog; prints the result and the colour chosen.</summary>
+    ''' <summary>colorselect: the colour dialog; prints the result and the colour chosen.</summary>
     Function ColorSelect(args As String()) As Integer
         Using dialog As New FormColorSelect()
             Dim result = dialog.ShowDialog()
@@ -112,7 +112,7 @@ Module ApiUICommands
         Return 0
     End Function
 
-    ''' <summary>U7 designtree designId: the BAB design tree with its format editor and tree search.</summary>
+    ''' <summary>designtree designId: the BAB design tree with its format editor and tree search.</summary>
     Function DesignTree(args As String()) As Integer
         Dim app = ApiSession.Open()
         Using form As New FormBabDesignTreeVirew()
@@ -123,7 +123,7 @@ Module ApiUICommands
         Return 0
     End Function
 
-    ''' <summary>U8 newbudgetdesign: the new-budget-design dialog; on OK IApplication.CreateNewDesign makes the budget design with its allocation rows.</summary>
+    ''' <summary>newbudgetdesign: the new-budget-design dialog; on OK IApplication.CreateNewDesign makes the budget design with its allocation rows.</summary>
     Function NewBudgetDesign(args As String()) As Integer
         Dim app = ApiSession.Open()
         Using dialog As New FormCreatNewDesign()
@@ -137,7 +137,7 @@ Module ApiUICommands
         Return 0
     End Function
 
-    ''' <summary>U8 neworconvert [name]: the dialog choosing a new design (1) or a merge into the data source (2); prints the choice and the name.</summary>
+    ''' <summary>neworconvert [name]: the dialog choosing a new design (1) or a merge into the data source (2); prints the choice and the name.</summary>
     Function NewOrConvert(args As String()) As Integer
         Using dialog As New FormSelectNewOrConvert()
             If args.Length > 0 Then dialog.DesignName = args(0)
@@ -147,7 +147,7 @@ Module ApiUICommands
         Return 0
     End Function
 
-    ''' <summary>U9 copybab babId: ICopyBabToBudget.StartCopy; prints its result and the budget values of the BAB's design.</summary>
+    ''' <summary>copybab babId: ICopyBabToBudget.StartCopy; prints its result and the budget values of the BAB's design.</summary>
     Function CopyBab(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim copier As ICopyBabToBudget = New CopyBabToBudget()

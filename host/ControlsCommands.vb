@@ -4,13 +4,13 @@ Imports Ixtelix.Obolus.Api
 Imports Ixtelix.Obolus.Controls
 
 ''' <summary>
-''' C1-C10: the ActiveX controls of 009, each on a plain form of the host, handed the Application and
+''' The ActiveX controls of 009, each on a plain form of the host, handed the Application and
 ''' its data as the front end did. The selection and the DocProperty strings the controls give back
 ''' are printed when the form closes (Escape closes it).
 ''' </summary>
 Module ControlsCommands
 
-    ''' <summary>C1 controlbabs [babId]: ControlBabs with the BABs of the year of -c/-y; prints the chosen BAB.</summary>
+    ''' <summary>controlbabs [babId]: ControlBabs with the BABs of the year of -c/-y; prints the chosen BAB.</summary>
     Function ControlBabs(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim ctrl As New ControlBabs()
@@ -20,7 +20,7 @@ Module ControlsCommands
         Return Run(form, Sub() Console.WriteLine("SelectedBAB: " & If(ctrl.SelectedBAB Is Nothing, "-", ctrl.SelectedBAB.Id & " " & ctrl.SelectedBAB.Name)))
     End Function
 
-    ''' <summary>C2 controlbabsdifftabs babId [DocProperty] [DiffDocProperty] [maxChecked]: ControlBabsDiffTabs for the master BAB; prints the chosen BABs, periods and difference columns.</summary>
+    ''' <summary>controlbabsdifftabs babId [DocProperty] [DiffDocProperty] [maxChecked]: ControlBabsDiffTabs for the master BAB; prints the chosen BABs, periods and difference columns.</summary>
     Function ControlBabsDiffTabs(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim ctrl As New ControlBabsDiffTabs()
@@ -41,7 +41,7 @@ Module ControlsCommands
                          End Sub)
     End Function
 
-    ''' <summary>C3 controldifftabs designId rows|columns [DocProperty] [DiffDocProperty] [maxChecked]: ControlDiffTabs and ControlSelNodesDiff on the design's nodes; prints the chosen nodes, difference flags and columns.</summary>
+    ''' <summary>controldifftabs designId rows|columns [DocProperty] [DiffDocProperty] [maxChecked]: ControlDiffTabs and ControlSelNodesDiff on the design's nodes; prints the chosen nodes, difference flags and columns.</summary>
     Function ControlDiffTabs(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim nodes = GetNodes(GetDesign(app, args(0)), Arg(args, 1))
@@ -71,7 +71,7 @@ Module ControlsCommands
                          End Sub)
     End Function
 
-    ''' <summary>C4 controlselnodes designId [DocProperty]: ControlSelNodes with the design's total columns (DocProperty e.g. "tot1,abg,"); prints the chosen totals in their order.</summary>
+    ''' <summary>controlselnodes designId [DocProperty]: ControlSelNodes with the design's total columns (DocProperty e.g. "tot1,abg,"); prints the chosen totals in their order.</summary>
     Function ControlSelNodes(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim ctrl As New ControlSelNodes()
@@ -85,7 +85,7 @@ Module ControlsCommands
                          End Sub)
     End Function
 
-    ''' <summary>C5 controldesignnodes designId flat|tree [nodeId] [Filter]: ControlDesignNodes with the design's rows (flat) or its whole tree; prints the chosen node.</summary>
+    ''' <summary>controldesignnodes designId flat|tree [nodeId] [Filter]: ControlDesignNodes with the design's rows (flat) or its whole tree; prints the chosen node.</summary>
     Function ControlDesignNodes(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim d = GetDesign(app, args(0))
@@ -100,7 +100,7 @@ Module ControlsCommands
         Return Run(form, Sub() Console.WriteLine("SelectedDesignNode: " & If(ctrl.SelectedDesignNode Is Nothing, "-", ctrl.SelectedDesignNode.ToString())))
     End Function
 
-    ''' <summary>C6 controldesnodesfromto designId [fromId] [toId]: ControlDesNodesFromTo with the design's rows; prints the nodes of the range.</summary>
+    ''' <summary>controldesnodesfromto designId [fromId] [toId]: ControlDesNodesFromTo with the design's rows; prints the nodes of the range.</summary>
     Function ControlDesNodesFromTo(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim ctrl As New ControlDesNodesFromTo()
@@ -112,7 +112,7 @@ Module ControlsCommands
         Return Run(form, Sub() Console.WriteLine("SelectedDesNds: " & Ids(ctrl.SelectedDesNds)))
     End Function
 
-    ''' <summary>C7 controlchoose [viewName]: ControlClients, ControlBusinessYears and ControlDesignViews on the client and year of -c/-y; prints the chosen client, year and view.</summary>
+    ''' <summary>controlchoose [viewName]: ControlClients, ControlBusinessYears and ControlDesignViews on the client and year of -c/-y; prints the chosen client, year and view.</summary>
     Function ControlChoose(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim clients As New ControlClients()
@@ -134,7 +134,7 @@ Module ControlsCommands
                          End Sub)
     End Function
 
-    ''' <summary>C8 controlperiods babId [selected] [Checkboxes|FromToComboboxes|SingleCombobox]: ControlPeriods on the BAB's calculated periods (selected e.g. Month02,Month03); prints the chosen periods.</summary>
+    ''' <summary>controlperiods babId [selected] [Checkboxes|FromToComboboxes|SingleCombobox]: ControlPeriods on the BAB's calculated periods (selected e.g. Month02,Month03); prints the chosen periods.</summary>
     Function ControlPeriods(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim ctrl As New ControlPeriods()
@@ -145,7 +145,7 @@ Module ControlsCommands
         Return Run(form, Sub() Console.WriteLine($"SelectedPeriods: {ctrl.SelectedPeriods}  first: {ctrl.FirstSelectedPeriod}  last: {ctrl.LastSelectedPeriod}"))
     End Function
 
-    ''' <summary>C9 controlpanels [errorMessage] [checkbox]...: ControlUpdate (with the checkboxes) and ControlError in the sections of a ControlCollapsible; prints the checkboxes and the updates fired.</summary>
+    ''' <summary>controlpanels [errorMessage] [checkbox]...: ControlUpdate (with the checkboxes) and ControlError in the sections of a ControlCollapsible; prints the checkboxes and the updates fired.</summary>
     Function ControlPanels(args As String()) As Integer
         Dim update As New ControlUpdate()
         Dim errorPanel As New ControlError()
@@ -168,7 +168,7 @@ Module ControlsCommands
                          End Sub)
     End Function
 
-    ''' <summary>C10 diffdefinitions designId DiffDocProperty [key=text]...: hands texts to XlsResource, restores the difference columns in a ControlDiffTabs and prints them as IDiffDefinitions gives them, with the texts of the keys.</summary>
+    ''' <summary>diffdefinitions designId DiffDocProperty [key=text]...: hands texts to XlsResource, restores the difference columns in a ControlDiffTabs and prints them as IDiffDefinitions gives them, with the texts of the keys.</summary>
     Function DiffDefinitions(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim resource = XlsResource.GetInstance()

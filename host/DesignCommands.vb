@@ -4,13 +4,13 @@ Imports System.Globalization
 Imports Ixtelix.Obolus.Api
 
 ''' <summary>
-''' A11-A18: designs, BABs, budgets and performance data, on the client and year chosen with -c/-y.
+''' Designs, BABs, budgets and performance data, on the client and year chosen with -c/-y.
 ''' </summary>
 Module DesignCommands
 
-#Region "A11 designs"
+#Region "Designs"
 
-    ''' <summary>A11 newdesign name type [allocations] [source]: IApplication.CreateNewDesign (type BabDesign, BudgetDesign or BabBudgetDesign), then shows the design.</summary>
+    ''' <summary>newdesign name type [allocations] [source]: IApplication.CreateNewDesign (type BabDesign, BudgetDesign or BabBudgetDesign), then shows the design.</summary>
     Function NewDesign(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim api As IApplication = app
@@ -20,7 +20,7 @@ Module DesignCommands
         Return If(id > 0, 0, 1)
     End Function
 
-    ''' <summary>A11 copydesign designId newName type: Design.Copy, then shows the copy.</summary>
+    ''' <summary>copydesign designId newName type: Design.Copy, then shows the copy.</summary>
     Function CopyDesign(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim copy = GetDesign(app, args(0)).Copy(args(1), ParseEnum(Of DesignType)(args(2)))
@@ -29,7 +29,7 @@ Module DesignCommands
         Return 0
     End Function
 
-    ''' <summary>A11/A12 design [designId]: lists the designs, or shows one design's rows, columns, totals and views.</summary>
+    ''' <summary>design [designId]: lists the designs, or shows one design's rows, columns, totals and views.</summary>
     Function ShowDesign(args As String()) As Integer
         Dim app = ApiSession.Open()
         If args.Length = 0 Then
@@ -44,9 +44,9 @@ Module DesignCommands
 
 #End Region
 
-#Region "A12 design tree"
+#Region "Design tree"
 
-    ''' <summary>A12 node designId parentId id name type subType: Design.CreateNode (a node of type PerformanceData takes the id pfd + type id).</summary>
+    ''' <summary>node designId parentId id name type subType: Design.CreateNode (a node of type PerformanceData takes the id pfd + type id).</summary>
     Function AddNode(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim d = GetDesign(app, args(0))
@@ -55,7 +55,7 @@ Module DesignCommands
         Return 0
     End Function
 
-    ''' <summary>A12 total designId totalId (+nodeId|-nodeId)... [formula=text]: adds total definitions and sets the total's formula.</summary>
+    ''' <summary>total designId totalId (+nodeId|-nodeId)... [formula=text]: adds total definitions and sets the total's formula.</summary>
     Function SetTotal(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim d = GetDesign(app, args(0))
@@ -74,7 +74,7 @@ Module DesignCommands
         Return 0
     End Function
 
-    ''' <summary>A12 format designId nodeId [Property=value]...: sets the node's Format (Bold, Italic, Underline, FontSize, FontType, BackColorId, FontColorId, Border*) and shows it.</summary>
+    ''' <summary>format designId nodeId [Property=value]...: sets the node's Format (Bold, Italic, Underline, FontSize, FontType, BackColorId, FontColorId, Border*) and shows it.</summary>
     Function SetFormat(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim node = GetNode(GetDesign(app, args(0)), args(1))
@@ -86,7 +86,7 @@ Module DesignCommands
         Return 0
     End Function
 
-    ''' <summary>A12 globalformat [Format.Property=value]...: stores global BAB format values of the client (e.g. HorizAccount.Active=1) and shows GlobalBABFormats.</summary>
+    ''' <summary>globalformat [Format.Property=value]...: stores global BAB format values of the client (e.g. HorizAccount.Active=1) and shows GlobalBABFormats.</summary>
     Function GlobalFormat(args As String()) As Integer
         Dim app = ApiSession.Open()
         For Each arg In args
@@ -108,7 +108,7 @@ Module DesignCommands
         Return 0
     End Function
 
-    ''' <summary>A12 view designId name [hiddenNodeId]...: adds a design view (or takes the one of that name) and hides the nodes given in it.</summary>
+    ''' <summary>view designId name [hiddenNodeId]...: adds a design view (or takes the one of that name) and hides the nodes given in it.</summary>
     Function AddView(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim d = GetDesign(app, args(0))
@@ -133,9 +133,9 @@ Module DesignCommands
 
 #End Region
 
-#Region "A13 BAB, A14 copy into budget"
+#Region "BAB, copy into budget"
 
-    ''' <summary>A13 newbab designId name [periodicity] [calculatedPeriods]: adds a BAB of the design; its calculated periods default to all of the year's periods.</summary>
+    ''' <summary>newbab designId name [periodicity] [calculatedPeriods]: adds a BAB of the design; its calculated periods default to all of the year's periods.</summary>
     Function NewBab(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim d = GetDesign(app, args(0))
@@ -152,7 +152,7 @@ Module DesignCommands
         Return 0
     End Function
 
-    ''' <summary>A13 babvalue babId rowId columnId periods value: writes a BAB cell through BabDataValue.Value (periods e.g. Month01 or Quarter1).</summary>
+    ''' <summary>babvalue babId rowId columnId periods value: writes a BAB cell through BabDataValue.Value (periods e.g. Month01 or Quarter1).</summary>
     Function BabValue(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim bab = GetBab(app, args(0))
@@ -169,7 +169,7 @@ Module DesignCommands
         Return 0
     End Function
 
-    ''' <summary>A13 bab babId periods [view] [trans]: Bab.GetBab for the periods (e.g. Month01,Month02) in the view (default the first), as rows and columns.</summary>
+    ''' <summary>bab babId periods [view] [trans]: Bab.GetBab for the periods (e.g. Month01,Month02) in the view (default the first), as rows and columns.</summary>
     Function ShowBab(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim bab = GetBab(app, args(0))
@@ -186,7 +186,7 @@ Module DesignCommands
         Return 0
     End Function
 
-    ''' <summary>A13 babarray babId periods [view=name|column=id]: the BAB as the 2-D array of GetBABinVariant, GetBABinVariantByView or GetBABInvariantByColumn.</summary>
+    ''' <summary>babarray babId periods [view=name|column=id]: the BAB as the 2-D array of GetBABinVariant, GetBABinVariantByView or GetBABInvariantByColumn.</summary>
     Function BabArray(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim bab = GetBab(app, args(0))
@@ -212,7 +212,7 @@ Module DesignCommands
         Return 0
     End Function
 
-    ''' <summary>A14 copytobudget babId designId: Bab.CopyValuesToBudget into the budget design, then shows its budget data.</summary>
+    ''' <summary>copytobudget babId designId: Bab.CopyValuesToBudget into the budget design, then shows its budget data.</summary>
     Function CopyToBudget(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim target = GetDesign(app, args(1))
@@ -223,9 +223,9 @@ Module DesignCommands
 
 #End Region
 
-#Region "A15 budget"
+#Region "Budget"
 
-    ''' <summary>A15 budgetvalue designId rowId columnId period value: writes a budget value through BudgetDataValue.Value, which spreads it over the finer periods.</summary>
+    ''' <summary>budgetvalue designId rowId columnId period value: writes a budget value through BudgetDataValue.Value, which spreads it over the finer periods.</summary>
     Function BudgetValue(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim d = GetDesign(app, args(0))
@@ -242,7 +242,7 @@ Module DesignCommands
         Return 0
     End Function
 
-    ''' <summary>A15 budget designId [periods]: the design's budget values per month, quarter, semester and year, their details, and GetAccountValue per account.</summary>
+    ''' <summary>budget designId [periods]: the design's budget values per month, quarter, semester and year, their details, and GetAccountValue per account.</summary>
     Function ShowBudget(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim d = GetDesign(app, args(0))
@@ -256,9 +256,9 @@ Module DesignCommands
 
 #End Region
 
-#Region "A16-A18 performance data"
+#Region "Performance data"
 
-    ''' <summary>A16 pftype name [periodicity] [accountId]...: adds (or changes) a performance-data type, assigns the cost or profit centres given, and lists the types.</summary>
+    ''' <summary>pftype name [periodicity] [accountId]...: adds (or changes) a performance-data type, assigns the cost or profit centres given, and lists the types.</summary>
     Function SetPFType(args As String()) As Integer
         Dim app = ApiSession.Open()
         If args.Length > 0 Then
@@ -281,7 +281,7 @@ Module DesignCommands
         Return 0
     End Function
 
-    ''' <summary>A17 pfentries type [accountId=v1,v2,...]...: enters values into PFType.DataTableForEntries (one per period, empty clears) and saves them with SaveTableWithEntriesForDataGridView.</summary>
+    ''' <summary>pfentries type [accountId=v1,v2,...]...: enters values into PFType.DataTableForEntries (one per period, empty clears) and saves them with SaveTableWithEntriesForDataGridView.</summary>
     Function PFEntries(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim pfType = GetPFType(app, args(0))
@@ -304,7 +304,7 @@ Module DesignCommands
         Return 0
     End Function
 
-    ''' <summary>A17 pfperiod type periodicity [remove]: the entries CheckIfExcessEntriesExist finds for a new periodicity; remove deletes them (RemoveExcessEntries) and stores the new periodicity.</summary>
+    ''' <summary>pfperiod type periodicity [remove]: the entries CheckIfExcessEntriesExist finds for a new periodicity; remove deletes them (RemoveExcessEntries) and stores the new periodicity.</summary>
     Function PFPeriod(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim pfType = GetPFType(app, args(0))
@@ -323,7 +323,7 @@ Module DesignCommands
         Return 0
     End Function
 
-    ''' <summary>A18 distribute babId: IApplication.DistributePerformanceData, then shows the BAB's performance-data cells.</summary>
+    ''' <summary>distribute babId: IApplication.DistributePerformanceData, then shows the BAB's performance-data cells.</summary>
     Function Distribute(args As String()) As Integer
         Dim app = ApiSession.Open()
         Dim api As IApplication = app

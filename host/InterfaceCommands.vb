@@ -2,21 +2,21 @@ Imports Ixtelix.Obolus.Api
 Imports Ixtelix.Obolus.Interface
 
 ''' <summary>
-''' F1-F7: the Fibu interface, COM class ObolusInterface (ProgId Obolus.ObolusFibuInterface), on the
+''' The Fibu interface, COM class ObolusInterface (ProgId Obolus.ObolusFibuInterface), on the
 ''' Fibu stand-in (settings mirus_url/mirus_username/mirus_password, def_ver 'fibu_typ' 7). Where WPF
 ''' is missing (Mono), Initialize cannot run; the commands then call the FibuHandlerUI that
 ''' Initialize builds, and a call that needs WPF reports so.
 ''' </summary>
 Module InterfaceCommands
 
-    ''' <summary>F1 fibuinit: New, App, Initialize as the front end did; prints the readiness, InfoText and the year's connections.</summary>
+    ''' <summary>fibuinit: New, App, Initialize as the front end did; prints the readiness, InfoText and the year's connections.</summary>
     Function Init(args As String()) As Integer
         Return Run(Sub(app, com, handler)
                        Console.WriteLine("InfoText: " & If(com Is Nothing, "", com.InfoText))
                    End Sub)
     End Function
 
-    ''' <summary>F2 fibusetup base|client: the Fibu's dialog for address and login (SetupBaseConnection) or for client and year (SetupConnection).</summary>
+    ''' <summary>fibusetup base|client: the Fibu's dialog for address and login (SetupBaseConnection) or for client and year (SetupConnection).</summary>
     Function Setup(args As String()) As Integer
         Dim base = args.Length > 0 AndAlso args(0).Equals("base", StringComparison.OrdinalIgnoreCase)
         Return Run(Sub(app, com, handler)
@@ -31,14 +31,14 @@ Module InterfaceCommands
                    End Sub)
     End Function
 
-    ''' <summary>F3 fibuconnections: the WPF window of the year's Fibu connections (OpenConnectionManager).</summary>
+    ''' <summary>fibuconnections: the WPF window of the year's Fibu connections (OpenConnectionManager).</summary>
     Function Connections(args As String()) As Integer
         Return Run(Sub(app, com, handler)
                        If com IsNot Nothing Then com.OpenConnectionManager() Else handler.OpenConnectionManger()
                    End Sub)
     End Function
 
-    ''' <summary>F4 fibuaccounts: imports cost centres and accounts (ImportAccounts); prints the accounts.</summary>
+    ''' <summary>fibuaccounts: imports cost centres and accounts (ImportAccounts); prints the accounts.</summary>
     Function Accounts(args As String()) As Integer
         Return Run(Sub(app, com, handler)
                        If com IsNot Nothing Then com.ImportAccounts() Else handler.OpenImportPoolAccDialog()
@@ -49,7 +49,7 @@ Module InterfaceCommands
                    End Sub)
     End Function
 
-    ''' <summary>F5 fibubookings all|changes|dialog: imports all bookings or the changes since the last import (ImportBuchungen), or through the WPF dialog ImportBookingsWindow.</summary>
+    ''' <summary>fibubookings all|changes|dialog: imports all bookings or the changes since the last import (ImportBuchungen), or through the WPF dialog ImportBookingsWindow.</summary>
     Function Bookings(args As String()) As Integer
         Dim mode = If(args.Length > 0, args(0).ToLowerInvariant(), "all")
         Return Run(Sub(app, com, handler)
@@ -68,14 +68,14 @@ Module InterfaceCommands
                    End Sub)
     End Function
 
-    ''' <summary>F6 fibuchart: the WPF dialog that imports the chart of accounts as a design (ImportKontenplan); prints the design Id.</summary>
+    ''' <summary>fibuchart: the WPF dialog that imports the chart of accounts as a design (ImportKontenplan); prints the design Id.</summary>
     Function Chart(args As String()) As Integer
         Return Run(Sub(app, com, handler)
                        Console.WriteLine("ImportKontenplan: " & If(com IsNot Nothing, com.ImportKontenplan(), handler.OpenKontoplanDialog()))
                    End Sub)
     End Function
 
-    ''' <summary>F7 fibubudget DESIGNID: sends the design's budget to the Fibu (ExportBudget).</summary>
+    ''' <summary>fibubudget DESIGNID: sends the design's budget to the Fibu (ExportBudget).</summary>
     Function Budget(args As String()) As Integer
         Dim designId = CInt(args(0))
         Return Run(Sub(app, com, handler)

@@ -1,7 +1,7 @@
 Imports Ixtelix.Obolus.Controls.Office
 
 ''' <summary>
-''' O1, O2: the catalogue of Excel report templates and its dialogs.
+''' The catalogue of Excel report templates and its dialogs.
 ''' </summary>
 Module OfficeCommands
 

@@ -2,7 +2,7 @@ Imports Ixtelix.LicReader
 Imports Ixtelix.Obolus.PerfData.UI
 
 ''' <summary>
-''' P1-P5: the performance-data module, the COM class PerfData (ProgId Obolus.PerfData).
+''' The performance-data module, the COM class PerfData (ProgId Obolus.PerfData).
 ''' </summary>
 Module PerfDataCommands
 
@@ -13,34 +13,34 @@ Module PerfDataCommands
         Return New PerfData With {.Application = app}
     End Function
 
-    ''' <summary>P1 perfdata: prints whether the performance-data module is licensed (PerformanceDataActivated).</summary>
+    ''' <summary>perfdata: prints whether the performance-data module is licensed (PerformanceDataActivated).</summary>
     Function Licensed(args As String()) As Integer
         Console.WriteLine($"PerformanceDataActivated: {NewPerfData().PerformanceDataActivated}")
         Return 0
     End Function
 
-    ''' <summary>P2 accountinfo [accountId|neu]: OpenAccountInformations, the accounts dialog on the given account.</summary>
+    ''' <summary>accountinfo [accountId|neu]: OpenAccountInformations, the accounts dialog on the given account.</summary>
     Function AccountInformations(args As String()) As Integer
         NewPerfData().OpenAccountInformations(If(args.Length > 0, args(0), Nothing), 0)
         Console.WriteLine("OpenAccountInformations returned")
         Return 0
     End Function
 
-    ''' <summary>P3 perfentries: OpenPerfomanceData, the accounts dialog on its performance-data tab.</summary>
+    ''' <summary>perfdataform: OpenPerfomanceData, the accounts dialog on its performance-data tab.</summary>
     Function PerformanceData(args As String()) As Integer
         NewPerfData().OpenPerfomanceData(0)
         Console.WriteLine("OpenPerfomanceData returned")
         Return 0
     End Function
 
-    ''' <summary>P4 pftypes: OpenDataTypesList, the list of performance-data types.</summary>
+    ''' <summary>pftypesform: OpenDataTypesList, the list of performance-data types.</summary>
     Function DataTypesList(args As String()) As Integer
         NewPerfData().OpenDataTypesList(0)
         Console.WriteLine("OpenDataTypesList returned")
         Return 0
     End Function
 
-    ''' <summary>P5 pftype id: OpenDataType, the performance-data type with that Id.</summary>
+    ''' <summary>pftypeform id: OpenDataType, the performance-data type with that Id.</summary>
     Function DataType(args As String()) As Integer
         NewPerfData().OpenDataType(0, CInt(args(0)))
         Console.WriteLine("OpenDataType returned")

@@ -107,7 +107,7 @@ Module Program
         End Select
     End Function
 
-    ''' <summary>L1: log [folder] [levels]: writes entries of every level and the summary file.</summary>
+    ''' <summary>log [folder] [levels]: writes entries of every level and the summary file.</summary>
     Private Function CmdLog(args As String()) As Integer
         Using logger As New SimpleLogger()
             If args.Length > 0 Then logger.Path = args(0)

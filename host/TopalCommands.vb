@@ -1,13 +1,13 @@
 Imports Ixtelix.Obolus.Interface.Topal
 
 ''' <summary>
-''' T1-T3: imports from the Topal server (its stand-in serves the data file the address names).
+''' Imports from the Topal server (its stand-in serves the data file the address names).
 ''' </summary>
 Module TopalCommands
 
     ''' <summary>
     ''' topal accounts|bookings|chart address user password client fiscalYear [designName designType allocations]:
-    ''' T1 ImportAccountsAndCostcenter, T2 ImportBookings, T3 ImportChartAccounts, each on the host's window.
+    ''' ImportAccountsAndCostcenter, ImportBookings, ImportChartAccounts, each on the host's window.
     ''' </summary>
     Function Topal(args As String()) As Integer
         Dim app = ApiSession.Open()

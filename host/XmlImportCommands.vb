@@ -2,16 +2,16 @@ Imports System.Windows.Forms
 Imports Ixtelix.Obolus.XmlImport
 
 ''' <summary>
-''' X1, X2: the XML import dialogs of XmlImportFormManager, opened on the host's window.
+''' The XML import dialogs of XmlImportFormManager, opened on the host's window.
 ''' </summary>
 Module XmlImportCommands
 
-    ''' <summary>X1 xmlbookings: the booking import dialog (-c client -y year); prints the events and TaskResult.</summary>
+    ''' <summary>xmlbookings: the booking import dialog (-c client -y year); prints the events and TaskResult.</summary>
     Function Bookings(args As String()) As Integer
         Return RunImport(Function(manager, handle) manager.StartImportBookings(handle), "StartImportBookings")
     End Function
 
-    ''' <summary>X2 xmlaccounts: the cost type and cost centre import dialog (-c client -y year); prints the events and TaskResult.</summary>
+    ''' <summary>xmlaccounts: the cost type and cost centre import dialog (-c client -y year); prints the events and TaskResult.</summary>
     Function Accounts(args As String()) As Integer
         Return RunImport(Function(manager, handle) manager.StartImportAccounts(handle), "StartImportAccounts")
     End Function

@@ -5,7 +5,7 @@ Imports Ixtelix.Obolus.Api
 Imports Ixtelix.Obolus.Dal
 
 ''' <summary>
-''' A2-A10, A19-A22: the Api's data jobs on a SQLite database, then the rules they rest on.
+''' The Api's data jobs on a SQLite database, then the rules they rest on.
 ''' </summary>
 Public Class ApiDataTests
 
@@ -40,7 +40,7 @@ Public Class ApiDataTests
 #Region "One test per job"
 
     <Fact>
-    Public Sub A2_ChoosingClientAndYearSelectsThem()
+    Public Sub ChoosingClientAndYearSelectsThem()
         Dim app = NewClientAndYear()
         Dim manager As ICommonManager = app
         Assert.Equal("Muster AG", manager.CurrentClient.ClientName)
@@ -50,7 +50,7 @@ Public Class ApiDataTests
     End Sub
 
     <Fact>
-    Public Sub A3_ClientsAndYearsAreSavedAndAClientIsDeletedWithItsData()
+    Public Sub ClientsAndYearsAreSavedAndAClientIsDeletedWithItsData()
         Dim app = NewClientAndYear()
         Dim manager As ICommonManager = app
         AddAccount(app, "4000", AccountTypes.CostType)
@@ -68,7 +68,7 @@ Public Class ApiDataTests
     End Sub
 
     <Fact>
-    Public Sub A4_PeriodCalendarOfABusinessYear()
+    Public Sub PeriodCalendarOfABusinessYear()
         Dim year = NewClientAndYear(#4/1/2025#, #3/31/2026#).SelectedBusinessYear
         Assert.Equal(Periods.Quarter1 Or Periods.Quarter2 Or Periods.Quarter3 Or Periods.Quarter4, year.GetAvailablePeriods(Periodicity.Quarterly))
         Assert.Equal(#7/1/2025#, year.PeriodToDate(Periods.Quarter2, True))
@@ -78,7 +78,7 @@ Public Class ApiDataTests
     End Sub
 
     <Fact>
-    Public Sub A5_ChartOfAccountsIsFilteredByTypeAndChecked()
+    Public Sub ChartOfAccountsIsFilteredByTypeAndChecked()
         Dim app = NewClientAndYear()
         AddAccount(app, "4000", AccountTypes.CostType)
         AddAccount(app, "100", AccountTypes.CostCenter)
@@ -92,7 +92,7 @@ Public Class ApiDataTests
     End Sub
 
     <Fact>
-    Public Sub A6_CostCenterManagerIsAssignedToAnAccount()
+    Public Sub CostCenterManagerIsAssignedToAnAccount()
         Dim app = NewClientAndYear()
         Dim manager = app.CostCenterManagers.AddNew()
         manager.Code = "K1" : manager.Name = "Muster" : manager.FirstName = "Hans"
@@ -104,7 +104,7 @@ Public Class ApiDataTests
     End Sub
 
     <Fact>
-    Public Sub A7_MethodsAndTheirTimeWindowsAreSaved()
+    Public Sub MethodsAndTheirTimeWindowsAreSaved()
         Dim app = NewClientAndYear()
         Dim method = app.Methods.AddNew()
         method.Id = "M1" : method.Name = "Fläche" : method.Type = MethodTypes.MetWithTimeFrame
@@ -120,7 +120,7 @@ Public Class ApiDataTests
     End Sub
 
     <Fact>
-    Public Sub A8_BookingIsEnteredFoundAndDeleted()
+    Public Sub BookingIsEnteredFoundAndDeleted()
         Dim app = NewClientAndYear()
         Dim booking = app.Bookings.AddNew()
         booking.Type = BookingTypes.Accrual
@@ -140,7 +140,7 @@ Public Class ApiDataTests
     End Sub
 
     <Fact>
-    Public Sub A9_FibuConnectionsPerYearAndOptionsFromDefVer()
+    Public Sub FibuConnectionsPerYearAndOptionsFromDefVer()
         Dim app = NewClientAndYear()
         Dim connection = app.SelectedBusinessYear.FibuConnections.AddNew()
         connection.FibuType = FibuTypes.Topal
@@ -155,7 +155,7 @@ Public Class ApiDataTests
     End Sub
 
     <Fact>
-    Public Sub A10_SettingsFiltersAndNumberRangesAreSaved()
+    Public Sub SettingsFiltersAndNumberRangesAreSaved()
         Dim app = NewClientAndYear()
         app.Settings.AddOrUpdateValue("mirus_url", 0, 0, "http://localhost/a")
         app.Settings.AddOrUpdateValue("mirus_url", 0, 0, "http://localhost/b")
@@ -172,7 +172,7 @@ Public Class ApiDataTests
     End Sub
 
     <Fact>
-    Public Sub A19_LicenceRefusalStaysARefusal()
+    Public Sub LicenceRefusalStaysARefusal()
         Dim app = TestDatabase.NewApplication()
         Assert.Equal(CInt(Ixtelix.LicReader.ExecutionMode.InvalidLicense), app.ReadLicense())
         Assert.Equal("", app.LicensedCustomerName)
@@ -185,7 +185,7 @@ Public Class ApiDataTests
     End Sub
 
     <Fact>
-    Public Sub A20_ZipAndUnzipReplacingTheTarget()
+    Public Sub ZipAndUnzipReplacingTheTarget()
         Dim app = TestDatabase.NewApplication()
         Dim root = Path.Combine(Path.GetTempPath(), "obolus-zip-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Path.Combine(root, "src", "sub"))
@@ -199,7 +199,7 @@ Public Class ApiDataTests
     End Sub
 
     <Fact>
-    Public Sub A21_DisplayLanguageSetsTheCultures()
+    Public Sub DisplayLanguageSetsTheCultures()
         Dim app = TestDatabase.NewApplication()
         Dim culture = Thread.CurrentThread.CurrentCulture
         Dim uiCulture = Thread.CurrentThread.CurrentUICulture
@@ -217,7 +217,7 @@ Public Class ApiDataTests
     End Sub
 
     <Fact>
-    Public Sub A22_RawSqlAndDeleteRefData()
+    Public Sub RawSqlAndDeleteRefData()
         Dim app = NewClientAndYear()
         AddAccount(app, "4000", AccountTypes.CostType)
         Assert.Equal(1, OboDataSet.GetInstance.ExecuteNonQuery("UPDATE kos_kpl SET kkpl_bez = 'Material'"))

@@ -3,7 +3,7 @@ Imports Ixtelix.Obolus.Api
 Imports Ixtelix.Obolus.Api.UI
 
 ''' <summary>
-''' U1-U9: the Api.UI windows and dialogs on a client with the business year 2024, the cost types
+''' The Api.UI windows and dialogs on a client with the business year 2024, the cost types
 ''' 3000 and 4000, the cost centres 9210 and 9220 and the cost unit 9502.
 ''' </summary>
 <Collection("WinForms")>
@@ -73,7 +73,7 @@ Public Class ApiUITests
 
 #End Region
 
-#Region "U1-U3 bookings"
+#Region "Bookings"
 
     <Fact>
     Public Sub BookingsWindowSplitsNarrowsSearchesDeletesAndRaisesTheHostsEvents()
@@ -198,7 +198,7 @@ Public Class ApiUITests
 
 #End Region
 
-#Region "U4, U5 number ranges and cost-centre managers"
+#Region "Number ranges and cost-centre managers"
 
     <Fact>
     Public Sub NumberRangeDialogStoresANewStandardRangeThatStartsAtItsFirstNumber()
@@ -257,7 +257,7 @@ Public Class ApiUITests
 
 #End Region
 
-#Region "U6-U9 designs"
+#Region "Designs"
 
     Private Shared Function NewDesign(app As Ixtelix.Obolus.Api.Application) As Design
         Dim id = DirectCast(app, IApplication).CreateNewDesign("BAB 2024", DesignType.BabDesign, 1, "", False)

@@ -3,7 +3,7 @@ Imports Ixtelix.Obolus.Api
 Imports Ixtelix.Obolus.Controls
 
 ''' <summary>
-''' C1-C10: the controls of 009 on a shown form, handed the Application and its data as the host
+''' The controls of 009 on a shown form, handed the Application and its data as the host
 ''' does, on a client with the years 2024 and 2025 and a BAB design in each.
 ''' </summary>
 <Collection("WinForms")>
@@ -74,7 +74,7 @@ Public Class ControlsTests
 #Region "One test per job"
 
     <Fact>
-    Public Sub C1_ControlBabsSelectsABab()
+    Public Sub ControlBabsSelectsABab()
         Dim app = NewData()
         OnForm(New ControlBabs(), Sub(c)
                                        c.Babs = app.Babs
@@ -84,7 +84,7 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
-    Public Sub C2_ControlBabsDiffTabsRestoresBabsAcrossYearsWithPeriods()
+    Public Sub ControlBabsDiffTabsRestoresBabsAcrossYearsWithPeriods()
         Dim app = NewData()
         Dim plan = app.Babs(1)
         Dim doc = $"<BV s=""true"" k=""{plan.Key}"" p=""{CInt(Periods.Month02)}"" /></BS>"
@@ -109,7 +109,7 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
-    Public Sub C3_ControlDiffTabsRestoresNodesAndDifferences()
+    Public Sub ControlDiffTabsRestoresNodesAndDifferences()
         Dim app = NewData()
         Dim columns = app.Designs(0).Columns
         Dim saved As String = Nothing, savedDiff As String = Nothing
@@ -135,7 +135,7 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
-    Public Sub C4_ControlSelNodesKeepsTheOrderOfTheTotalsAndSkipsTheDiffEntries()
+    Public Sub ControlSelNodesKeepsTheOrderOfTheTotalsAndSkipsTheDiffEntries()
         Dim app = NewData()
         OnForm(New ControlSelNodes(), Sub(c)
                                           c.OboApp = app
@@ -149,7 +149,7 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
-    Public Sub C5_ControlDesignNodesSelectsInTheTreeAndInAFilteredFlatList()
+    Public Sub ControlDesignNodesSelectsInTheTreeAndInAFilteredFlatList()
         Dim app = NewData()
         Dim d = app.Designs(0)
         OnForm(New ControlDesignNodes(), Sub(c)
@@ -175,7 +175,7 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
-    Public Sub C6_ControlDesNodesFromToGivesTheRange()
+    Public Sub ControlDesNodesFromToGivesTheRange()
         Dim app = NewData()
         Dim rows = app.Designs(0).Rows
         OnForm(New ControlDesNodesFromTo(), Sub(c)
@@ -188,7 +188,7 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
-    Public Sub C7_ClientsYearsAndViewsAreChosen()
+    Public Sub ClientsYearsAndViewsAreChosen()
         Dim app = NewData()
         OnForm(New ControlClients(), Sub(c)
                                          c.Clients = app.Clients
@@ -208,7 +208,7 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
-    Public Sub C8_ControlPeriodsGivesTheSelectedPeriods()
+    Public Sub ControlPeriodsGivesTheSelectedPeriods()
         Dim calculated = Periods.Month01 Or Periods.Month02 Or Periods.Month03 Or Periods.Month04
         OnForm(New ControlPeriods(), Sub(c)
                                          c.Init(calculated, Periods.Month02 Or Periods.Month03, CtrlPeriodsMaskType.Checkboxes)
@@ -221,7 +221,7 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
-    Public Sub C9_UpdateAndErrorPanelsInCollapsibleSections()
+    Public Sub UpdateAndErrorPanelsInCollapsibleSections()
         Dim update As New ControlUpdate()
         Dim errorPanel As New ControlError()
         Dim fired = 0
@@ -239,7 +239,7 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
-    Public Sub C10_TextsAndDifferenceDefinitionsForTheHost()
+    Public Sub TextsAndDifferenceDefinitionsForTheHost()
         Dim resource = XlsResource.GetInstance()
         resource.Add("Titel", "Vergleich")
         Assert.Equal("Vergleich", resource("Titel"))

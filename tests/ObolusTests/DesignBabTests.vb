@@ -2,7 +2,7 @@ Imports System.Data
 Imports Ixtelix.Obolus.Api
 
 ''' <summary>
-''' A11-A18: designs, BABs, budgets and performance data, on a client with the business year 2024
+''' Designs, BABs, budgets and performance data, on a client with the business year 2024
 ''' and the accounts 4000, 3000 (cost types), 100, 200 (cost centres) and 900 (profit centre).
 ''' </summary>
 Public Class DesignBabTests
@@ -88,7 +88,7 @@ Public Class DesignBabTests
 #Region "One test per job"
 
     <Fact>
-    Public Sub A11_NewDesignGetsItsBaseTreeAndACopyIntoABudgetKeepsTheTreeButTheBookingColumns()
+    Public Sub NewDesignGetsItsBaseTreeAndACopyIntoABudgetKeepsTheTreeButTheBookingColumns()
         Dim app = NewYear()
         Dim source = NewDesign(app, "BAB", DesignType.BabDesign)
         Assert.Equal(-2, DirectCast(app, IApplication).CreateNewDesign("bab", DesignType.BabDesign, 0, "", False))
@@ -108,7 +108,7 @@ Public Class DesignBabTests
     End Sub
 
     <Fact>
-    Public Sub A12_NodesTotalsFormatsAndViewsAreStored()
+    Public Sub NodesTotalsFormatsAndViewsAreStored()
         Dim app = NewYear()
         Dim d = NewDesign(app, "BAB", DesignType.BabDesign)
         Dim total = CType(Design.CreateNode(d, "TK", "Total", d.FindNodeById("kar"), DesignNodeTypes.Total, DesignNodeSubTypes.Total).Object, Total)
@@ -144,7 +144,7 @@ Public Class DesignBabTests
     End Sub
 
     <Fact>
-    Public Sub A13_BabCellsReadBackAsTableAndArraysForCalculatedPeriodsOnly()
+    Public Sub BabCellsReadBackAsTableAndArraysForCalculatedPeriodsOnly()
         Dim app = NewYear()
         Dim bab = NewBab(NewDesign(app, "BAB", DesignType.BabDesign))
         SetCell(bab, "4000", "100", Periods.Month01, 100)
@@ -167,7 +167,7 @@ Public Class DesignBabTests
     End Sub
 
     <Fact>
-    Public Sub A14_CopyValuesToBudgetTakesTheCostTypeCellsMonthByMonth()
+    Public Sub CopyValuesToBudgetTakesTheCostTypeCellsMonthByMonth()
         Dim app = NewYear()
         Dim d = NewDesign(app, "BAB", DesignType.BabDesign)
         app = Reopen(app)
@@ -191,7 +191,7 @@ Public Class DesignBabTests
     End Sub
 
     <Fact>
-    Public Sub A15_BudgetValuesSpreadOverTheFinerPeriodsAndStayInStep()
+    Public Sub BudgetValuesSpreadOverTheFinerPeriodsAndStayInStep()
         Dim app = NewYear()
         Dim d = NewDesign(app, "Budget", DesignType.BudgetDesign)
         Dim cell = d.BudgetData.AddNew()
@@ -219,7 +219,7 @@ Public Class DesignBabTests
     End Sub
 
     <Fact>
-    Public Sub A16_PerformanceDataTypeKeepsItsAccountsAndNeedsANameAndAPeriod()
+    Public Sub PerformanceDataTypeKeepsItsAccountsAndNeedsANameAndAPeriod()
         Dim app = NewYear()
         Dim pfType = NewPFType(app, Periodicity.Quarterly, "100", "900")
         Assert.Equal({"100", "200", "900"}, pfType.AllAccountsForAssignment.Cast(Of Account)().Select(Function(a) a.Id).OrderBy(Function(id) id))
@@ -234,7 +234,7 @@ Public Class DesignBabTests
     End Sub
 
     <Fact>
-    Public Sub A17_EntriesAreSavedFromTheTableAndExcessEntriesAreRemoved()
+    Public Sub EntriesAreSavedFromTheTableAndExcessEntriesAreRemoved()
         Dim app = NewYear()
         Dim pfType = NewPFType(app, Periodicity.Quarterly, "100", "200")
         Assert.Equal(6, pfType.DataTableForEntries.Columns.Count)
@@ -252,7 +252,7 @@ Public Class DesignBabTests
     End Sub
 
     <Fact>
-    Public Sub A18_DistributionSpreadsEachEntryOverTheMonthsOfItsOwnPeriod()
+    Public Sub DistributionSpreadsEachEntryOverTheMonthsOfItsOwnPeriod()
         Dim app = NewYear()
         Dim d = NewDesign(app, "BAB", DesignType.BabDesign)
         Dim pfType = NewPFType(app, Periodicity.Quarterly, "100")

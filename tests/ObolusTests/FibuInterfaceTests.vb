@@ -76,7 +76,7 @@ Public Class FibuInterfaceTests
     End Function
 
     <Fact>
-    Public Sub F2_SetupConnectionStoresTheChosenClientAndYear()
+    Public Sub SetupConnectionStoresTheChosenClientAndYear()
         Dim folder As String = Nothing
         Dim app = NewApplication(folder)
         Dim handler As New FibuHandlerUI(app, app.GetFibuType())
@@ -102,7 +102,7 @@ Public Class FibuInterfaceTests
     End Sub
 
     <Fact>
-    Public Sub F1_InitializeReadsTheStoredConnectionAndTheBaseSettingsWin()
+    Public Sub InitializeReadsTheStoredConnectionAndTheBaseSettingsWin()
         Dim folder As String = Nothing
         Dim app = NewApplication(folder)
         AddYearConnection(app)
@@ -117,7 +117,7 @@ Public Class FibuInterfaceTests
     End Sub
 
     <Fact>
-    Public Sub F4_ImportAccountsAddsThenUpdatesById()
+    Public Sub ImportAccountsAddsThenUpdatesById()
         Dim folder As String = Nothing
         Dim app = NewApplication(folder)
         Dim handler As New FibuHandler(app, app.GetFibuType())
@@ -144,7 +144,7 @@ Public Class FibuInterfaceTests
     End Sub
 
     <Fact>
-    Public Sub F5_BookingsAreFoundAgainBySourceIdAndLine_DeletedLinesOnlyWhenImported()
+    Public Sub BookingsAreFoundAgainBySourceIdAndLine_DeletedLinesOnlyWhenImported()
         Dim folder As String = Nothing
         Dim app = NewApplication(folder)
         Dim handler As New FibuHandler(app, app.GetFibuType())
@@ -196,7 +196,7 @@ Public Class FibuInterfaceTests
     End Sub
 
     <Fact>
-    Public Sub F6_TheChartGoesUnderTheIncomeStatementAndTheCostCentresUnderKst()
+    Public Sub TheChartGoesUnderTheIncomeStatementAndTheCostCentresUnderKst()
         Dim folder As String = Nothing
         Dim app = NewApplication(folder)
         Dim handler As New FibuHandler(app, app.GetFibuType())

@@ -3,7 +3,7 @@ Imports Ixtelix.Obolus.Api
 Imports Ixtelix.Obolus.PerfData.UI
 
 ''' <summary>
-''' P1-P5. The licence stand-in refuses, so PerfData opens no form for editing; behind that gate
+''' The licence stand-in refuses, so PerfData opens no form for editing; behind that gate
 ''' the forms are created and filled as PerfData does once the licence has answered, and driven
 ''' as the user would.
 ''' </summary>
@@ -81,7 +81,7 @@ Public Class PerfDataTests
 #Region "Jobs"
 
     <Fact>
-    Public Sub P1_RefusedLicenceLeavesPerformanceDataClosed()
+    Public Sub RefusedLicenceLeavesPerformanceDataClosed()
         Dim app = NewApplication()
         app.ReadLicense()
         Dim perfData As New PerfData With {.Application = app}
@@ -92,7 +92,7 @@ Public Class PerfDataTests
     End Sub
 
     <Fact>
-    Public Sub P2_AccountIsRenamedInTheDetailsPanel()
+    Public Sub AccountIsRenamedInTheDetailsPanel()
         Dim app = NewApplication()
         Using form = NewAccountInformations(app)
             form.SelectAccountById = "500"
@@ -111,7 +111,7 @@ Public Class PerfDataTests
     End Sub
 
     <Fact>
-    Public Sub P3_EnteredValueIsSavedWhenTheTabChanges()
+    Public Sub EnteredValueIsSavedWhenTheTabChanges()
         Dim app = NewApplication()
         Using form = NewAccountInformations(app)
             form.TabControl1.SelectTab("tbPerfData")
@@ -129,7 +129,7 @@ Public Class PerfDataTests
     End Sub
 
     <Fact>
-    Public Sub P4_TypeIsAddedThroughTheListAndDeleted()
+    Public Sub TypeIsAddedThroughTheListAndDeleted()
         Dim app = NewApplication()
         Using list As New DataTypesList
             list.BindingSource = New BindingSource(app.PFTypes, Nothing)
@@ -149,7 +149,7 @@ Public Class PerfDataTests
     End Sub
 
     <Fact>
-    Public Sub P5_DataTypeFoundByIdGetsItsAccounts()
+    Public Sub DataTypeFoundByIdGetsItsAccounts()
         Dim app = NewApplication()
         Dim second = app.PFTypes.AddNew()
         second.Name = "Fläche" : second.Period = Periodicity.Year

@@ -3,7 +3,7 @@ Imports Ixtelix.Obolus.Api
 Imports Ixtelix.Obolus.Interface.Topal
 
 ''' <summary>
-''' The Topal import (T1-T3) against the Topal stand-in, each test on a fresh database with one
+''' The Topal import against the Topal stand-in, each test on a fresh database with one
 ''' client and the business year 2024, which the Topal year 102 of the data covers.
 ''' </summary>
 <Collection("WinForms")>
