@@ -102,7 +102,7 @@ Module Program
             Case "fibuchart" : Return InterfaceCommands.Chart(rest)
             Case "fibubudget" : Return InterfaceCommands.Budget(rest)
             Case Else
-                Console.WriteLine("unknown command: " & args(0))
+                Console.WriteLine("unknown command: " & args(at))
                 Return 1
         End Select
     End Function
