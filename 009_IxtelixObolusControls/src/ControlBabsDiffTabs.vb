@@ -657,19 +657,19 @@ Imports System.Resources
     <DebuggerHidden()>
     <SecurityPermission(SecurityAction.LinkDemand, Flags:=SecurityPermissionFlag.UnmanagedCode)>
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
-        ' &H7 is WM_SETFOCUS, so Enter is raised when the window receives focus.
-        If (m.Msg = &H7) Then
+        ' On WM_SETFOCUS Enter is raised when the window receives focus.
+        If (m.Msg = ActiveXControlHelpers.WM_SETFOCUS) Then
             OnEnter(New System.EventArgs)
-        ElseIf (m.Msg = &H210 AndAlso (m.WParam.ToInt32 = &H201 OrElse m.WParam.ToInt32 = &H204)) Then
+        ElseIf (m.Msg = ActiveXControlHelpers.WM_PARENTNOTIFY AndAlso (m.WParam.ToInt32 = ActiveXControlHelpers.WM_LBUTTONDOWN OrElse m.WParam.ToInt32 = ActiveXControlHelpers.WM_RBUTTONDOWN)) Then
             'if the WM_PARENTNOTIFY event is passed in the Lparam (WM_LBUTTONDONW or WM_RBUTTONDOWN)
             'and we do not 'ContainsFocus' then this event has not fired, fire it now
             If Not ContainsFocus Then
                 OnEnter(New System.EventArgs)
             End If
         End If
-        ' &H2 is WM_DESTROY. The control disposes itself when the host destroys its window. The
+        ' On WM_DESTROY the control disposes itself when the host destroys its window. The
         ' checks stop a second Dispose while it is already disposed or disposing.
-        If (m.Msg = &H2 AndAlso Not (IsDisposed OrElse Disposing)) Then
+        If (m.Msg = ActiveXControlHelpers.WM_DESTROY AndAlso Not (IsDisposed OrElse Disposing)) Then
             Dispose()
         End If
 

@@ -438,13 +438,13 @@ Partial Public Class ControlDesignNodes
     <SecurityPermission(SecurityAction.LinkDemand, Flags:=SecurityPermissionFlag.UnmanagedCode)>
     Protected Overrides Sub WndProc(ByRef m As Message)
         ' WM_SETFOCUS
-        If m.Msg = &H7 Then
+        If m.Msg = ActiveXControlHelpers.WM_SETFOCUS Then
             ' WM_SETFOCUS raises Enter directly, since a COM host does not raise it for the
             ' control.
             Me.OnEnter(New System.EventArgs())
-        ElseIf m.Msg = &H210 Then
+        ElseIf m.Msg = ActiveXControlHelpers.WM_PARENTNOTIFY Then
             ' WM_PARENTNOTIFY
-            If ((m.WParam.ToInt32() = &H201) OrElse (m.WParam.ToInt32() = &H204)) Then
+            If ((m.WParam.ToInt32() = ActiveXControlHelpers.WM_LBUTTONDOWN) OrElse (m.WParam.ToInt32() = ActiveXControlHelpers.WM_RBUTTONDOWN)) Then
                 ' WM_LBUTTONDOWN OrElse WM_RBUTTONDOWN 
                 If Me.ContainsFocus Then
                     ' A click inside a control that already holds focus is passed straight on
@@ -453,7 +453,7 @@ Partial Public Class ControlDesignNodes
                 End If
                 Me.OnEnter(New System.EventArgs())
             End If
-        ElseIf m.Msg = &H2 Then
+        ElseIf m.Msg = ActiveXControlHelpers.WM_DESTROY Then
             ' WM_DESTROY
             If (Not Me.IsDisposed AndAlso Not Me.Disposing) Then
                 ' When the host destroys the window, the control is disposed unless disposal is

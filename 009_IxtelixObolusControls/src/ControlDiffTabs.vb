@@ -682,14 +682,14 @@ End Sub
 <System.Security.Permissions.SecurityPermission(System.Security.Permissions.SecurityAction.LinkDemand, UnmanagedCode:=True), System.Diagnostics.DebuggerHidden()>
 Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
   Const WM_SETFOCUS As Integer = 7
-  Const WM_MOUSEACTIVATE As Integer = 528
-  Const WM_MOUSELEFTBUTTON As Integer = 513
-  Const WM_MOUSEMIDDLEBUTTON As Integer = 516
+  Const WM_PARENTNOTIFY As Integer = 528
+  Const WM_LBUTTONDOWN As Integer = 513
+  Const WM_RBUTTONDOWN As Integer = 516
   Const WM_DESTROY As Integer = 2
 
   If m.Msg = WM_SETFOCUS Then
     Me.OnEnter(New EventArgs())
-  ElseIf m.Msg = WM_MOUSEACTIVATE AndAlso (m.WParam.ToInt32() = WM_MOUSELEFTBUTTON OrElse m.WParam.ToInt32() = WM_MOUSEMIDDLEBUTTON) Then
+  ElseIf m.Msg = WM_PARENTNOTIFY AndAlso (m.WParam.ToInt32() = WM_LBUTTONDOWN OrElse m.WParam.ToInt32() = WM_RBUTTONDOWN) Then
     If Me.ContainsFocus = False Then
       Me.OnEnter(New EventArgs())
     End If

@@ -227,19 +227,19 @@ Public Class ControlError
     <SecurityPermission(SecurityAction.LinkDemand, Flags:=SecurityPermissionFlag.UnmanagedCode)>
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         ' WM_SETFOCUS means focus has arrived, so it is treated as entering the control.
-        If m.Msg = &H7 Then
+        If m.Msg = ActiveXControlHelpers.WM_SETFOCUS Then
             OnEnter(New System.EventArgs)
-        ElseIf m.Msg = &H210 Then
+        ElseIf m.Msg = ActiveXControlHelpers.WM_PARENTNOTIFY Then
             ' WM_PARENTNOTIFY for a left or right button press on a child raises Enter only when
             ' focus is not already inside.
-            If m.WParam.ToInt32 = &H201 OrElse m.WParam.ToInt32 = &H204 Then
+            If m.WParam.ToInt32 = ActiveXControlHelpers.WM_LBUTTONDOWN OrElse m.WParam.ToInt32 = ActiveXControlHelpers.WM_RBUTTONDOWN Then
                 If Me.ContainsFocus Then
                     'Control contains focus do nothing 
                 ElseIf Not Me.ContainsFocus Then
                     OnEnter(New System.EventArgs)
                 End If
             End If
-        ElseIf m.Msg = &H2 Then
+        ElseIf m.Msg = ActiveXControlHelpers.WM_DESTROY Then
             ' WM_DESTROY disposes the control once when the host destroys the window, and these
             ' checks stop a second dispose during disposal.
             If Not Me.IsDisposed AndAlso Not Disposing Then

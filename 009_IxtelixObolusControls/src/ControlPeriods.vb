@@ -806,18 +806,18 @@ Public Class ControlPeriods
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         ' Get the WM_SETFOCUS message when the control receives the focus from the container.
         ' This is not the only way to obtain the focus in ActiveX containers.
-        If m.Msg = &H7 Then
+        If m.Msg = ActiveXControlHelpers.WM_SETFOCUS Then
             Me.OnEnter(New EventArgs())
         Else
 
             ' Process WM_PARENTNOTIFY to detect WM_LBUTTONDOWN / WM_RBUTTONDOWN and raise Enter
             ' when the control did not have the focus yet.
-            If m.Msg = &H210 AndAlso (m.WParam.ToInt32 = &H201 OrElse m.WParam.ToInt32 = &H204) AndAlso Me.ContainsFocus = False Then
+            If m.Msg = ActiveXControlHelpers.WM_PARENTNOTIFY AndAlso (m.WParam.ToInt32 = ActiveXControlHelpers.WM_LBUTTONDOWN OrElse m.WParam.ToInt32 = ActiveXControlHelpers.WM_RBUTTONDOWN) AndAlso Me.ContainsFocus = False Then
                 Me.OnEnter(New EventArgs())
             Else
                 ' In general, we should not do this, but avoid some crashes when the parent is a
                 ' Windows Form/container with a UserControl that attempts to draw.
-                If m.Msg = &H2 AndAlso IsDisposed = False AndAlso Disposing = False Then
+                If m.Msg = ActiveXControlHelpers.WM_DESTROY AndAlso IsDisposed = False AndAlso Disposing = False Then
                     MyBase.Dispose()
                 End If
             End If

@@ -457,18 +457,18 @@ Partial Public Class ControlSelNodes
 
     <SecurityPermission(SecurityAction.LinkDemand, UnmanagedCode:=True)>
     Protected Overrides Sub WndProc(ByRef m As Message)
-        If m.Msg = 7 Then ' WM_SETFOCUS
+        If m.Msg = ActiveXControlHelpers.WM_SETFOCUS Then
             ' Raises Enter when the control's window gets focus.
             MyBase.OnEnter(New EventArgs)
-        ElseIf m.Msg = 528 Then ' WM_PARENTNOTIFY
-            If m.WParam.ToInt32 = 513 OrElse m.WParam.ToInt32 = 516 Then ' WM_LBUTTONDOWN, WM_RBUTTONDOWN
+        ElseIf m.Msg = ActiveXControlHelpers.WM_PARENTNOTIFY Then
+            If m.WParam.ToInt32 = ActiveXControlHelpers.WM_LBUTTONDOWN OrElse m.WParam.ToInt32 = ActiveXControlHelpers.WM_RBUTTONDOWN Then
                 If ContainsFocus = False Then
                     ' A mouse click on a child while focus is outside the control counts as
                     ' entering it.
                     MyBase.OnEnter(New EventArgs)
                 End If
             End If
-        ElseIf m.Msg = 2 Then ' WM_DESTROY
+        ElseIf m.Msg = ActiveXControlHelpers.WM_DESTROY Then
             ' The guards keep Dispose from running twice or from inside an ongoing dispose.
             If Not IsDisposed AndAlso Not Disposing Then
                 Dispose()

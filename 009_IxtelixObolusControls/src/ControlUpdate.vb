@@ -359,17 +359,17 @@ Public Class ControlUpdate
     <System.Security.Permissions.SecurityPermission(System.Security.Permissions.SecurityAction.LinkDemand, Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)>
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         'Handle focus with mouse clicks.
-        If (m.Msg = 7) Then
+        If (m.Msg = ActiveXControlHelpers.WM_SETFOCUS) Then
             ' WM_SETFOCUS raises Enter, because the host may give focus without the usual WinForms
             ' path.
             Me.OnEnter(New System.EventArgs)
-        ElseIf (m.Msg = &H210) Then
+        ElseIf (m.Msg = ActiveXControlHelpers.WM_PARENTNOTIFY) Then
             ' WM_PARENTNOTIFY with a left or right button press on a child raises Enter, but only
             ' if focus is not already inside the control.
-            If (m.WParam.ToInt32 = &H201) OrElse (m.WParam.ToInt32 = &H204) Then
+            If (m.WParam.ToInt32 = ActiveXControlHelpers.WM_LBUTTONDOWN) OrElse (m.WParam.ToInt32 = ActiveXControlHelpers.WM_RBUTTONDOWN) Then
                 If Not Me.ContainsFocus Then Me.OnEnter(New System.EventArgs)
             End If
-        ElseIf (m.Msg = 2) Then 'Handle destroy
+        ElseIf (m.Msg = ActiveXControlHelpers.WM_DESTROY) Then
             ' On WM_DESTROY the control disposes itself. The guard stops a second dispose when
             ' destruction comes from Dispose itself.
             If Not (Me.IsDisposed OrElse Me.Disposing) Then
