@@ -97,7 +97,7 @@ Public Class FibuConnectionManagerWindow
 
 #Region "EventHandlers"
 
-   Private Sub KontenplanForm_Initialized(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Initialized
+   Private Sub FibuConnectionManagerWindow_Initialized(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Initialized
       If Not ComponentModel.DesignerProperties.GetIsInDesignMode(Me) Then
          control.Focus()
          WinStateSaver.Current.GetWindowSizeAndPosition(Me)

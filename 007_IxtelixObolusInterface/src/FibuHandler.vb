@@ -190,8 +190,8 @@ Public Class FibuHandler
 	Private Function ImportAccount(importData As IEnumerable(Of Api.Account), ByRef obolusData As Api.Accounts, activate As Boolean) As Integer()
 		If importData Is Nothing Then Return Nothing
 
-		Dim countPostings As Integer = 0
-		Dim counNewPostings As Integer = 0
+		Dim insertedCount As Integer = 0
+		Dim updatedCount As Integer = 0
 
 		obolusData.RaiseListChangedEvents = False
 
@@ -223,7 +223,7 @@ Public Class FibuHandler
 					dbRow.EndEdit()
 					dbRow.RaiseChangeEvents = True
 
-					counNewPostings += 1
+					updatedCount += 1
 				Else
 					Dim dbRow = obolusData.AddNew()
 
@@ -247,7 +247,7 @@ Public Class FibuHandler
 
 					dbRow.EndEdit()
 
-					countPostings += 1
+					insertedCount += 1
 				End If
 			End If
 		Next
@@ -255,13 +255,13 @@ Public Class FibuHandler
 		obolusData.Save(False)
 		obolusData.RaiseListChangedEvents = True
 
-		ImportAccount = New Integer() {countPostings, counNewPostings}
+		ImportAccount = New Integer() {insertedCount, updatedCount}
 	End Function
 
 	Public Function ImportBuchungen() As Integer()
 		Dim buchungen = Denormalizer.GetBuchungen(_app.Accounts)
-		Dim counteIgnoredePostings As Integer = 0
-		Dim countePostings As Integer = 0
+		Dim ignoredCount As Integer = 0
+		Dim addedCount As Integer = 0
 
 		' Nothing signals that no bookings were fetched; the wait cursor is cleared here
 		' before returning.
@@ -280,7 +280,7 @@ Public Class FibuHandler
 		For Each buchung As Api.Booking In buchungen
 			_app.Bookings.Add(buchung)
 
-			countePostings += 1
+			addedCount += 1
 		Next
 		_app.Bookings.EndBulkImport(False)
 
@@ -288,9 +288,9 @@ Public Class FibuHandler
 		_app.Bookings.RaiseListChangedEvents = True
 		_app.Bookings.Refresh()
 
-		counteIgnoredePostings = buchungen.Count - countePostings
+		ignoredCount = buchungen.Count - addedCount
 
-		Return New Integer() {countePostings, counteIgnoredePostings}
+		Return New Integer() {addedCount, ignoredCount}
 	End Function
 
 	''' <summary>

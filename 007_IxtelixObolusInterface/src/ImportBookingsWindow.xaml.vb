@@ -101,7 +101,7 @@ Public Class ImportBookingsWindow
       Dim text As String
       ' A full import returns {imported, already present}, and a changes-only import returns
       ' {imported, updated, deleted}. For example, {5, 0} gives "5 Buchungen importiert."
-      Dim total As Integer = summary(0)
+      Dim imported As Integer = summary(0)
       Dim exists As Integer = summary(1)
       If maxUpdate Then
          text = BasicUtility.FormatString("{0} Buchungen importiert." & "\n" &
@@ -110,11 +110,11 @@ Public Class ImportBookingsWindow
                                           summary(0), summary(1), summary(2))
       Else
          If exists = 0 Then
-            text = $"{total} Buchungen importiert."
+            text = $"{imported} Buchungen importiert."
          Else
             text = BasicUtility.FormatString("{0} Buchungen importiert." & " \n" &
                                              "{1} Buchungen schon vorhanden.",
-                                             total, exists)
+                                             imported, exists)
          End If
 
       End If
@@ -143,7 +143,7 @@ Public Class ImportBookingsWindow
     
 #Region "EventHandlers"
 
-   Private Sub KontenplanForm_Initialized(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Initialized
+   Private Sub ImportBookingsWindow_Initialized(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Initialized
       If Not ComponentModel.DesignerProperties.GetIsInDesignMode(Me) Then
          WinStateSaver.Current.GetWindowSizeAndPosition(Me)
          AddHandler Me.Closing, Sub() WinStateSaver.Current.SetWindowSizeAndPosition(Me)

@@ -132,16 +132,16 @@ Public Class ObolusInterface
 		End If
 
 		Dim newCount = result(0)
-		Dim updatedCount = result(1)
+		Dim existingCount = result(1)
 		Dim text As String
 		If useLimit Then
 			text = BasicUtility.FormatString("{0} Buchungen importiert.\n{1} Buchungen aktualisiert.\n{2} Buchungen gelöscht.", result(0), result(1), result(2))
 		Else
 			' In a full import, result(1) counts bookings that already existed, not updated ones.
-			If updatedCount = 0 Then
+			If existingCount = 0 Then
 				text = $"{newCount} Buchungen importiert."
 			Else
-				text = BasicUtility.FormatString("{0} Buchungen importiert. \n{1} Buchungen schon vorhanden.", newCount, updatedCount)
+				text = BasicUtility.FormatString("{0} Buchungen importiert. \n{1} Buchungen schon vorhanden.", newCount, existingCount)
 			End If
 		End If
 
