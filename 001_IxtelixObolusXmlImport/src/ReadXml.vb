@@ -313,7 +313,7 @@ Public Class ReadXml
                             contImportBooking = contImportBooking + 1
                             Console.WriteLine("****************************************************************************************************************Si")
                             Dim booking As Booking = DirectCast(bookings.AddNew, Booking)
-                            booking.Type = 1
+                            booking.Type = BookingTypes.Fibu
                             booking.DocumentNumber = Utils.CastDocumentNumber(bookingImport.DocumentNumber)
                             booking.DocumentNrAsStr = Utils.CastDocumentNumber(bookingImport.DocumentNumber).ToString
                             ' CSng parses with the current culture and stores a Single, which
@@ -504,17 +504,17 @@ Public Class ReadXml
                             stockAccount.Id = account.Id
                             stockAccount.Name = account.Name
                             stockAccount.Description = String.Format("{0} {1}", account.Text1, account.Text2)
-                            stockAccount.Type = 2
-                            stockAccount.TransferCode = 1
+                            stockAccount.Type = AccountTypes.CostType
+                            stockAccount.TransferCode = TransferCodes.TaxCodeExport
                             Select Case account.ClassificationArea
                                 Case "A"
                                 Case "B"
                                 Case "C"
-                                    ' Sub types 8 and 16 are the ones ValidationBooking accepts,
+                                    ' The expense and revenue cost types are the sub types ValidationBooking accepts,
                                     ' so only C and D cost types can receive bookings.
-                                    stockAccount.SubType = 8
+                                    stockAccount.SubType = AccountSubTypes.ExpenseCostType
                                 Case "D"
-                                    stockAccount.SubType = 16
+                                    stockAccount.SubType = AccountSubTypes.RevenueCostType
                                 Case "E"
                                 Case Else
                             End Select
@@ -522,17 +522,17 @@ Public Class ReadXml
                             stockAccount.Id = account.Id
                             stockAccount.Name = account.Name
                             stockAccount.Description = String.Format("{0} {1}", account.Text1, account.Text2)
-                            stockAccount.TransferCode = 1
-                            ' CostCentreType "0" gives Type 1 with SubType 2, and "1" gives Type 4
-                            ' with SubType 0. Any other value keeps whatever Type and SubType
+                            stockAccount.TransferCode = TransferCodes.TaxCodeExport
+                            ' CostCentreType "0" gives a primary cost centre, and "1" a profit centre
+                            ' without sub type. Any other value keeps whatever Type and SubType
                             ' AddNew set.
                             If account.CostCentreType.Equals("0") Then
-                                stockAccount.Type = 1
-                                stockAccount.SubType = 2
+                                stockAccount.Type = AccountTypes.CostCenter
+                                stockAccount.SubType = AccountSubTypes.PrimaryCostCenter
                             End If
                             If account.CostCentreType.Equals("1") Then
-                                stockAccount.Type = 4
-                                stockAccount.SubType = 0
+                                stockAccount.Type = AccountTypes.ProfitCenter
+                                stockAccount.SubType = AccountSubTypes.None
                             End If
                     End Select
                 End If
@@ -598,7 +598,7 @@ Public Class ReadXml
         If checkAccount Is Nothing Then
             Return False
         Else
-            If checkAccount.SubType.Equals(CType(8, AccountSubTypes)) OrElse checkAccount.SubType.Equals(CType(16, AccountSubTypes)) Then
+            If checkAccount.SubType.Equals(AccountSubTypes.ExpenseCostType) OrElse checkAccount.SubType.Equals(AccountSubTypes.RevenueCostType) Then
                 Return True
             End If
         End If

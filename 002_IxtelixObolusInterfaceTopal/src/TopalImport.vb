@@ -884,16 +884,16 @@ Public Class TopalImport
                 Me.status.Value = 0
 
                 Dim mainAreaCount = (From p In topalNodes
-                                     Where p.Type = 2 And Not p.AccountArea.BalanceOrNominal).Count()
+                                     Where p.Type = COATreeViewType.MainArea And Not p.AccountArea.BalanceOrNominal).Count()
 
                 Dim subAreaCount = (From p In topalNodes
-                                    Where (p.Type = 1 Or p.Type = 5) And (p.Account Is Nothing OrElse Not p.Account.IsInactiv) And Not p.AccountArea.BalanceOrNominal).Count()
+                                    Where (p.Type = COATreeViewType.AccountCounted Or p.Type = COATreeViewType.AccountMandant) And (p.Account Is Nothing OrElse Not p.Account.IsInactiv) And Not p.AccountArea.BalanceOrNominal).Count()
 
                 Dim items = From p In topalNodes
-                                 Where ((p.Type <> 1 And p.Type <> 5) And Not p.AccountArea.BalanceOrNominal)
+                                 Where ((p.Type <> COATreeViewType.AccountCounted And p.Type <> COATreeViewType.AccountMandant) And Not p.AccountArea.BalanceOrNominal)
 
                 Dim items1 = From p In topalNodes
-                             Where (p.Type <> 2) And (p.Account Is Nothing OrElse Not p.Account.IsInactiv) And Not p.AccountArea.BalanceOrNominal
+                             Where (p.Type <> COATreeViewType.MainArea) And (p.Account Is Nothing OrElse Not p.Account.IsInactiv) And Not p.AccountArea.BalanceOrNominal
 
                 Dim hauptbereich As COATreeView
                 Dim haupt As Ixtelix.Obolus.Api.DesignNode
@@ -921,9 +921,9 @@ Public Class TopalImport
                         AddOboTopalReference(hauptbereich.Code & "-1", haupt)
 
                         ' The LINQ queries are lazy, so reassigning items changes what the
-                        ' loop below iterates. From here on it yields only type 2 nodes.
+                        ' loop below iterates. From here on it yields only main-area nodes.
                         items = From p In topalNodes
-                                Where (p.Type = 2 And Not p.AccountArea.BalanceOrNominal)
+                                Where (p.Type = COATreeViewType.MainArea And Not p.AccountArea.BalanceOrNominal)
 
                         For Each tNode As COATreeView In items1
                             Me.status.Value += 1

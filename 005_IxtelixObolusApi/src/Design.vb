@@ -828,7 +828,7 @@ Public Class Design
 			Throw New ArgumentException("Ein Design mit dem Namen """ & newName & """ ist breits vorhanden!", NameOf(newName))
 		End If
 
-		If designType = 0 Then
+		If designType = DesignType.None Then
 			Throw New ArgumentException("Sie müssen einen Designtyp angeben!", NameOf(designType))
 		End If
 

@@ -45,7 +45,7 @@ Public Class MethodTimeWindow
     <ComponentModel.DisplayName("Key")>
     <ComponentModel.Description("Feld: kzei_key. 1_17_1_M77_21")>
     <Display(AutoGenerateField:=True, AutoGenerateFilter:=True)>
-    <EntityMemberMetadata(FieldName:="kzei_key", Usage:=CType(0, Usage), MaxLength:=50)>
+    <EntityMemberMetadata(FieldName:="kzei_key", Usage:=Usage.None, MaxLength:=50)>
     <Editable(True)>
     <Browsable(True)>
     Public ReadOnly Property Key As String Implements IMethodTimeWindow.Key
@@ -59,7 +59,7 @@ Public Class MethodTimeWindow
     <DisplayName("Zeitfenster-Nummer")>
     <ComponentModel.Description("Feld: kzei_zei. 21")>
     <Display(AutoGenerateField:=True, AutoGenerateFilter:=True)>
-    <EntityMemberMetadata(FieldName:="kzei_zei", Usage:=CType(0, Usage), IsPrimaryKey:=True, IsUnique:=True)>
+    <EntityMemberMetadata(FieldName:="kzei_zei", Usage:=Usage.None, IsPrimaryKey:=True, IsUnique:=True)>
     <Editable(True)>
     <Browsable(True)>
     Public ReadOnly Property Id As Integer Implements IMethodTimeWindow.Id
@@ -72,7 +72,7 @@ Public Class MethodTimeWindow
     <DisplayName("Methode")>
     <ComponentModel.Description("Feld: kzei_met. M77")>
     <Display(AutoGenerateField:=True, AutoGenerateFilter:=True)>
-    <EntityMemberMetadata(FieldName:="kzei_met", Usage:=CType(0, Usage), MaxLength:=20)>
+    <EntityMemberMetadata(FieldName:="kzei_met", Usage:=Usage.None, MaxLength:=20)>
     <Editable(True)>
     <Browsable(True)>
     Public Property MetId As String Implements IMethodTimeWindow.MetId
@@ -89,7 +89,7 @@ Public Class MethodTimeWindow
     <DisplayName("Monat von")>
     <ComponentModel.Description("Feld: kzei_von. 2")>
     <Display(AutoGenerateField:=True, AutoGenerateFilter:=True)>
-    <EntityMemberMetadata(FieldName:="kzei_von", Usage:=CType(0, Usage))>
+    <EntityMemberMetadata(FieldName:="kzei_von", Usage:=Usage.None)>
     <Editable(True)>
     <Browsable(True)>
     Public Property MonthFrom As Integer Implements IMethodTimeWindow.MonthFrom
@@ -106,7 +106,7 @@ Public Class MethodTimeWindow
     <DisplayName("Monat bis")>
     <ComponentModel.Description("Feld: kzei_bis. 5")>
     <Display(AutoGenerateField:=True, AutoGenerateFilter:=True)>
-    <EntityMemberMetadata(FieldName:="kzei_bis", Usage:=CType(0, Usage))>
+    <EntityMemberMetadata(FieldName:="kzei_bis", Usage:=Usage.None)>
     <Editable(True)>
     <Browsable(True)>
     Public Property MonthTo As Integer Implements IMethodTimeWindow.MonthTo

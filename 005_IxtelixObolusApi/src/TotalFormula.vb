@@ -141,7 +141,7 @@ Public Class TotalFormula
         <ComponentModel.DisplayName("Key")>
         <ComponentModel.Description("Feld: etfo_key. 1_17_1_5_tot4")>
         <Display(AutoGenerateField:=True, AutoGenerateFilter:=True)>
-        <EntityMemberMetadata(FieldName:="etfo_key", Usage:=CType(0, Usage), MaxLength:=50)>
+        <EntityMemberMetadata(FieldName:="etfo_key", Usage:=Usage.None, MaxLength:=50)>
         <Editable(True)>
         <Browsable(True)>
         Public ReadOnly Property Key As String Implements ITotalFormula.Key
@@ -155,7 +155,7 @@ Public Class TotalFormula
         <DisplayName("Design")>
         <ComponentModel.Description("Feld: etfo_tit. 5")>
         <Display(AutoGenerateField:=True, AutoGenerateFilter:=True)>
-        <EntityMemberMetadata(FieldName:="etfo_tit", Usage:=CType(0, Usage), IsPrimaryKey:=True, IsUnique:=True)>
+        <EntityMemberMetadata(FieldName:="etfo_tit", Usage:=Usage.None, IsPrimaryKey:=True, IsUnique:=True)>
         <Editable(True)>
         <Browsable(True)>
         Public Property DesignId As Integer Implements ITotalFormula.DesignId
@@ -170,7 +170,7 @@ Public Class TotalFormula
     <DisplayName("Konto")>
     <ComponentModel.Description("Feld: etfo_kto. tot4")>
     <Display(AutoGenerateField:=True, AutoGenerateFilter:=True)>
-    <EntityMemberMetadata(FieldName:="etfo_kto", Usage:=CType(0, Usage), MaxLength:=20, IsPrimaryKey:=True, IsUnique:=True)>
+    <EntityMemberMetadata(FieldName:="etfo_kto", Usage:=Usage.None, MaxLength:=20, IsPrimaryKey:=True, IsUnique:=True)>
     <Editable(True)>
     <Browsable(True)>
     Public Property TotalId As String Implements ITotalFormula.TotalId
@@ -186,7 +186,7 @@ Public Class TotalFormula
     <DisplayName("Formel")>
     <ComponentModel.Description("Feld: etfo_formula. Gesamte Formel")>
     <Display(AutoGenerateField:=True, AutoGenerateFilter:=True)>
-    <EntityMemberMetadata(FieldName:="etfo_formula", Usage:=CType(0, Usage), MaxLength:=2000)>
+    <EntityMemberMetadata(FieldName:="etfo_formula", Usage:=Usage.None, MaxLength:=2000)>
     <Editable(True)>
     <Browsable(True)>
     Public Property Formula As String Implements ITotalFormula.Formula
@@ -201,7 +201,7 @@ Public Class TotalFormula
     <DisplayName("0 =Wertsummieren / 1 = Als Kennwert behandeln")>
     <ComponentModel.Description("Feld: etfo_flag")>
     <Display(AutoGenerateField:=True, AutoGenerateFilter:=True)>
-    <EntityMemberMetadata(FieldName:="etfo_flag", Usage:=CType(0, Usage))>
+    <EntityMemberMetadata(FieldName:="etfo_flag", Usage:=Usage.None)>
     <Editable(True)>
     <Browsable(True)>
     Public Property IsCharacteristicValue As Boolean Implements ITotalFormula.IsCharacteristicValue

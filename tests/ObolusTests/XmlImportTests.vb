@@ -85,10 +85,10 @@ Public Class XmlImportTests
         Dim material = app.Accounts.ItemById("4000")
         Assert.Equal("Materialaufwand", material.Name)
         Assert.Equal("Material Einkauf", material.Description)
-        Assert.Equal(8, CInt(material.SubType))
-        Assert.Equal(16, CInt(app.Accounts.ItemById("3000").SubType))
-        Assert.Equal(1, CInt(app.Accounts.ItemById("100").Type))
-        Assert.Equal(4, CInt(app.Accounts.ItemById("900").Type))
+        Assert.Equal(AccountSubTypes.ExpenseCostType, material.SubType)
+        Assert.Equal(AccountSubTypes.RevenueCostType, app.Accounts.ItemById("3000").SubType)
+        Assert.Equal(AccountTypes.CostCenter, app.Accounts.ItemById("100").Type)
+        Assert.Equal(AccountTypes.ProfitCenter, app.Accounts.ItemById("900").Type)
     End Sub
 
     <Fact>
