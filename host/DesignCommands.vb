@@ -162,7 +162,7 @@ Module DesignCommands
             cell.Row = GetNode(bab.Design, args(1))
             cell.Column = GetNode(bab.Design, args(2))
         End If
-        cell.Value(ParseEnum(Of Periods)(args(3))) = CDbl(Val(args(4)))
+        cell.Value(ParseEnum(Of Periods)(args(3))) = Val(args(4))
         cell.EndEdit()
         Console.WriteLine("saved: " & bab.BabData.Save(False) & " " & bab.BabData.FirstError)
         PrintCell(cell)
@@ -235,7 +235,7 @@ Module DesignCommands
             cell.Row = GetNode(d, args(1))
             cell.Column = GetNode(d, args(2))
         End If
-        cell.Value(ParseEnum(Of Periods)(args(3))) = CDbl(Val(args(4)))
+        cell.Value(ParseEnum(Of Periods)(args(3))) = Val(args(4))
         cell.EndEdit()
         Console.WriteLine("saved: " & d.BudgetData.Save(False) & " " & d.BudgetData.FirstError)
         PrintBudget(d)
@@ -292,7 +292,7 @@ Module DesignCommands
             Dim row = table.Rows.Cast(Of DataRow)().First(Function(r) CStr(r(0)) = pair(0))
             Dim values = pair(1).Split(","c)
             For i = 0 To values.Length - 1
-                row(i + 2) = If(values(i) = "", CObj(DBNull.Value), CDbl(Val(values(i))))
+                row(i + 2) = If(values(i) = "", CObj(DBNull.Value), Val(values(i)))
             Next
         Next
         If args.Length > 1 Then Console.WriteLine("saved: " & pfType.SaveTableWithEntriesForDataGridView())

@@ -312,7 +312,7 @@ Public Class ReadXml
                         If Me.ValidationBooking(bookingImport.CostTypeId) Then
                             contImportBooking = contImportBooking + 1
                             Console.WriteLine("****************************************************************************************************************Si")
-                            Dim booking As Booking = DirectCast(bookings.AddNew, Booking)
+                            Dim booking As Booking = bookings.AddNew
                             booking.Type = BookingTypes.Fibu
                             booking.DocumentNumber = Utils.CastDocumentNumber(bookingImport.DocumentNumber)
                             booking.DocumentNrAsStr = Utils.CastDocumentNumber(bookingImport.DocumentNumber).ToString
@@ -496,7 +496,7 @@ Public Class ReadXml
                         AddTextToFile(pathLogFile, String.Format("{0} -> Account exists, not imported", account.ToString))
                     End If
                 Else
-                    Dim stockAccount As Account = DirectCast(accounts.AddNew, Account)
+                    Dim stockAccount As Account = accounts.AddNew
                     contImportAccount = contImportAccount + 1
                     AddTextToFile(pathLogFile, String.Format("({0}) | {1} | {2} | {3} |", contAccountNumber, account.Id, account.Name, account.TypeAccountImport))
                     Select Case account.TypeAccountImport

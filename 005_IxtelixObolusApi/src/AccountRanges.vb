@@ -197,7 +197,7 @@ Public Class AccountRange
     <Browsable(True)>
     Public Property SubType() As AccountSubTypes Implements IAccountRange.SubType
         Get
-            Return CType(GetRowValue(Of AccountSubTypes)("SubType", AccountSubTypes.None), AccountSubTypes)
+            Return GetRowValue(Of AccountSubTypes)("SubType", AccountSubTypes.None)
         End Get
         Set(ByVal value As AccountSubTypes)
             SetRowValue(Of AccountSubTypes)("SubType", value)

@@ -284,7 +284,7 @@ Public Class Account
     Public Property SubType() As AccountSubTypes Implements IAccount.SubType
         Get
             ' An empty column reads as AccountSubTypes.None.
-            Return CType(GetRowValue(Of AccountSubTypes)("SubType", AccountSubTypes.None), AccountSubTypes)
+            Return GetRowValue(Of AccountSubTypes)("SubType", AccountSubTypes.None)
         End Get
         Set(ByVal value As AccountSubTypes)
             SetRowValue(Of AccountSubTypes)("SubType", value)

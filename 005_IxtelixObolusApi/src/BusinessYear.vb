@@ -285,13 +285,13 @@ Public Class BusinessYear
     Public ReadOnly Property Key() As String Implements IBusinessYear.Key
         Get
             ' Reads "" when the column holds no value.
-            Return DirectCast(GetRowValue(Of String)("Key", ""), String)
+            Return GetRowValue(Of String)("Key", "")
         End Get
     End Property
 
     Public ReadOnly Property Id() As Integer Implements IBusinessYear.Id
         Get
-            Return DirectCast(GetRowValue(Of Integer)("Id", 0), Integer)
+            Return GetRowValue(Of Integer)("Id", 0)
         End Get
     End Property
 
@@ -299,7 +299,7 @@ Public Class BusinessYear
         Get
             ' Reads 1 Jan 1900 when the column holds no value. All period arithmetic below
             ' then runs from that date.
-            Return DirectCast(GetRowValue(Of Date)("Beginning", New Date(1900, 1, 1, 0, 0, 0)), Date)
+            Return GetRowValue(Of Date)("Beginning", New Date(1900, 1, 1, 0, 0, 0))
         End Get
         'DateKeep
         Set(ByVal Value As Date)
@@ -309,7 +309,7 @@ Public Class BusinessYear
 
     Public Property Ending() As Date Implements IBusinessYear.Ending
         Get
-            Return DirectCast(GetRowValue(Of Date)("Ending", New Date(1900, 1, 1, 0, 0, 0)), Date)
+            Return GetRowValue(Of Date)("Ending", New Date(1900, 1, 1, 0, 0, 0))
         End Get
         'DateKeep
         Set(ByVal Value As Date)
@@ -319,7 +319,7 @@ Public Class BusinessYear
 
     Public Property LastDateImportBookings() As Date Implements IBusinessYear.LastDateImportBookings
         Get
-            Return DirectCast(GetRowValue(Of Date)("LastDateImportBookings", New Date(1900, 1, 1, 0, 0, 0)), Date)
+            Return GetRowValue(Of Date)("LastDateImportBookings", New Date(1900, 1, 1, 0, 0, 0))
         End Get
         'DateKeep
         Set(ByVal Value As Date)

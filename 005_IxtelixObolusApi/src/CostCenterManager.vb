@@ -321,12 +321,12 @@ Imports Ixtelix.Obolus.Dal
        End Function
 	Public Shared Shadows Function Compare(ByVal a As CostCenterManager, ByVal b As CostCenterManager) As Integer
 		' Nothing sorts before any instance, and two Nothing values compare as equal.
-		If (CObj(a)) Is Nothing Then
-               If (CObj(b)) Is Nothing Then
+		If a Is Nothing Then
+               If b Is Nothing Then
 				Return 0
 			End If
 			Return -1
-           ElseIf (CObj(b)) Is Nothing Then
+           ElseIf b Is Nothing Then
 			Return 1
 		End If
 
@@ -335,13 +335,13 @@ Imports Ixtelix.Obolus.Dal
            Return [String].Compare(a.Code, b.Code, StringComparison.CurrentCultureIgnoreCase)
        End Function
 	Public Shared Operator =(ByVal objA As CostCenterManager, ByVal objB As CostCenterManager) As Boolean
-		If (CObj(objA)) Is Nothing Then
+		If objA Is Nothing Then
 			Return False
 		End If
 		Return objA.Equals(objB)
 	End Operator
 	Public Shared Operator <>(ByVal objA As CostCenterManager, ByVal objB As CostCenterManager) As Boolean
-		If (CObj(objA)) Is Nothing Then
+		If objA Is Nothing Then
 			Return False
 		End If
 		Return Not objA.Equals(objB)

@@ -892,12 +892,12 @@ Public Class DesignNode
 			Select Case Me.Type
 				Case DesignNodeTypes.Total, DesignNodeTypes.TotalPercent
 					If (Me.Object IsNot Nothing) Then
-						DirectCast(DirectCast(Me.Object, Total).Definitions, DataTableObject(Of TotalDefinition)).DeleteAll()
+						DirectCast(Me.Object, Total).Definitions.DeleteAll()
 					End If
 				Case Else
 			End Select
 			If (Me.Nodes IsNot Nothing) Then
-				DirectCast(Me.Nodes, DataTableObject(Of DesignNode)).DeleteAll()
+				Me.Nodes.DeleteAll()
 			End If
 			success = True
 		Catch ex As Exception
@@ -920,8 +920,8 @@ Public Class DesignNode
 			' result of that save.
 			If (Me.Nodes IsNot Nothing) Then
 				success = True
-				If DirectCast(Me.Nodes, DataTableObject(Of DesignNode)).HasChanges Then
-					success = DirectCast(Me.Nodes, DataTableObject(Of DesignNode)).Save(False)
+				If Me.Nodes.HasChanges Then
+					success = Me.Nodes.Save(False)
 				End If
 			End If
 
@@ -1123,7 +1123,7 @@ Public Class DesignNode
 							targetNodeTotal.Formula.IsCharacteristicValue = sourceNodeTotal.Formula.IsCharacteristicValue
 							' The formula is written through its own row object, so it needs
 							' its own EndEdit.
-							CType(targetNodeTotal.Formula, DataRowObject).EndEdit()
+							targetNodeTotal.Formula.EndEdit()
 
 						Case Else
 							' Momentan sind keine Daten in den Distributions

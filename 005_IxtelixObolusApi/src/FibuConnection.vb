@@ -293,7 +293,7 @@ Public Class FibuConnection
     Public Overloads Shared Function Equals(a As Object, b As Object) As Boolean
 
         If b Is Nothing Then Return False
-        If a Is Nothing OrElse CType(a, Object).GetType().Equals(CType(b, Object).GetType()) = False Then Return False
+        If a Is Nothing OrElse a.GetType().Equals(b.GetType()) = False Then Return False
 
         Dim objA As FibuConnection = CType(a, FibuConnection)
         Dim objB As FibuConnection = CType(b, FibuConnection)

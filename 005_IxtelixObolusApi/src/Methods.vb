@@ -231,7 +231,7 @@ Imports Ixtelix.Obolus.Dal
        Public Property Type() As MethodTypes Implements IMethod.Type
            Get
                ' An empty Type column reads as MethodTypes.None.
-               Return CType(GetRowValue(Of MethodTypes)("Type", MethodTypes.None), MethodTypes)
+               Return GetRowValue(Of MethodTypes)("Type", MethodTypes.None)
            End Get
            Set(ByVal Value As MethodTypes)
                SetRowValue(Of MethodTypes)("Type", Value)

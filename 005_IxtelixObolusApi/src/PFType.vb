@@ -426,7 +426,7 @@ Public Class PFType
                     For colNumber As Integer = 2 To row.ItemArray.Length - 1
 
                         For Each entry As PFEntry In pFTypeAccount.PFEntries
-                            If entry.PeriodValue = CInt(columnNumber) Then
+                            If entry.PeriodValue = columnNumber Then
                                 row(colNumber) = entry.Value
                                 Exit For
                             End If

@@ -485,7 +485,7 @@ Public Class TotalDefinition
         End If
 
         If Me.DesignNode IsNot Nothing Then
-            s = s & DesignNode.Id.ToString()
+            s = s & DesignNode.Id
         End If
 
         ' Upper-casing makes ids that differ only in case give the same hash.

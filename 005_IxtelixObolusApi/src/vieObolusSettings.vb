@@ -365,7 +365,7 @@ Public Class Setting
 		End If
 		Dim o As Setting = DirectCast(a, Setting)
 		Dim m As Setting = DirectCast(b, Setting)
-		Return o.Equals(CObj(m))
+		Return o.Equals(m)
 	End Function
 
 	''' <summary>
@@ -402,7 +402,7 @@ Public Class Setting
 		If objA Is Nothing Then
 			Return False
 		End If
-		Return objA.Equals(CObj(objB))
+		Return objA.Equals(objB)
 	End Operator
 
 	''' <summary>
@@ -413,7 +413,7 @@ Public Class Setting
 		If objA Is Nothing Then
 			Return False
 		End If
-		Return Not objA.Equals(CObj(objB))
+		Return Not objA.Equals(objB)
 	End Operator
 
 End Class

@@ -412,7 +412,7 @@ Partial Friend Class ControlBabsList
             ctrlPeriods.Init(babVM.CalculatedPeriods, _babsList(dgvBabs.SelectedRows(0).Index).Periods, CtrlPeriodsMaskType.FromToComboboxes)
         End If
 
-        ctrlPeriods.AddLabelOnTop("lblPerType", String.Format(_xlsResource("ControlBabsListTopLabelText"), LCase(GetPeriodicityLabel(MasterBab.Periodicity).ToString())))
+        ctrlPeriods.AddLabelOnTop("lblPerType", String.Format(_xlsResource("ControlBabsListTopLabelText"), LCase(GetPeriodicityLabel(MasterBab.Periodicity))))
         PeriodsTitle = _xlsResource("ControlBabsListPeriodsTitleDefaultValue") & _babsList(dgvBabs.SelectedRows(0).Index).Bab.Name
 
         Dim uncalculatedPeriods As Periods = babVM.GetUnCulculatedPeriods(MasterBab.Periodicity, _oboApp.SelectedBusinessYear.GetAvailablePeriods(MasterBab.Periodicity))

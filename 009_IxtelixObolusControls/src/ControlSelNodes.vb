@@ -60,7 +60,7 @@ Partial Public Class ControlSelNodes
                 ' reads ids that end in a comma, so "abg,ub," restores both nodes, while "abg,ub"
                 ' restores only abg. An empty list gives "". Entries without "(Id)", such as
                 ' "Diff. Betrag", have no parts(1) and give no id.
-                If parts.Length > 1 Then _docProperty &= parts(1).ToString & ","
+                If parts.Length > 1 Then _docProperty &= parts(1) & ","
             Next
             Return _docProperty
         End Get

@@ -105,7 +105,7 @@ Public Class ControlUpdate
                 cbox.Checked = [checked]
                 cbox.Dock = DockStyle.Top
                 _checkboxes.Add(name, cbox)
-                .Controls.Add(CType(cbox, Control), 0, 0)
+                .Controls.Add(cbox, 0, 0)
                 .Update()
             End With
         End If

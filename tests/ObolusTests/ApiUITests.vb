@@ -288,7 +288,7 @@ Public Class ApiUITests
             editor.cmdBold.PerformClick()
         End Using
         Assert.True(node.Save(False))
-        Assert.Equal((3, Drawing.Color.Red.ToArgb(), True, 3), (node.Format.BackColorId, node.Format.BackColor.ToArgb(), node.Format.Bold, CInt(node.BorderBottom)))
+        Assert.Equal((3, Drawing.Color.Red.ToArgb(), True, 3), (node.Format.BackColorId, node.Format.BackColor.ToArgb(), node.Format.Bold, node.BorderBottom))
 
         Dim result As DialogResult
         Dim chosen As Drawing.Color

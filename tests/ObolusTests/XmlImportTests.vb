@@ -107,7 +107,7 @@ Public Class XmlImportTests
         Assert.Contains("| 1000   |             | 1200.50 | Error: IdAccount Not Exist", File.ReadAllText(log))
         app.Bookings.Requery()
         Dim bookings = app.Bookings.Cast(Of Booking)().OrderBy(Function(b) b.Total).ToList()
-        Assert.Equal({50.0, 350.0, 1200.5, 2000.0}, bookings.Select(Function(b) CDbl(b.Total)))
+        Assert.Equal({50.0, 350.0, 1200.5, 2000.0}, bookings.Select(Function(b) b.Total))
         Dim rent = bookings(2)
         Assert.Equal("6000", rent.CostTypeId)
         Assert.Equal("100", rent.CostCenterId)
