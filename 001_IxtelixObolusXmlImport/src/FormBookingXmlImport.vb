@@ -161,12 +161,9 @@ Public Class FormBookingXmlImport
             ofdImport.Filter = "XML Dateien|*.xml"
 
             If ofdImport.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Dim strUrl As String
-
-                strUrl = ofdImport.FileName
                 ' The text box is bound to LastBookingPath, so it shows the new path through the
                 ' binding.
-                My.Settings.LastBookingPath = strUrl
+                My.Settings.LastBookingPath = ofdImport.FileName
                 My.Settings.Save()
 
             End If
@@ -214,11 +211,8 @@ Public Class FormBookingXmlImport
             svdLogFile.CheckFileExists = False
 
             If svdLogFile.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Dim strUrl As String
-
-                strUrl = svdLogFile.FileName
                 ' Updates TxtLogFileBooking through its binding to LogFilePathBooking.
-                My.Settings.LogFilePathBooking = strUrl
+                My.Settings.LogFilePathBooking = svdLogFile.FileName
                 My.Settings.Save()
 
             End If
@@ -360,7 +354,7 @@ Public Class FormBookingXmlImport
         Catch ex As Exception
 
             Logs.AddLogCatch(strLogFile, "XmlFileToNodeListBooking", ex, Me.GetType().Name)
-            Utils.MessageError(ex.Message.ToString())
+            Utils.MessageError(ex.Message)
             ' Reset so the Close() below closes without asking about cancelling.
             ReadXml.CloseWin = True
             result = False

@@ -90,7 +90,7 @@ Public Class ReadXml
             Return xmlDoc.GetElementsByTagName("Entry")
         Catch ex As Exception
             AddLogCatch(Me.pathLogFile, "XmlFileToNodeListBooking", ex, Me.GetType.Name)
-            MessageError(ex.Message.ToString())
+            MessageError(ex.Message)
             Return Nothing
         End Try
     End Function
@@ -153,7 +153,7 @@ Public Class ReadXml
 
             Return xmlDocument
         Catch ex As Exception
-            MessageError(ex.Message.ToString())
+            MessageError(ex.Message)
             Return Nothing
         End Try
     End Function
@@ -165,7 +165,7 @@ Public Class ReadXml
 
             Return xmlDocument
         Catch ex As Exception
-            MessageError(ex.Message.ToString())
+            MessageError(ex.Message)
             Return Nothing
         End Try
     End Function
@@ -411,8 +411,7 @@ Public Class ReadXml
                 Dim account As New AccountImport
                 For Each child As XmlNode In node.ChildNodes
                     Dim innerText = child.InnerText.Trim()
-                    Dim childName = child.Name
-                    Select Case childName
+                    Select Case child.Name
                         Case "Identification"
                             account.Id = innerText
                             Console.WriteLine("Identification - Id: " & innerText)
@@ -446,8 +445,7 @@ Public Class ReadXml
                 Dim account As New AccountImport
                 For Each child As XmlNode In node.ChildNodes
                     Dim innerText = child.InnerText.Trim()
-                    Dim childName = child.Name
-                    Select Case childName
+                    Select Case child.Name
                         Case "Identification"
                             account.Id = innerText
                             Console.WriteLine("Identification -> Id: " & innerText)

@@ -1215,7 +1215,6 @@ Public Class TopalImport
         ' none.
         If itemsGrp.Count > 0 Then
             If items.Count > 0 Then
-                Dim first As CostCenterImport = items(0)
                 Dim firstG As CostCenterImport = itemsGrp.First()
                 Dim nodeParent As Ixtelix.Obolus.Api.DesignNode = Ixtelix.Obolus.Api.Design.CreateNode(oboDesign, firstG.CostCenter.Code & "-1", firstG.CostCenter.Name & "-1", parNode, Ixtelix.Obolus.Api.DesignNodeTypes.Group, Ixtelix.Obolus.Api.DesignNodeSubTypes.CostCenter)
                 For Each itm As CostCenterImport In items
@@ -1224,7 +1223,7 @@ Public Class TopalImport
                     System.Windows.Forms.Application.UseWaitCursor = True
 
                     If Not itm.CostCenter.IsInactive Then
-                        Dim node As Ixtelix.Obolus.Api.DesignNode = Ixtelix.Obolus.Api.Design.CreateNode(oboDesign, itm.CostCenter.Code, itm.CostCenter.Name, nodeParent, Ixtelix.Obolus.Api.DesignNodeTypes.Account, Ixtelix.Obolus.Api.DesignNodeSubTypes.CostCenter)
+                        Ixtelix.Obolus.Api.Design.CreateNode(oboDesign, itm.CostCenter.Code, itm.CostCenter.Name, nodeParent, Ixtelix.Obolus.Api.DesignNodeTypes.Account, Ixtelix.Obolus.Api.DesignNodeSubTypes.CostCenter)
                     End If
                 Next
             End If
@@ -1245,7 +1244,7 @@ Public Class TopalImport
                 System.Windows.Forms.Application.UseWaitCursor = True
 
                 If Not itm.CostCenter.IsInactive Then
-                    Dim node As Ixtelix.Obolus.Api.DesignNode = Ixtelix.Obolus.Api.Design.CreateNode(oboDesign, itm.CostCenter.Code, itm.CostCenter.Name, parNode, Ixtelix.Obolus.Api.DesignNodeTypes.Account, Ixtelix.Obolus.Api.DesignNodeSubTypes.CostCenter)
+                    Ixtelix.Obolus.Api.Design.CreateNode(oboDesign, itm.CostCenter.Code, itm.CostCenter.Name, parNode, Ixtelix.Obolus.Api.DesignNodeTypes.Account, Ixtelix.Obolus.Api.DesignNodeSubTypes.CostCenter)
                 End If
             Next
         End If

@@ -1123,7 +1123,6 @@ Public Class Bab
         rows As DesignNodes,
         rowHeaderVisible As Boolean
     ) As DataTable
-        Dim ds = New DataSet("BAB")
         Try
             Dubugger.Write("Retreiving BAB data")
 
@@ -1297,7 +1296,6 @@ Public Class Bab
         rows As DesignNodes,
         rowHeaderVisible As Boolean
     ) As DataTable
-        Dim ds = New DataSet("BAB")
         Try
             Dubugger.Write("Retreiving BAB data")
 

@@ -791,9 +791,7 @@ Public Class Design
 			' Starts from the set that includes hidden nodes and keeps only those visible in
 			' the view. It returns a new collection rather than a cached one.
 			Dim filteredEntries = sourceNodes.Where(Function(nod) nod.Visible).Select(Function(nod2) nod2)
-			Dim result As New DesignNodes(Me.Manager, Me, filteredEntries, view, True)
-
-			Return result
+			Return New DesignNodes(Me.Manager, Me, filteredEntries, view, True)
 		End If
 	End Function
 

@@ -433,7 +433,6 @@ Public Class Filter
 	End Sub
 
 	Public Function HasFilterParams() As Boolean Implements IFilter.HasFilterParams
-		Dim result As Boolean = False
 		' The descriptors are cached in a Shared field and built on first use without a lock.
 		' Two threads may both build them, but both get the same set for this type.
 		If props Is Nothing Then props = TypeDescriptor.GetProperties(GetType(Filter))
@@ -448,8 +447,8 @@ Public Class Filter
 			' "   " all count as unset.
 			If Not String.IsNullOrWhiteSpace(CStr(prop.GetValue(Me))) Then Return True
 		Next
-		' Reached only when no property counted as set, so the result is False.
-		Return result
+		' Reached only when no property counted as set.
+		Return False
 	End Function
 End Class
 

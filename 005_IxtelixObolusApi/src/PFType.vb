@@ -284,8 +284,6 @@ Public Class PFType
     ''' <returns>True if a PFType is used in a design False if not.</returns>
     Public Function IsExistsInDesign() As Boolean
 
-        Dim isIncludedInDesign As Boolean
-
         ' The ID of the design node, when it is added to ressources it is assigned an occurrence.
         ' z.b.: PFType_15_1
         Dim PerformanceDataDesignNodeId As String = DesignNode.ConvertSubType(DesignNodeSubTypes.PerformanceData) & CStr(Me.Id)
@@ -307,8 +305,7 @@ Public Class PFType
                     ' The comparison ignores case. The search stops at the first matching node
                     ' in rows or columns of any design.
                     If PerformanceDataDesignNodeId.Equals(designNode.Id, StringComparison.OrdinalIgnoreCase) Then
-                        isIncludedInDesign = True
-                        Return isIncludedInDesign
+                        Return True
                     End If
                 End If
             Next
@@ -317,15 +314,14 @@ Public Class PFType
             For Each designNode As DesignNode In design.Columns
                 If designNode.SubType = DesignNodeSubTypes.PerformanceData Then
                     If PerformanceDataDesignNodeId.Equals(designNode.Id, StringComparison.OrdinalIgnoreCase) Then
-                        isIncludedInDesign = True
-                        Return isIncludedInDesign
+                        Return True
                     End If
                 End If
             Next
 
         Next
 
-        Return isIncludedInDesign
+        Return False
 
     End Function
 

@@ -394,8 +394,7 @@ Public MustInherit Class SimpleLoggerBase
     End Sub
 
     Private Sub WriteFormattedLog(level As LogLevel, text As String, exception As Exception)
-        Dim logEntry = New LogEntry(level, text, exception)
-        WriteLogEntry(logEntry)
+        WriteLogEntry(New LogEntry(level, text, exception))
     End Sub
     Private Sub WriteFormattedLog(level As LogLevel, logEntry As LogEntry, exception As Exception)
         If logEntry Is Nothing Then Throw New ArgumentNullException("logEntry")

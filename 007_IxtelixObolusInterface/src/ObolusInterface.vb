@@ -160,8 +160,7 @@ Public Class ObolusInterface
 			MessageBox.Show("Kein Fibu Mandant ausgewählt", "Fehler beim Importieren", MessageBoxButton.OK, MessageBoxImage.Warning)
 			Return 0
 		End If
-		Dim result As Integer = _fibuUI.OpenKontoplanDialog()
-		Return result
+		Return _fibuUI.OpenKontoplanDialog()
 	End Function
 
 	''' <summary>

@@ -42,13 +42,11 @@ Public Class QueryDenormalizer
 	End Sub
 
 	Public Function GetNewConnectionSettings(ByVal fibuCon As FibuConnection) As FibuConnection
-		Dim newNormCon = New ObolusConnectionNormalizer(_fibuQuery.GetConnectionSettings(), fibuCon)
-		Return newNormCon.ConnHolder
+		Return New ObolusConnectionNormalizer(_fibuQuery.GetConnectionSettings(), fibuCon).ConnHolder
 	End Function 
 
 	Public Function GetNewConnectionSettings() As FibuConnection
-		Dim newNormCon = New ObolusConnectionNormalizer(_fibuQuery.GetConnectionSettings())
-		Return newNormCon.ConnHolder
+		Return New ObolusConnectionNormalizer(_fibuQuery.GetConnectionSettings()).ConnHolder
 	End Function 
 
 	Public Function FibuIsReady() As Boolean

@@ -51,7 +51,6 @@ Partial Public Class ControlSelNodes
     Public Property DocProperty As String
         Get
             _docProperty = ""
-            Dim listnodes As List(Of DesignNode) = New List(Of DesignNode)
             For Each item As Object In lstDesignNodes.CheckedItems
                 ' Item text is "Name (Id)". The id is parts(1) only when the node name contains no
                 ' parentheses.

@@ -159,7 +159,6 @@ Public Class ControlUpdate
                     _lblBottom.Text = lblText
                     _lblBottom.Name = lblName
                     _lblBottom.Margin = New Padding(_lblBottom.Margin.Left, 6, _lblBottom.Margin.Right, _lblBottom.Margin.Bottom)
-                    labelWidth = TextRenderer.MeasureText(lblText, _lblBottom.Font).Width
                     .Controls.Add(_lblBottom, 0, .RowCount - 1)
                     .SetColumnSpan(_lblBottom, 2)
                     _lblBottom.Dock = DockStyle.Top
