@@ -1388,7 +1388,7 @@ Public Class Application
 	''' This clears only the filtered-accounts cache. The cached collection is disposed, and the
 	''' type is reset to None so the next call rebuilds the filter.
 	''' </summary>
-	Private Sub ResetCollections2()
+	Private Sub ResetFilteredAccounts()
 		_filteredByTypes = AccountTypes.None
 		If _accountsFilteredByTypes Is Nothing = False Then
 			_accountsFilteredByTypes.Dispose()
@@ -1513,15 +1513,15 @@ Public Class Application
 				OboDataSet.GetInstance.SetConnection(cInfo.ProviderName, cInfo.ConnectionString)
 				_licCheckManager = Nothing
 				_security.ProfileName = Me.ProfileName
-				ResetCollections2()
+				ResetFilteredAccounts()
 
 			Case NameOf(ClientNumber)
-				ResetCollections2()
+				ResetFilteredAccounts()
 				OnPropertyChanged(NameOf(ClientsSrc))
 				OnPropertyChanged(NameOf(SelectedClient))
 
 			Case NameOf(BusinessYearNr)
-				ResetCollections2()
+				ResetFilteredAccounts()
 				OnPropertyChanged(NameOf(SelectedBusinessYear))
 
 			Case NameOf(SelectedClient)

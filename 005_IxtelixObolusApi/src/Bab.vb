@@ -394,7 +394,7 @@ Public Class Bab
     ''' übergebenen Entry-Werten hinzu.
     ''' </summary>
     Private Function GetValuesForBab(performanceType As PFType, destinationPeriodType As Periodicity) As EntryValue()
-        Dim targetString As String = "Wert konnte nicht umgerechnet werden!"
+        Dim errorMessage As String = "Wert konnte nicht umgerechnet werden!"
         Dim entryValues() As EntryValue = {}
         Dim counter As Integer = 0
         Dim numOfPeriodsFactor As Integer = 0
@@ -425,7 +425,7 @@ Public Class Bab
                         numOfSourcePeriodsFactor = 18
                         numOfPeriodsFactor = 0
                     Case Else
-                        Throw New InvalidOperationException(targetString)
+                        Throw New InvalidOperationException(errorMessage)
                 End Select
 
             Case Periodicity.Quarterly
@@ -443,7 +443,7 @@ Public Class Bab
                         numOfSourcePeriodsFactor = 6
                         numOfPeriodsFactor = 0
                     Case Else
-                        Throw New InvalidOperationException(targetString)
+                        Throw New InvalidOperationException(errorMessage)
                 End Select
 
             Case Periodicity.Semester
@@ -461,7 +461,7 @@ Public Class Bab
                         numOfSourcePeriodsFactor = 3
                         numOfPeriodsFactor = 0
                     Case Else
-                        Throw New InvalidOperationException(targetString)
+                        Throw New InvalidOperationException(errorMessage)
                 End Select
 
             Case Periodicity.Year
@@ -474,12 +474,12 @@ Public Class Bab
                         ' aggregation branch runs instead with blocks of 1.
                         numOfPeriodsFactor = Me.Design.Manager.SelectedBusinessYear.GetAvailableMaxPeriodNumber(destinationPeriodType)
                     Case Else
-                        Throw New InvalidOperationException(targetString)
+                        Throw New InvalidOperationException(errorMessage)
 
                 End Select
 
             Case Else
-                Throw New InvalidOperationException(targetString)
+                Throw New InvalidOperationException(errorMessage)
 
         End Select
 
@@ -490,7 +490,7 @@ Public Class Bab
             counter = 0
             For Each pfAccount As PFTypeAccount In performanceType.Accounts
                 index = 0
-                Dim pfEntryCounter As Integer = 0
+                Dim periodNumber As Integer = 0
                 For Each pf In pfAccount.PFEntries
                     ' Each source entry is divided once here and then repeated for every
                     ' destination slot. Seven quarters split into months would reach month 19, and
@@ -502,10 +502,10 @@ Public Class Bab
                         ' quarter of a quarterly source lands in months 4 to 6, also when the
                         ' first quarter has no entry. Example: quarters 900 and 600 give 300 each
                         ' in months 1-3 and 200 each in months 4-6.
-                        pfEntryCounter = (pf.PeriodValue - 1) * numOfPeriodsFactor + index
+                        periodNumber = (pf.PeriodValue - 1) * numOfPeriodsFactor + index
                         ReDim Preserve entryValues(counter)
                         entryValues(counter).PeriodVal = index
-                        entryValues(counter).Period = ConvertPfEntryPeriodToBabPeriod(destinationPeriodType, pfEntryCounter)
+                        entryValues(counter).Period = ConvertPfEntryPeriodToBabPeriod(destinationPeriodType, periodNumber)
                         entryValues(counter).AccountId = pfAccount.Id
                         entryValues(counter).Value = value
                         counter += 1
@@ -544,7 +544,7 @@ Public Class Bab
     End Function
 
     Private Function ConvertPfEntryPeriodToBabPeriod(type As Periodicity, periodValue As Integer) As Periods
-        Dim targetString As String = "PF-Entry Periode konnte nicht in eine BAB-Periode konvertiert werden!"
+        Dim errorMessage As String = "PF-Entry Periode konnte nicht in eine BAB-Periode konvertiert werden!"
 
         Select Case type
             Case Periodicity.Monthly
@@ -586,7 +586,7 @@ Public Class Bab
                     Case 18
                         Return Periods.Month18
                     Case Else
-                        Throw New InvalidOperationException(targetString)
+                        Throw New InvalidOperationException(errorMessage)
 
                 End Select
 
@@ -605,7 +605,7 @@ Public Class Bab
                     Case 6
                         Return Periods.Quarter6
                     Case Else
-                        Throw New InvalidOperationException(targetString)
+                        Throw New InvalidOperationException(errorMessage)
 
                 End Select
 
@@ -618,7 +618,7 @@ Public Class Bab
                     Case 3
                         Return Periods.Semester3
                     Case Else
-                        Throw New InvalidOperationException(targetString)
+                        Throw New InvalidOperationException(errorMessage)
 
                 End Select
 
@@ -627,12 +627,12 @@ Public Class Bab
                     Case 1
                         Return Periods.Year
                     Case Else
-                        Throw New InvalidOperationException(targetString)
+                        Throw New InvalidOperationException(errorMessage)
 
                 End Select
 
             Case Else
-                Throw New InvalidOperationException(targetString)
+                Throw New InvalidOperationException(errorMessage)
 
         End Select
 

@@ -507,15 +507,15 @@ Public Class BudgetDataValue
     Dim number = startPeriod.GetPeriodNumber
     Dim startPeriodicity = startPeriod.GetPeriodicity
     Dim retValue As New List(Of BudgetDataValue.SplitValue)
-    Dim yplVal = Math.Round(value / splitCount, roundDigits)
-    Dim diff = Math.Round(value - (yplVal * splitCount), roundDigits)
+    Dim share = Math.Round(value / splitCount, roundDigits)
+    Dim diff = Math.Round(value - (share * splitCount), roundDigits)
 
     For i = 0 To splitCount - 1
       Dim period = PeriodicityExtensions.GetPeriodByNumber(startPeriodicity, number + i)
       If i = splitCount - 1 Then
-        retValue.Add(New BudgetDataValue.SplitValue(period, yplVal + diff))
+        retValue.Add(New BudgetDataValue.SplitValue(period, share + diff))
       Else
-        retValue.Add(New BudgetDataValue.SplitValue(period, yplVal))
+        retValue.Add(New BudgetDataValue.SplitValue(period, share))
       End If
     Next
 

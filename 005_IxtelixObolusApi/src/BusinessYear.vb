@@ -440,22 +440,22 @@ Public Class BusinessYear
         ' the fiscal year start, not from calendar quarters.
         Dim dteAktMonthStart As Date = Beginning
         Dim result As Periods = Periods.None
-        Dim anzMonth As Integer = 0
+        Dim bitIndex As Integer = 0
         Dim monthWalk As Integer = 1
 
         Select Case periodicity
             Case Api.Periodicity.Monthly
-                anzMonth = 0
+                bitIndex = 0
                 monthWalk = 1
 
             Case Api.Periodicity.Quarterly
                 ' The first quarterly flag is 2^18 and the first half-year flag is 2^24.
                 ' Monthly flags start at 2^0.
-                anzMonth = 18
+                bitIndex = 18
                 monthWalk = 3
 
             Case Api.Periodicity.Semester
-                anzMonth = 24
+                bitIndex = 24
                 monthWalk = 6
 
             Case Api.Periodicity.Year
@@ -468,9 +468,9 @@ Public Class BusinessYear
         ' For example, 1 Jan to 31 Dec with Quarterly steps through 1 Jan, 1 Apr, 1 Jul and 1
         ' Oct. That sets the bits 18 to 21.
         Do While (dteAktMonthStart < Ending)
-            result = result Or CType(2 ^ anzMonth, Periods)
+            result = result Or CType(2 ^ bitIndex, Periods)
             dteAktMonthStart = dteAktMonthStart.AddMonths(monthWalk)
-            anzMonth += 1
+            bitIndex += 1
         Loop
 
         '-----------------------------------------------------------
@@ -480,7 +480,7 @@ Public Class BusinessYear
             ' Reached only when Beginning's day is on or after Ending's day. It adds the flag
             ' after the last looped month, so 15 Jan to 14 Jan of the next year gives 13
             ' monthly flags.
-            result = result Or CType(2 ^ anzMonth, Periods)
+            result = result Or CType(2 ^ bitIndex, Periods)
         End If
         Return result
     End Function
@@ -497,42 +497,42 @@ Public Class BusinessYear
 
         Dim dteAktMonthStart As Date = Beginning
         Dim aktPeriod As Periods = Periods.None
-        Dim anzMonth As Integer = 0
+        Dim bitIndex As Integer = 0
         Dim monthWalk As Integer = 1
 
         Select Case periodicity
             Case Api.Periodicity.Monthly
-                anzMonth = 0
+                bitIndex = 0
                 monthWalk = 1
 
             Case Api.Periodicity.Quarterly
-                anzMonth = 18
+                bitIndex = 18
                 monthWalk = 3
 
             Case Api.Periodicity.Semester
-                anzMonth = 24
+                bitIndex = 24
                 monthWalk = 6
 
             Case Api.Periodicity.Year
                 ' Unlike GetAvailablePeriods, Year is stepped here in 12-month moves from
                 ' 2^27. A fiscal year of 18 months therefore yields two entries.
-                anzMonth = 27
+                bitIndex = 27
                 monthWalk = 12
 
         End Select
 
         Do While (dteAktMonthStart < Ending)
-            aktPeriod = CType(2 ^ anzMonth, Periods)
+            aktPeriod = CType(2 ^ bitIndex, Periods)
             result.Add(aktPeriod)
             dteAktMonthStart = dteAktMonthStart.AddMonths(monthWalk)
-            anzMonth += 1
+            bitIndex += 1
         Loop
 
         '-----------------------------------------------------------
         'Für monatliche Periode, die im GJ möglich sind
         '-----------------------------------------------------------
         If Beginning.Day >= (Ending.Day) And periodicity = Ixtelix.Obolus.Api.Periodicity.Monthly Then
-            aktPeriod = CType(2 ^ anzMonth, Periods)
+            aktPeriod = CType(2 ^ bitIndex, Periods)
             result.Add(aktPeriod)
         End If
 

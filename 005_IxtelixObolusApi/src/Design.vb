@@ -592,9 +592,9 @@ Public Class Design
 			' total.
 			kst = Me.CreateNode(Me, "kst", name, hor, DesignNodeTypes.Group, DesignNodeSubTypes.CostCenter)
 			'Kostenträger
-			Dim kot As DesignNode
+			Dim ktr As DesignNode
 			name = Ixtelix.TextTranslation.GetLabelsMessages.GetLabel(266, 2, "Kostenträger")
-			kot = Me.CreateNode(Me, "ktr", name, hor, DesignNodeTypes.Group, DesignNodeSubTypes.ProfitCenter)
+			ktr = Me.CreateNode(Me, "ktr", name, hor, DesignNodeTypes.Group, DesignNodeSubTypes.ProfitCenter)
 
 			'Datenverknüpfung 
 			If Not cost Is Nothing Then
@@ -603,7 +603,7 @@ Public Class Design
 				' total.
 				With cost.Definitions
 					.Add(kst, [Operator].Plus, TotalDefinitionType.TotalNormally)
-					.Add(kot, [Operator].Plus, TotalDefinitionType.TotalNormally)
+					.Add(ktr, [Operator].Plus, TotalDefinitionType.TotalNormally)
 				End With
 				cost.Definitions.Save(False)
 				cost.Save(False)

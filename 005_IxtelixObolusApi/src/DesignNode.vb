@@ -612,7 +612,7 @@ Public Class DesignNode
 			Return _viewArr(_view.Id - 1)
 		End Get
 		Set(value As Boolean)
-			Dim tmpCount As Integer
+			Dim viewNumber As Integer
 			If _view Is Nothing Then
 				If _viewArr Is Nothing Then
 					' With no view and no array loaded yet, a one-bit array is made and filled
@@ -622,19 +622,19 @@ Public Class DesignNode
 					_viewArr = New BitArray(1)
 					_viewArr(0) = Not value
 				End If
-				tmpCount = 1
+				viewNumber = 1
 			Else
 				' View ids start at 1, so view 3 uses bit index 2.
-				tmpCount = _view.Id
+				viewNumber = _view.Id
 			End If
 
 			' Returning here when the bit already matches skips both the write to ViewsString
 			' and the Visible change event.
-			If _viewArr(tmpCount - 1) = value Then
+			If _viewArr(viewNumber - 1) = value Then
 				Return
 			End If
 
-			_viewArr(tmpCount - 1) = value
+			_viewArr(viewNumber - 1) = value
 			SetViews(_viewArr)
 			OnPropertyChanged("Visible")
 		End Set

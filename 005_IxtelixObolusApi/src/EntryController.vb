@@ -104,7 +104,7 @@ Public Class PFEntries
     Return MyBase.Save(False)
   End Function
 
-  Private Function GetEnumerator1() As IEnumerator Implements IPFEntries.GetEnumerator
+  Private Function IPFEntries_GetEnumerator() As IEnumerator Implements IPFEntries.GetEnumerator
     Return MyBase.GetEnumerator
   End Function
 

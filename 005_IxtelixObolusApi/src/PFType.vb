@@ -191,8 +191,8 @@ Public Class PFType
             If _accounts Is Nothing Then
                 Dim list As New List(Of PFTypeAccount)
 
-                For Each ptfA As PFTAccount In PFTypeAccounts
-                    Dim pftA As New PFTypeAccount(ptfA.Account, Manager, ptfA)
+                For Each link As PFTAccount In PFTypeAccounts
+                    Dim pftA As New PFTypeAccount(link.Account, Manager, link)
                     pftA.SetPFType(Me)
                     list.Add(pftA)
                 Next
@@ -469,21 +469,21 @@ Public Class PFType
 
     Private Sub CreatePeriodColumns()
         Dim i As Integer = 0
-        Dim act As DateTime
+        Dim yearBeginning As DateTime
         Dim availablePeriods As List(Of Periods)
 
         ' Without a selected business year no period columns are added, and the table has only
         ' the id and name columns.
         If Manager.SelectedBusinessYear IsNot Nothing Then
 
-            act = Manager.SelectedBusinessYear.Beginning
+            yearBeginning = Manager.SelectedBusinessYear.Beginning
             availablePeriods = Manager.SelectedBusinessYear.GetAvailablePeriodsAsList(Period)
 
             If Period = Periodicity.Monthly Then
                 ' For monthly types, column labels start at the month in which the business
                 ' year begins. Example: a year beginning in April gives i = 3, so the first
                 ' label is the fourth period.
-                i = DatePart(DateInterval.Month, act) - 1
+                i = DatePart(DateInterval.Month, yearBeginning) - 1
             End If
 
 
@@ -508,11 +508,11 @@ Public Class PFType
     ''' <summary>
     ''' Checks, whether the filled values correspond to the defined limits.
     ''' </summary>
-    Private Sub _dataTable_ColumnChanged(ByVal sender As Object, ByVal e As DataColumnChangeEventArgs) Handles _dataTableForEntries.ColumnChanged
+    Private Sub _dataTableForEntries_ColumnChanged(ByVal sender As Object, ByVal e As DataColumnChangeEventArgs) Handles _dataTableForEntries.ColumnChanged
         ' Errors are cleared on every cell change, including changes made while filling.
         ClearErrors()
 
-        ' add new entries to PFTypeEntries
+        ' check the entered value against the limits
         If _raiseColumnChangedEvent AndAlso Not IsDBNull(e.Row(e.Column)) Then ' IsDBNull = true if field is empty
 
             ' check if value is numeric
@@ -556,7 +556,7 @@ Public Class PFType
             If acct IsNot Nothing Then
 
                 Dim value As Double
-                Dim pps As Integer
+                Dim periodNumber As Integer
 
                 ' for every column EXCEPT ID and Name, i.e. for every column that represents some period
                 ' array lenght minus 1 = amount of columns; amount of columns minus 2 = amount of columns WITHOUT ID and Name
@@ -571,9 +571,9 @@ Public Class PFType
 
                     ' Column index minus one is the period number. Example: column 2 is period
                     ' 1 and column 13 is period 12.
-                    pps = colNumber - 1 ' becauseID and Name are skipped
+                    periodNumber = colNumber - 1 ' becauseID and Name are skipped
 
-                    Dim pfEntry As PFEntry = PFEntries.FindByAccountAndPeriod(acct, pps)
+                    Dim pfEntry As PFEntry = PFEntries.FindByAccountAndPeriod(acct, periodNumber)
 
                     ' An empty cell with no stored entry creates nothing. An empty cell over a
                     ' stored entry deletes it, and a filled cell updates it. So clearing a
@@ -584,7 +584,7 @@ Public Class PFType
 
                             pfE.Account = acct
                             pfE.CreationDate = Today
-                            pfE.PeriodValue = pps
+                            pfE.PeriodValue = periodNumber
                             pfE.PFType = Me
                             pfE.Value = value
                             pfE.EndEdit()

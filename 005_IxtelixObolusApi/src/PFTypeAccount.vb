@@ -159,10 +159,10 @@ Public Class PFTypeAccount
             If Me.IsPFTypeAssigned = True Then
                 ' Add pfTAccount.
                 Me.PFType.EndEdit()
-                Dim h As New PFTAccount(Manager, PFType, Me)
+                Dim link As New PFTAccount(Manager, PFType, Me)
                 If Me.PFType.PFTypeAccounts.Exists(Me) = False Then
-                    SetPFTAccount(h)
-                    Me.PFType.PFTypeAccounts.Add(h)
+                    SetPFTAccount(link)
+                    Me.PFType.PFTypeAccounts.Add(link)
                 End If
             Else
                 ' PFTAccount exists?

@@ -91,8 +91,8 @@ Public Class PFTypeAccounts
         End If
 
         Try
-            Dim h As New PFTAccount(Manager, _pfType, account)
-            Dim pfTypeAccount As New PFTypeAccount(account, MyBase.Manager, h)
+            Dim link As New PFTAccount(Manager, _pfType, account)
+            Dim pfTypeAccount As New PFTypeAccount(account, MyBase.Manager, link)
 
             MyBase.Items.Add(pfTypeAccount)
         Catch ex As Exception

@@ -160,7 +160,7 @@ Public Class TotalFormulas
         Return MyBase.Save(False)
     End Function
 
-    Private Function GetEnumerator1() As IEnumerator Implements ITotalFormulas.GetEnumerator
+    Private Function ITotalFormulas_GetEnumerator() As IEnumerator Implements ITotalFormulas.GetEnumerator
         Return Me.GetEnumerator()
     End Function
 
