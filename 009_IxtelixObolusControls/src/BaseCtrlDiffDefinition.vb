@@ -515,14 +515,14 @@ Partial Friend Class BaseCtrlDiffDefinition
 
     Public Function GetDocProperty() As String
         Dim xmlser As New XmlSerializer(GetType(DiffDefinitions))
-        Dim str2 As New StringWriter()
-        Dim xmlWrtr2 As New XmlTextWriter(str2)
-        xmlWrtr2.Formatting = Formatting.None
-        xmlser.Serialize(xmlWrtr2, DiffCollection)
+        Dim output As New StringWriter()
+        Dim writer As New XmlTextWriter(output)
+        writer.Formatting = Formatting.None
+        xmlser.Serialize(writer, DiffCollection)
         ' Without any item no "<DiffDefinition " tag appears, IndexOf gives -1 and the
         ' property is stored as an empty string. Otherwise the XML declaration and the root
         ' start tag are cut off, and the stored text begins at the first item.
-        Dim tmp As String = str2.ToString, pos As Integer = tmp.IndexOf("<DiffDefinition ")
+        Dim tmp As String = output.ToString, pos As Integer = tmp.IndexOf("<DiffDefinition ")
         If pos < 1 Then Return ""
         ' Only start tags with a following space are shortened. Closing tags keep the full
         ' name, and so does the "</DiffDefinitions>" root end tag. Captions cannot produce the
@@ -539,15 +539,15 @@ Partial Friend Class BaseCtrlDiffDefinition
         ' the space, so that other names starting with DF are left alone.
         prop = prop.Replace("<DF ", "<DiffDefinition ")
         prop = _xmlDef & prop
-        Dim stn2 As New StringReader(prop)
-        Dim xmlRdr2 As New XmlTextReader(stn2)
+        Dim input As New StringReader(prop)
+        Dim reader As New XmlTextReader(input)
         ' DTD processing is prohibited and no resolver is set, so a DTD in the stored text
         ' raises an error and is not expanded.
-        xmlRdr2.DtdProcessing = DtdProcessing.Prohibit
-        xmlRdr2.XmlResolver = Nothing
+        reader.DtdProcessing = DtdProcessing.Prohibit
+        reader.XmlResolver = Nothing
         ' This replaces the whole list that the grid is bound to. Text that is not well formed
         ' makes Deserialize throw, and the old list is kept.
-        DiffDefinitionsBindingSource.DataSource = CType(xmlser.Deserialize(xmlRdr2), DiffDefinitions)
+        DiffDefinitionsBindingSource.DataSource = CType(xmlser.Deserialize(reader), DiffDefinitions)
     End Sub
 
     Private Sub dgvDiff_CellBeginEdit(ByVal sender As Object, _
@@ -559,22 +559,22 @@ Partial Friend Class BaseCtrlDiffDefinition
             Dim cnt, v As Integer
             For Each row As DataGridViewRow In dgvDiff.Rows
                 If CBool(row.Cells(0).Value) Then
-                    Dim str1 As String = row.Cells(4).FormattedValue.ToString, str2 As String = row.Cells(5).FormattedValue.ToString
+                    Dim fromName As String = row.Cells(4).FormattedValue.ToString, toName As String = row.Cells(5).FormattedValue.ToString
                     v = 0
                     ' At most 4 leading digits, spaces or dashes are dropped. "3 - Sales"
                     ' becomes "Sales". The null entry "    <...>" loses exactly its 4 spaces.
                     While v < 4
-                        If Not Char.IsDigit(str1.Chars(0)) AndAlso Not Char.IsWhiteSpace(str1.Chars(0)) AndAlso str1.Chars(0) <> "-" Then Exit While
-                        str1 = Mid(str1, 2) : v += 1
+                        If Not Char.IsDigit(fromName.Chars(0)) AndAlso Not Char.IsWhiteSpace(fromName.Chars(0)) AndAlso fromName.Chars(0) <> "-" Then Exit While
+                        fromName = Mid(fromName, 2) : v += 1
                     End While
                     v = 0
                     While v < 4
-                        If Not Char.IsDigit(str2.Chars(0)) AndAlso Not Char.IsWhiteSpace(str2.Chars(0)) AndAlso str2.Chars(0) <> "-" Then Exit While
-                        str2 = Mid(str2, 2) : v += 1
+                        If Not Char.IsDigit(toName.Chars(0)) AndAlso Not Char.IsWhiteSpace(toName.Chars(0)) AndAlso toName.Chars(0) <> "-" Then Exit While
+                        toName = Mid(toName, 2) : v += 1
                     End While
                     ' Entries are indexed by the count of active rows, so oldVals holds at
                     ' most 101 of them.
-                    oldVals(cnt) = str1 & "," & str2 : cnt += 1
+                    oldVals(cnt) = fromName & "," & toName : cnt += 1
                 End If
             Next
         End If

@@ -403,19 +403,19 @@ Partial Friend Class ControlBabsList
         Dim curBusinessYear As Integer = _oboApp.BusinessYearNr
         ' While MoveItem removes a row, the selection can point one past the list's end.
         If dgvBabs.SelectedRows.Count < 1 OrElse dgvBabs.SelectedRows(0).Index >= _babsList.Count Then Exit Sub
-        Dim babVM As Bab = _babsList(dgvBabs.SelectedRows(0).Index).Bab
+        Dim selectedBab As Bab = _babsList(dgvBabs.SelectedRows(0).Index).Bab
         'check periods
         _oboApp.BusinessYearNr = _babsList(dgvBabs.SelectedRows(0).Index).BusinessYearNr
         If String.IsNullOrWhiteSpace(_babsList(dgvBabs.SelectedRows(0).Index).Periods) Then
-            ctrlPeriods.Init(babVM.CalculatedPeriods, Nothing, CtrlPeriodsMaskType.FromToComboboxes)
+            ctrlPeriods.Init(selectedBab.CalculatedPeriods, Nothing, CtrlPeriodsMaskType.FromToComboboxes)
         Else
-            ctrlPeriods.Init(babVM.CalculatedPeriods, _babsList(dgvBabs.SelectedRows(0).Index).Periods, CtrlPeriodsMaskType.FromToComboboxes)
+            ctrlPeriods.Init(selectedBab.CalculatedPeriods, _babsList(dgvBabs.SelectedRows(0).Index).Periods, CtrlPeriodsMaskType.FromToComboboxes)
         End If
 
         ctrlPeriods.AddLabelOnTop("lblPerType", String.Format(_xlsResource("ControlBabsListTopLabelText"), LCase(GetPeriodicityLabel(MasterBab.Periodicity))))
         PeriodsTitle = _xlsResource("ControlBabsListPeriodsTitleDefaultValue") & _babsList(dgvBabs.SelectedRows(0).Index).Bab.Name
 
-        Dim uncalculatedPeriods As Periods = babVM.GetUnCulculatedPeriods(MasterBab.Periodicity, _oboApp.SelectedBusinessYear.GetAvailablePeriods(MasterBab.Periodicity))
+        Dim uncalculatedPeriods As Periods = selectedBab.GetUnCulculatedPeriods(MasterBab.Periodicity, _oboApp.SelectedBusinessYear.GetAvailablePeriods(MasterBab.Periodicity))
         ' The bottom hint appears when any period of the master's periodicity in that year is not
         ' calculated yet.
         If uncalculatedPeriods <> Periods.None Then

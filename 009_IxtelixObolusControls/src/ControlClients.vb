@@ -104,7 +104,7 @@ Public Class ControlClients
     ''' Handles the event when the selected client in the combobox is changed.
     ''' </summary>
     ''' <param name="sender">Parameterliste</param>
-    Private Sub cboClients_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboClients.SelectionChangeCommitted
+    Private Sub cboClients_SelectionChangeCommitted(ByVal sender As Object, ByVal e As EventArgs) Handles cboClients.SelectionChangeCommitted
         ' Wired to SelectionChangeCommitted, so only a change made by the user raises
         ' SelectedClientChanged.
         Me.OnSelectedClientChanged()

@@ -511,7 +511,7 @@ End Property
 #Region "Non Properites from Controls In Tab"
 
 Private Sub ctrlTab_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ctrlTab.SelectedIndexChanged
-  Dim CurSelNodesDiffCount As Integer
+  Dim checkedItemsLimit As Integer
 
   ' Index 1 is TabDiffDefinition, because the designer adds TabSelNodesDiff first. Every other
   ' index, including -1 when no tab is selected, takes the Else branch.
@@ -523,18 +523,18 @@ Private Sub ctrlTab_SelectedIndexChanged(sender As Object, e As EventArgs) Handl
     ' MaxCheckedItems reads back the selector's own limit, which is the value overwritten below.
     ' Each pass through this branch therefore starts from whatever the previous pass left on the
     ' selector, not from the value last set through MaxCheckedItems.
-    CurSelNodesDiffCount = MaxCheckedItems
+    checkedItemsLimit = MaxCheckedItems
 
     ' A limit of 0 is taken as 100 before the subtraction.
-    If CurSelNodesDiffCount = 0 Then
-      CurSelNodesDiffCount = 100
+    If checkedItemsLimit = 0 Then
+      checkedItemsLimit = 100
     End If
 
     ' The selector's limit becomes the overall limit minus the differences already defined. For
     ' example, MaxCheckedItems 5 with 2 definitions leaves 3 checkable nodes. A limit of 0
     ' becomes 100, so with 4 definitions it leaves 96. No lower bound is applied here, so more
     ' definitions than the limit gives zero or a negative value.
-    ctrlSelNodesDiff.MaxCheckedItems = CurSelNodesDiffCount - ctrlDiffDefinition.DiffCollection.Count
+    ctrlSelNodesDiff.MaxCheckedItems = checkedItemsLimit - ctrlDiffDefinition.DiffCollection.Count
 
   End If
   OnTabChanged()

@@ -6,11 +6,7 @@ Imports System.Windows.Forms
 Imports System.ComponentModel
 Imports System.Windows.Forms.VisualStyles
 
-''' <summary>
-''' These three GUIDs must match ClassId, InterfaceId and EventsId below, because COM clients bind
-''' to these values.
-''' </summary>
-<ComClass("0A5BA7DB-DA93-4D47-A8D4-9FCE3DDF4AAC", "C781F6B4-2F06-4EAE-A7D8-7BED22667249", "45CC4FF8-FE30-4E30-BEE0-54296B933CBE")>
+<ComClass(ControlError.ClassId, ControlError.InterfaceId, ControlError.EventsId)>
 <ProgId("Obolus.ControlError")>
 Public Class ControlError
     'These GUIDs provide the COM identity for this class 
@@ -79,7 +75,7 @@ Public Class ControlError
         ComRegistration.UnregisterControl(t)
     End Sub
 
-#Region "COM Interoperability part 4: Control Meta Info"
+#Region "COM Interoperability: Control Meta Info"
     ''' <summary>
     ''' Required method for all programmable elements
     ''' </summary>
@@ -92,7 +88,7 @@ Public Class ControlError
 
 #End Region
 
-#Region "COM Interoperability part 5: Control Events"
+#Region "COM Interoperability: Control Events"
 
     ''' <summary>
     ''' Click Event, Raised when the user clicks on a control
@@ -125,7 +121,7 @@ Public Class ControlError
     End Sub
 #End Region
 
-#Region "COM Interoperability Part 7: Control Property and Methods"
+#Region "COM Interoperability: Control Property and Methods"
 
     ''' <summary>
     ''' Determines whether contained control is visible.
@@ -209,7 +205,7 @@ Public Class ControlError
     End Sub
 #End Region
 
-#Region "COM Interoperability Part 8: Control Focus Workarounds"
+#Region "COM Interoperability: Control Focus Workarounds"
     ''' <summary>
     ''' Workaround for (Toolbar registered) Activex containers that don't call OnLeave.
     ''' </summary>

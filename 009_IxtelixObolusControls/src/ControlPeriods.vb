@@ -529,7 +529,7 @@ Public Class ControlPeriods
     ''' FirstSelectedPeriod and LastSelectedPeriod keep their previous values. Before Init the list
     ''' is empty, so _itemValues is never read.
     ''' </summary>
-    Private Sub PeriodsListBox_SelectedCheckedIndecesChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lstPeriods.SelectedIndexChanged
+    Private Sub lstPeriods_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lstPeriods.SelectedIndexChanged
         _selectedPeriods = Periods.None
         With lstPeriods
             If .CheckedIndices.Count > 0 Then

@@ -76,7 +76,7 @@ Public Class ControlSelNodesDiff
         Get
             ' The getter rebuilds the value from the current ticks, overwriting whatever the
             ' setter stored. The setter's value is only applied when DesignNodes is next assigned,
-            ' because FillCheckedListBox reads _docProperty.
+            ' because FillGrid reads _docProperty.
             _docProperty = GetDocProperty()
             Return _docProperty
         End Get
@@ -170,7 +170,7 @@ Public Class ControlSelNodesDiff
                 Dim filteredDesignNodeList = value.AsQueryable().Where(Filter)
                 _designNodes = New DesignNodes(OboApp, value.Item(0).Design, filteredDesignNodeList.AsEnumerable)
             End If
-            FillCheckedListBox()
+            FillGrid()
         End Set
     End Property
 
@@ -469,7 +469,7 @@ Public Class ControlSelNodesDiff
     Private _maxCheckedItems As Integer
     Private _startupCheckedItems As Integer
 
-    Private Sub FillCheckedListBox()
+    Private Sub FillGrid()
         _colList.Clear()
         ' Clearing the search raises TextChanged, so the grid is not left bound to a stale
         ' filtered list.
@@ -658,20 +658,20 @@ Public Class ControlSelNodesDiff
 
         ' In CellContentClick the cell value still holds the state before this click. So True here
         ' means the row is about to be ticked.
-        Dim checkedItemToMove As Boolean = Not CBool(cell.Value)
+        Dim willBeChecked As Boolean = Not CBool(cell.Value)
 
         Dim checkedItemsInSelection As Integer = SelectedDesignNodesList.Count
         Dim checkedItemsInDataWindowCount As Integer = checkedItemsInDataWindow.Count
 
         'Check if maxCheckedItems is reached and new value has to be checked...
-        If (MaxCheckedItems > 0) And (checkedItemsInSelection >= MaxCheckedItems) And checkedItemToMove Then
+        If (MaxCheckedItems > 0) And (checkedItemsInSelection >= MaxCheckedItems) And willBeChecked Then
             MoveItem(0)
             Exit Sub
         End If
 
 
         'If the item has to be checked and is checked down the list, it has to be moved immediately under the others checked
-        If checkedItemToMove Then
+        If willBeChecked Then
             ' A row ticked below the ticked block is moved up to just under it. Only the first
             ' step flips Selected. Example: rows 0 and 1 ticked, click on row 5 gives 5 - 2 = 3
             ' steps, ending at row 2.
@@ -694,7 +694,7 @@ Public Class ControlSelNodesDiff
             End If
 
             'If the item has to be removed and is checked up the list, it has to be moved immediately above the others checked
-        ElseIf (Not checkedItemToMove) Then
+        ElseIf (Not willBeChecked) Then
             ' A row unticked inside the block is moved down to just past the remaining ticked
             ' rows. Example: rows 0 to 3 ticked, untick row 1 gives 4 - 1 - 1 = 2 steps, ending at
             ' row 3.

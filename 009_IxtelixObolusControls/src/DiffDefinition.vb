@@ -290,11 +290,11 @@ Public Class DiffDefinitions
 #End Region
 #Region "Private Method"
 
-    Private Sub IsCaptionUnique(diffDefintion As DiffDefinition, rowIndex As Integer)
+    Private Sub SetCaptionUnique(diffDefinition As DiffDefinition, rowIndex As Integer)
         ' The count includes the item itself, so more than one match means a duplicate. Only
         ' the edited row's flag changes: with captions "A" and "B", renaming the second to "A"
         ' flags only the second row.
-        Dim numMatch As Integer = (From itm In Me Where itm.Caption = diffDefintion.Caption).Count
+        Dim numMatch As Integer = (From itm In Me Where itm.Caption = diffDefinition.Caption).Count
         If numMatch > 1 Then
             MyBase.Items(rowIndex).IsCaptionUnique = False
         Else
@@ -305,7 +305,7 @@ Public Class DiffDefinitions
         ' Only Caption edits on an existing row run the uniqueness check.
         If Not e.ListChangedType = System.ComponentModel.ListChangedType.ItemChanged Then Return
         If e.PropertyDescriptor.Name.Equals("Caption") Then
-            IsCaptionUnique(MyBase.Items(e.NewIndex), e.NewIndex)
+            SetCaptionUnique(MyBase.Items(e.NewIndex), e.NewIndex)
         End If
     End Sub
 #End Region
