@@ -28,19 +28,16 @@ Public Class ControlDesignNodeFormat
                 _format = value
                 ' SetBorder takes the sides in the order left, right, bottom, top.
                 ControlCell1.SetBorder(DesignNodeFormat.BorderLeft, DesignNodeFormat.BorderRight, DesignNodeFormat.BorderBottom, DesignNodeFormat.BorderTop)
-                ' Items(4) is cmdBackColor and Items(3) is cmdForeColor, by the order of
-                ' ToolStrip1's AddRange; reordering the toolbar moves these swatches onto other
-                ' buttons.
-                ToolStrip1.Items(4).BackColor = DesignNodeFormat.BackColor
+                cmdBackColor.BackColor = DesignNodeFormat.BackColor
                 ControlCell1.BackColor = DesignNodeFormat.BackColor
                 Label1.BackColor = DesignNodeFormat.BackColor
                 Label1.ForeColor = DesignNodeFormat.FontColor
-                ToolStrip1.Items(3).BackColor = DesignNodeFormat.FontColor
+                cmdForeColor.BackColor = DesignNodeFormat.FontColor
                 ' The sample text shows the family name, matching what the font dialog sets.
                 Label1.Text = DesignNodeFormat.FontType
                 ' The sample keeps its font when no installed font family has the name in FontType.
-                Dim hasFamily As String = (From c In FontFamily.Families Where c.Name = DesignNodeFormat.FontType Select c.Name).FirstOrDefault
-                If Not hasFamily Is Nothing Then Label1.Font = New Font(hasFamily, DesignNodeFormat.FontSize, FontStyle.Regular)
+                Dim familyName As String = (From c In FontFamily.Families Where c.Name = DesignNodeFormat.FontType Select c.Name).FirstOrDefault
+                If Not familyName Is Nothing Then Label1.Font = New Font(familyName, DesignNodeFormat.FontSize, FontStyle.Regular)
             End If
         End Set
     End Property
@@ -48,7 +45,7 @@ Public Class ControlDesignNodeFormat
     Private Sub cmdForeColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdForeColor.Click
         ' Resetting the colour to Nothing makes the handler below ignore any ColorSelected raised
         ' before the user picks a new colour.
-        ControlColorSelect1.Color = Nothing
+        ControlColorSelect1.Color = Color.Empty
         ' A click while the picker is open only hides it, even if it was opened by the other
         ' colour button; the target is set only on opening.
         If ControlColorSelect1.Visible = True Then
@@ -61,7 +58,7 @@ Public Class ControlDesignNodeFormat
     End Sub
 
     Private Sub cmdBackColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBackColor.Click
-        ControlColorSelect1.Color = Nothing
+        ControlColorSelect1.Color = Color.Empty
         If ControlColorSelect1.Visible = True Then
             ControlColorSelect1.Visible = False
         Else
@@ -231,25 +228,24 @@ Public Class ControlDesignNodeFormat
     End Sub
 
     Private Sub ClearBorders()
-        ' Nothing assigns each side the default value of its type, which No Border relies on to
-        ' remove every line.
-        DesignNodeFormat.BorderLeft = Nothing
-        DesignNodeFormat.BorderRight = Nothing
-        DesignNodeFormat.BorderTop = Nothing
-        DesignNodeFormat.BorderBottom = Nothing
+        ' No Border relies on BorderLineTypes.None to remove every line.
+        DesignNodeFormat.BorderLeft = BorderLineTypes.None
+        DesignNodeFormat.BorderRight = BorderLineTypes.None
+        DesignNodeFormat.BorderTop = BorderLineTypes.None
+        DesignNodeFormat.BorderBottom = BorderLineTypes.None
     End Sub
 
     Private Sub ControlColorSelect1_ColorSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ControlColorSelect1.ColorSelected
         ' The default colour means nothing was picked, so the format and preview stay unchanged.
-        If Not ControlColorSelect1.Color = Nothing Then
+        If Not ControlColorSelect1.Color = Color.Empty Then
             If isBackgrnd = True Then
                 DesignNodeFormat.BackColor = ControlColorSelect1.Color
                 Label1.BackColor = ControlColorSelect1.Color
                 ControlCell1.BackColor = ControlColorSelect1.Color
-                ToolStrip1.Items(4).BackColor = ControlColorSelect1.Color
+                cmdBackColor.BackColor = ControlColorSelect1.Color
             Else
                 DesignNodeFormat.FontColor = ControlColorSelect1.Color
-                ToolStrip1.Items(3).BackColor = ControlColorSelect1.Color
+                cmdForeColor.BackColor = ControlColorSelect1.Color
                 Label1.ForeColor = ControlColorSelect1.Color
             End If
         End If

@@ -108,7 +108,7 @@ Public Class CtrlBookingsFilter
         End Set
     End Property
 
-    Private Sub cmdReset_Click(sender As Object, e As EventArgs) Handles cmdClear.Click
+    Private Sub cmdClear_Click(sender As Object, e As EventArgs) Handles cmdClear.Click
         ' Requires the control to sit on a form; FindForm returning Nothing throws. The Finally
         ' block re-enables the form whatever happens.
         System.Windows.Forms.Application.UseWaitCursor = True
@@ -150,7 +150,7 @@ Public Class CtrlBookingsFilter
         txtTotalTo.Clear()
     End Sub
 
-    Private Sub cmdSelect_Click_1(sender As Object, e As EventArgs) Handles cmdSelect.Click
+    Private Sub cmdSelect_Click(sender As Object, e As EventArgs) Handles cmdSelect.Click
         System.Windows.Forms.Application.UseWaitCursor = True
         FindForm.Cursor = Cursors.WaitCursor
         FindForm.Enabled = False

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Public Class CtrlFillList
     Private _isBlocked As Boolean = False
-    Dim b As Boolean
+    Dim selectingFromText As Boolean
 
     Public Property isBlocked() As Boolean
         Get
@@ -62,11 +62,11 @@ Public Class CtrlFillList
             ' over "Andes" when Banana is listed first.
             For Each itm In ListBox1.Items
                 If itm.ToString.ToLower.Contains(TextBox1.Text.ToLower) Then
-                    ' While b is True, SelectedIndexChanged leaves the text as typed. Without it,
+                    ' While selectingFromText is True, SelectedIndexChanged leaves the text as typed. Without it,
                     ' typing "ba" would be replaced by "Banana" mid-entry.
-                    b = True
+                    selectingFromText = True
                     ListBox1.SelectedItem = itm
-                    b = False
+                    selectingFromText = False
                     ListBox1.Visible = True
                     itemtext = itm.ToString
                     Exit For
@@ -100,14 +100,14 @@ Public Class CtrlFillList
         ' While the list is shown, a selection fills the text and closes the list.
         If ListBox1.Visible Then
             If Not ListBox1.SelectedItem Is Nothing Then
-                If Not b Then
+                If Not selectingFromText Then
                     TextBox1.Text = ListBox1.SelectedItem.ToString
                 End If
                     ListBox1.Visible = False
             End If
         Else
             If Not ListBox1.SelectedItem Is Nothing Then
-                If Not b Then
+                If Not selectingFromText Then
                     TextBox1.Text = ListBox1.SelectedItem.ToString
                 End If
             End If

@@ -177,7 +177,7 @@ Public Class CtrlLastCreatedBookings
         RaiseEvent PositionChanged(Me, EventArgs.Empty)
     End Sub
 
-    Private Sub EnumEditor1_EnumValueChanged(sender As Object, e As EventArgs) Handles EnumType1.EnumValueChanged
+    Private Sub EnumType1_EnumValueChanged(sender As Object, e As EventArgs) Handles EnumType1.EnumValueChanged
         ' Nothing is filtered until DefaultBookings is set. Each change filters the full
         ' DefaultBookings again, so switching types never narrows an already filtered list. Values
         ' other than these two leave the grid unchanged.

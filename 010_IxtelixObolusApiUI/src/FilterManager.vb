@@ -436,10 +436,10 @@ Friend NotInheritable Class FilterManager
             Using sr As New IO.StreamReader(ofd.FileName)
                 Serialized = sr.ReadToEnd()
             End Using
-            Dim DataSetSerializer As New System.Xml.Serialization.XmlSerializer(GetType(Filter))
+            Dim serializer As New System.Xml.Serialization.XmlSerializer(GetType(Filter))
 
             Using Reader As IO.TextReader = New IO.StringReader(Serialized)
-                fltr = CType(DataSetSerializer.Deserialize(Reader), Filter)
+                fltr = CType(serializer.Deserialize(Reader), Filter)
             End Using
         End If
         Return fltr
@@ -518,20 +518,20 @@ Friend NotInheritable Class FilterManager
     ''' order. With no flag set, the result is empty.
     ''' </summary>
     Public Function FilterByType(ByVal type1 As Boolean, ByVal type2 As Boolean, ByVal type3 As Boolean, ByVal bookings As Bookings) As Bookings
-        Dim distributedFiltered As New Bookings(bookings.Manager, True)
+        Dim typeFiltered As New Bookings(bookings.Manager, True)
         If type1 Then
-            distributedFiltered.AddRange(From b In bookings Where b.Type = BookingTypes.Fibu)
+            typeFiltered.AddRange(From b In bookings Where b.Type = BookingTypes.Fibu)
         End If
         If type2 Then
-            distributedFiltered.AddRange(From b In bookings Where b.Type = BookingTypes.Accrual)
+            typeFiltered.AddRange(From b In bookings Where b.Type = BookingTypes.Accrual)
         End If
         If type3 Then
-            distributedFiltered.AddRange(From b In bookings Where b.Type = BookingTypes.Import)
+            typeFiltered.AddRange(From b In bookings Where b.Type = BookingTypes.Import)
         End If
         If Not type1 And Not type2 And Not type3 Then
-            distributedFiltered.Clear()
+            typeFiltered.Clear()
         End If
-        Return distributedFiltered
+        Return typeFiltered
     End Function
 
 

@@ -15,7 +15,7 @@ Public Class FormBookingDetails
     ''' Closes explicitly, because the button's Cancel result alone only ends a dialog shown
     ''' modally.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
+    Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
         Me.Close()
     End Sub
 End Class

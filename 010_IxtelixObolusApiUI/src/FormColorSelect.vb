@@ -19,9 +19,9 @@ Public Class FormColorSelect
 
     Private Sub cmdOk_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdOk.Click
 
-        ' New Drawing.Color equals Color.Empty, the control's starting value, so pressing OK
+        ' Color.Empty is the control's starting value, so pressing OK
         ' without choosing a colour returns Cancel.
-        If ControlColorSelect1.Color <> New Drawing.Color Then
+        If ControlColorSelect1.Color <> Drawing.Color.Empty Then
             DialogResult = Windows.Forms.DialogResult.OK
         Else
             DialogResult = Windows.Forms.DialogResult.Cancel
