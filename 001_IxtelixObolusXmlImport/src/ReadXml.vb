@@ -18,7 +18,7 @@ Public Class ReadXml
     Dim MaxBooking As Integer = 0
     Dim MaxAccount As Integer = 0
     Dim Counter As Integer = 0
-    Dim velocityThread As Integer
+    Dim batchSize As Integer
 
     Dim xmlNodeListBooking As System.Xml.XmlNodeList
     Dim xmlNodeListAccountKart As XmlNodeList = Nothing
@@ -40,9 +40,9 @@ Public Class ReadXml
 
         Me.aplication = aplication
         counter = 0
-        ' Starting batch size; each import run sets it to 25 and RegulateSpeed lowers it near the
+        ' Starting batch size; each import run sets it to 25 and AdjustBatchSize lowers it near the
         ' end.
-        velocityThread = 10
+        batchSize = 10
     End Sub
     ''' <summary>
     ''' Shared by all instances. LastTask sets it when an import ends, whether the import finished
@@ -177,16 +177,16 @@ Public Class ReadXml
     End Function
 
     Private Function LongRunningMethodImportBooking(ByVal ct As CancellationTokenSource, myProgress As IProgress(Of Integer)) As ImportTaskResult
-        Dim ImportTaksResult As New ImportTaskResult
+        Dim importResult As New ImportTaskResult
         Dim listImportBooking As New List(Of BookingImport)
         Dim idTransaction As Integer = 0
-        velocityThread = 25
+        batchSize = 25
         Dim cont = 0
         Dim contIdAccountNotExist = 0
         Dim contImportBooking = 0
         Dim creationDateTemp As String = ""
         Dim lastChangedUserNameTemp As String = ""
-        ImportTaksResult.StartTime = DateTime.Now
+        importResult.StartTime = DateTime.Now
 
         For Each node As XmlNode In xmlNodeListBooking
             ' IdTransaction is the 1-based position of the Entry in the file. All bookings read
@@ -295,14 +295,14 @@ Public Class ReadXml
 
             If Not myProgress Is Nothing Then
                 Counter += 1
-                Me.RegulateSpeed(Me.MaxBooking - Me.Counter)
+                Me.AdjustBatchSize(Me.MaxBooking - Me.Counter)
                 myProgress.Report(Me.Counter)
 
                 ' Bookings are collected per Entry and are only checked and saved when Counter
-                ' reaches a multiple of velocityThread. One batch therefore covers that many
+                ' reaches a multiple of batchSize. One batch therefore covers that many
                 ' entries, not that many bookings. Saving happens only inside this progress block,
                 ' so a call without a progress reporter buffers bookings but never writes them.
-                If (Me.Counter Mod Me.velocityThread = 0) Then
+                If (Me.Counter Mod Me.batchSize = 0) Then
                     Dim bookings = aplication.Bookings   ' get data object (bookings)
                     ' bookings is Ixtelix.Data.DataTableObject(Of Booking)
                     ' may save single Booking, but for copying large amount of bookings, always use bookings.Save()
@@ -369,11 +369,11 @@ Public Class ReadXml
         AddTextToFile(pathLogFile, String.Format("Bookings Inserted: {0}", contImportBooking))
         AddTextToFile(pathLogFile, String.Format("Bookings failed: {0}", contIdAccountNotExist))
 
-        ImportTaksResult.Title = String.Format("Gelesene Buchungen: {0}", cont)
-        ImportTaksResult.SuccessfullyText = String.Format("{0} übernommen", contImportBooking)
-        ImportTaksResult.NotImportedText = String.Format("{0} nicht übernommen", contIdAccountNotExist)
-        ImportTaksResult.EndTime = DateTime.Now
-        Return ImportTaksResult
+        importResult.Title = String.Format("Gelesene Buchungen: {0}", cont)
+        importResult.SuccessfullyText = String.Format("{0} übernommen", contImportBooking)
+        importResult.NotImportedText = String.Format("{0} nicht übernommen", contIdAccountNotExist)
+        importResult.EndTime = DateTime.Now
+        Return importResult
     End Function
 
     Private Sub ReportProgressBooking(stepNumber As Integer)
@@ -384,9 +384,9 @@ Public Class ReadXml
         ' culture and returns a string, so the "{0:0}" format has no effect and the label shows,
         ' for example, "25,00 %" under a German culture. MaxBooking is at least 1 whenever this
         ' runs, because reports come only from the loop over its entries.
-        Dim porcentT As String = FormatNumber((CDbl(stepNumber * 100) / Me.MaxBooking), 2)
-        SetLabelValue(Me.myLbProgress, String.Format("{0:0} %", porcentT))
-        ChangeLabelColor(Me.myLbProgress, porcentT)
+        Dim percentText As String = FormatNumber((CDbl(stepNumber * 100) / Me.MaxBooking), 2)
+        SetLabelValue(Me.myLbProgress, String.Format("{0:0} %", percentText))
+        ChangeLabelColor(Me.myLbProgress, percentText)
         SetWaitCursor()
     End Sub
     ''---------------------------------------------------------------Import Account
@@ -396,9 +396,9 @@ Public Class ReadXml
 
     Private Function LongRunningMethodImportAccount(ByVal ct As CancellationTokenSource, myProgress As IProgress(Of Integer)) As ImportTaskResult
 
-        Dim ImportTaksResult As New ImportTaskResult
+        Dim importResult As New ImportTaskResult
         Dim contImportAccount As Integer = 0
-        ImportTaksResult.StartTime = DateTime.Now
+        importResult.StartTime = DateTime.Now
         Dim listImportAccount As New List(Of AccountImport)
 
         'Kart
@@ -473,7 +473,7 @@ Public Class ReadXml
         End If
 
         Dim accounts = aplication.Accounts
-        Me.velocityThread = 25
+        Me.batchSize = 25
         Dim contAccountNumber As Integer = 0
         For Each account As AccountImport In listImportAccount
             ' Only cost centres and cost types of classification area C or D are added or updated.
@@ -537,11 +537,11 @@ Public Class ReadXml
             End If
             If Not myProgress Is Nothing Then
                 Counter += 1
-                Me.RegulateSpeed(Me.MaxAccount - Me.Counter)
+                Me.AdjustBatchSize(Me.MaxAccount - Me.Counter)
                 myProgress.Report(Me.Counter)
                 ' Same batch rule as for bookings, but every account, including skipped ones,
                 ' counts toward the batch.
-                If (Me.Counter Mod Me.velocityThread = 0) Then
+                If (Me.Counter Mod Me.batchSize = 0) Then
                     'insert account
                     If Not accounts Is Nothing Then
                         accounts.Save(False)
@@ -550,21 +550,21 @@ Public Class ReadXml
             End If
         Next
 
-        ImportTaksResult.Title = String.Format("Gelesene Konten: {0}", listImportAccount.Count)
-        ImportTaksResult.SuccessfullyText = String.Format("{0} übernommen", contImportAccount)
-        ImportTaksResult.NotImportedText = String.Format("{0} nicht übernommen", listImportAccount.Count - contImportAccount)
-        ImportTaksResult.EndTime = DateTime.Now
+        importResult.Title = String.Format("Gelesene Konten: {0}", listImportAccount.Count)
+        importResult.SuccessfullyText = String.Format("{0} übernommen", contImportAccount)
+        importResult.NotImportedText = String.Format("{0} nicht übernommen", listImportAccount.Count - contImportAccount)
+        importResult.EndTime = DateTime.Now
         listImportAccount = New List(Of AccountImport)
-        Return ImportTaksResult
+        Return importResult
     End Function
 
     Private Sub ReportProgressAccount(stepNumber As Integer)
         SetLabelValue(Me.myLbStepBooking, String.Format("Konto ({0}/{1})", stepNumber, Me.MaxAccount))
         SetProgressBarValue(myProgressBarXml, stepNumber)
         ' Same percentage as for bookings, taken over MaxAccount.
-        Dim porcentT As String = FormatNumber((CDbl(stepNumber * 100) / Me.MaxAccount), 2)
-        SetLabelValue(Me.myLbProgress, String.Format("{0:0} %", porcentT))
-        ChangeLabelColor(Me.myLbProgress, porcentT)
+        Dim percentText As String = FormatNumber((CDbl(stepNumber * 100) / Me.MaxAccount), 2)
+        SetLabelValue(Me.myLbProgress, String.Format("{0:0} %", percentText))
+        ChangeLabelColor(Me.myLbProgress, percentText)
         SetWaitCursor()
     End Sub
 
@@ -611,12 +611,12 @@ Public Class ReadXml
     ''' 75, 80 and 90, then on every entry from 94 to 103. The last item always leaves residue 0,
     ''' which forces size 1, so the final partial batch is always saved.
     ''' </summary>
-    Private Sub RegulateSpeed(residue As Integer)
-        If (residue < Me.velocityThread) Then
+    Private Sub AdjustBatchSize(residue As Integer)
+        If (residue < Me.batchSize) Then
             If (residue < 10) Then
-                Me.velocityThread = 1
+                Me.batchSize = 1
             Else
-                Me.velocityThread = 10
+                Me.batchSize = 10
             End If
         End If
     End Sub

@@ -199,7 +199,7 @@ Public Class TopalImport
             ' The year's Topal bookings are deleted only once login and fetch have succeeded.
             Me.Application.Bookings.DeleteFibuRows()
 
-            Dim accountID As String = ""
+            Dim costCenterCode As String = ""
 
             Me.Application.Bookings.BeginBulkImport()
             ' Value rises once per transaction, so it ends at Maximum.
@@ -240,22 +240,22 @@ Public Class TopalImport
                         If topalAccount.AccTypeFID = 3 Or topalAccount.AccTypeFID = 4 Then
 
                             If itm.CostCenterFID > -1 Then
-                                accountID = itm.GetCostCode(Me.topalManager.CostCenters)
+                                costCenterCode = itm.GetCostCode(Me.topalManager.CostCenters)
                                 ' DocDate goes through ToShortDateString and CDate, both in
                                 ' the current culture, so the round trip keeps the day and
                                 ' drops the time part.
                                 Me.CreateBooking(topalTransaction.DocNum, CDate(topalTransaction.DocDate.ToShortDateString), CType(topalTransaction, TzDataRow).Cells(9).DateValue, _
-                                                    itm.PostingIndex, topalAccount.Code, itm.Text, Convert.ToSingle(itm.Amount), accountID, itm.IsDebit)
+                                                    itm.PostingIndex, topalAccount.Code, itm.Text, Convert.ToSingle(itm.Amount), costCenterCode, itm.IsDebit)
 
                             Else
                                 If nextPosting Is Nothing Then
-                                    accountID = ""
-                                    Me.CreateBooking(topalTransaction.DocNum, CDate(topalTransaction.DocDate.ToShortDateString), CType(topalTransaction, TzDataRow).Cells(9).DateValue, itm.PostingIndex, topalAccount.Code, itm.Text, Convert.ToSingle(itm.Amount), accountID, itm.IsDebit)
+                                    costCenterCode = ""
+                                    Me.CreateBooking(topalTransaction.DocNum, CDate(topalTransaction.DocDate.ToShortDateString), CType(topalTransaction, TzDataRow).Cells(9).DateValue, itm.PostingIndex, topalAccount.Code, itm.Text, Convert.ToSingle(itm.Amount), costCenterCode, itm.IsDebit)
 
                                 Else
                                     If nextPosting.CostCenterFID < 0 Then
-                                        accountID = ""
-                                        Me.CreateBooking(topalTransaction.DocNum, CDate(topalTransaction.DocDate.ToShortDateString), CType(topalTransaction, TzDataRow).Cells(9).DateValue, itm.PostingIndex, topalAccount.Code, itm.Text, Convert.ToSingle(itm.Amount), accountID, itm.IsDebit)
+                                        costCenterCode = ""
+                                        Me.CreateBooking(topalTransaction.DocNum, CDate(topalTransaction.DocDate.ToShortDateString), CType(topalTransaction, TzDataRow).Cells(9).DateValue, itm.PostingIndex, topalAccount.Code, itm.Text, Convert.ToSingle(itm.Amount), costCenterCode, itm.IsDebit)
 
                                     End If
 
@@ -668,49 +668,49 @@ Public Class TopalImport
             Throw New InvalidOperationException(String.Format("Konto ""{0}"" konnte nicht gefunden werden.", tacc))
         End If
 
-        Dim acc As Ixtelix.Obolus.Api.Booking = Me.Application.Bookings.AddNew()
+        Dim newBooking As Ixtelix.Obolus.Api.Booking = Me.Application.Bookings.AddNew()
 
-        acc.DocumentNumber = docnum
-        acc.DocumentNrAsStr = docnum.ToString()
-        acc.DocumentDate = docdate
+        newBooking.DocumentNumber = docnum
+        newBooking.DocumentNrAsStr = docnum.ToString()
+        newBooking.DocumentDate = docdate
 
-        acc.PeriodDate = docdate
+        newBooking.PeriodDate = docdate
 
-        acc.CostType = Me.GetOboAccount(tacc)
+        newBooking.CostType = Me.GetOboAccount(tacc)
 
         ' When the text fails validation it is cut to its first 247 characters plus "...", 250
         ' characters in all.
         If Me.Application.Bookings.ValidateValue("Description", text, False) Then
-            acc.Description = text
+            newBooking.Description = text
         Else
-            acc.Description = text.Substring(0, 247) & "..."
+            newBooking.Description = text.Substring(0, 247) & "..."
         End If
 
-        acc.Total = amount
+        newBooking.Total = amount
 
         'Den Kostenträger festlegen
-        acc.CostProfitCenter = GetOboCostCenter(costCenter)
+        newBooking.CostProfitCenter = GetOboCostCenter(costCenter)
 
         If isDebit Then
-            acc.BalanceType = Ixtelix.Obolus.Api.BalanceTypes.Debit
+            newBooking.BalanceType = Ixtelix.Obolus.Api.BalanceTypes.Debit
         Else
-            acc.BalanceType = Ixtelix.Obolus.Api.BalanceTypes.Credit
+            newBooking.BalanceType = Ixtelix.Obolus.Api.BalanceTypes.Credit
         End If
 
-        acc.Type = Ixtelix.Obolus.Api.BookingTypes.Fibu
-        acc.CreationDate = created
+        newBooking.Type = Ixtelix.Obolus.Api.BookingTypes.Fibu
+        newBooking.CreationDate = created
 
-        acc.DocumentIndex = CStr(pstId)
+        newBooking.DocumentIndex = CStr(pstId)
 
         'Den SubTyp des CostProfitCenter ableiten
-        If acc.CostProfitCenter IsNot Nothing Then
+        If newBooking.CostProfitCenter IsNot Nothing Then
             ' The cost center's account type is turned into its numeric string and parsed as
             ' BookingSubTypes. The match is by numeric value, not by name, so both enums must
             ' keep matching values. When no cost center was found, SubType is left as AddNew
             ' set it.
-            Dim typ As String = CStr(CType(acc.CostProfitCenter.Type, Int32))
+            Dim typ As String = CStr(CType(newBooking.CostProfitCenter.Type, Int32))
 
-            If Not [Enum].TryParse(Of Ixtelix.Obolus.Api.BookingSubTypes)(typ, True, acc.SubType) Then
+            If Not [Enum].TryParse(Of Ixtelix.Obolus.Api.BookingSubTypes)(typ, True, newBooking.SubType) Then
                 Throw New InvalidOperationException("Buchungs-Subtyp konnte nicht bestimmt werden.")
             End If
         End If
@@ -772,7 +772,7 @@ Public Class TopalImport
 
     End Function
 
-    Private Sub ConvertCostCenter(ByVal costcentertId As String, ByVal costcenterName As String, ByVal isProject As Boolean, ByVal isActive As Boolean)
+    Private Sub ConvertCostCenter(ByVal costCenterId As String, ByVal costcenterName As String, ByVal isProject As Boolean, ByVal isActive As Boolean)
 
         If Me.Application Is Nothing Then
             Throw New InvalidOperationException("Das OBOLUS Application Objekt wurde nicht gesetzt!")
@@ -780,11 +780,11 @@ Public Class TopalImport
 
 
         Try
-            Dim acc As Ixtelix.Obolus.Api.Account = Me.Application.Accounts.ItemById(costcentertId)
+            Dim acc As Ixtelix.Obolus.Api.Account = Me.Application.Accounts.ItemById(costCenterId)
 
             If acc Is Nothing Then
                 acc = New Ixtelix.Obolus.Api.Account
-                acc.Id = costcentertId
+                acc.Id = costCenterId
                 acc.Name = costcenterName
                 acc.TransferCode = Ixtelix.Obolus.Api.TransferCodes.TaxCodeExport
                 acc.IsActive = isActive
@@ -1097,19 +1097,19 @@ Public Class TopalImport
         ' Every detail must name a code registered while the chart of accounts was imported.
         ' Cost center nodes are never registered, so a detail pointing at one throws and
         ' aborts the import.
-        For Each tNode As ICounterDetail In CType(toCounter, ICOATreeView).CounterDetails
-            Dim node = GetOboNode(tNode.COAItem.Code)
+        For Each detail As ICounterDetail In CType(toCounter, ICOATreeView).CounterDetails
+            Dim node = GetOboNode(detail.COAItem.Code)
 
             If node IsNot Nothing Then
                 ' State True adds the node's amount to the total; False subtracts it.
-                If tNode.State Then
+                If detail.State Then
                     oboTotal.Definitions.Add(node, Ixtelix.Obolus.Api.Operator.Plus, TotalDefinitionType.TotalNormally)
                 Else
                     oboTotal.Definitions.Add(node, Ixtelix.Obolus.Api.Operator.Minus, TotalDefinitionType.TotalNormally)
 
                 End If
             Else
-                Throw New InvalidOperationException(String.Format("Topal Konto mit dem Code ""{0}"" konnte in OBOLUS nicht gefunden werden.", tNode.COAItem.Code))
+                Throw New InvalidOperationException(String.Format("Topal Konto mit dem Code ""{0}"" konnte in OBOLUS nicht gefunden werden.", detail.COAItem.Code))
             End If
 
         Next
@@ -1200,13 +1200,13 @@ Public Class TopalImport
         End If
 
 
-        Dim datLevel As Int32 = level + 1
+        Dim childLevel As Int32 = level + 1
         Dim items = From p In ccList
-                     Where p.Level = datLevel And Not p.IsGroup And p.GroupId = grpId
+                     Where p.Level = childLevel And Not p.IsGroup And p.GroupId = grpId
                      Order By p.Order
 
         Dim itemsGrp = From p In ccList
-                      Where p.Level = datLevel And p.IsGroup And p.GroupId = grpId
+                      Where p.Level = childLevel And p.IsGroup And p.GroupId = grpId
                       Order By p.Order
 
         ' When groups and plain cost centers share a level, the plain ones go under an extra

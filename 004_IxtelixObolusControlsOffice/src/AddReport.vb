@@ -3,7 +3,7 @@ Public Class AddReport
     ''' Stays empty if the dialog closes without a button click, so callers then get an empty
     ''' string.
     ''' </summary>
-    Private val As String = ""
+    Private chosenAction As String = ""
 
     Public Sub New()
         MyBase.New()
@@ -16,17 +16,17 @@ Public Class AddReport
     End Sub
 
     Private Sub cmdCopy_Click(sender As Object, e As EventArgs) Handles cmdCopy.Click
-        Me.val = "copy"
+        Me.chosenAction = "copy"
         Me.Close()
     End Sub
 
     Private Sub cmdMove_Click(sender As Object, e As EventArgs) Handles cmdMove.Click
-        Me.val = "move"
+        Me.chosenAction = "move"
         Me.Close()
     End Sub
 
     Private Sub cmdOldDir_Click(sender As Object, e As EventArgs) Handles cmdOldDir.Click
-        Me.val = "link"
+        Me.chosenAction = "link"
         Me.Close()
     End Sub
 
@@ -35,6 +35,6 @@ Public Class AddReport
     ''' </summary>
     Public Function ShowForm() As String
         Me.ShowDialog()
-        Return Me.val
+        Return Me.chosenAction
     End Function
 End Class

@@ -533,10 +533,10 @@ Public MustInherit Class SimpleLoggerBase
     Private Sub WriteSummary(writer As StreamWriter, level As LogLevel, list As List(Of LogEntry))
         ' A level with no entries writes no header at all.
         If list IsNot Nothing AndAlso list.Count <> 0 Then
-            Dim sSmryCnt = " - " & LoggerStrings.Count & ": "
+            Dim countLabel = " - " & LoggerStrings.Count & ": "
             writer.WriteLine()
             writer.WriteLine(StrDup(80, "*"c))
-            writer.WriteLine(GetLogLevelName(level) & sSmryCnt & list.Count.ToString())
+            writer.WriteLine(GetLogLevelName(level) & countLabel & list.Count.ToString())
             writer.WriteLine(StrDup(80, "*"c))
             For Each entry In list
                 ' Afterwards LogSummaryEntriesCache holds exactly the summarized entries in
@@ -576,11 +576,11 @@ Public MustInherit Class SimpleLoggerBase
         Await Task.Run(
             Sub()
                 If logs.Count > 0 Then
-                    Dim isDequeue As Boolean = True
-                    While isDequeue
-                        Dim RmvdEntryVal As LogEntry = Nothing
-                        isDequeue = logs.TryDequeue(RmvdEntryVal)
-                        If isDequeue = True Then Call WriteEntryToLog(RmvdEntryVal)
+                    Dim dequeued As Boolean = True
+                    While dequeued
+                        Dim dequeuedEntry As LogEntry = Nothing
+                        dequeued = logs.TryDequeue(dequeuedEntry)
+                        If dequeued = True Then Call WriteEntryToLog(dequeuedEntry)
                     End While
                 End If
             End Sub)

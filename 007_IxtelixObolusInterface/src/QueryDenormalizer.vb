@@ -162,14 +162,14 @@ Public Class QueryDenormalizer
            m2 = budgets.BY.Ending.Month
            y2 = budgets.BY.Ending.Year
 
-           Dim conPeriods As List(Of NPeriod)
+           Dim yearPeriods As List(Of NPeriod)
            ' A fiscal year inside one calendar year takes months m1..m2. Otherwise it takes
            ' m1..12 of y1 and 1..m2 of y2. For example, beginning month 7 and ending month 6 of
            ' the next year gives 12 periods ordered 7..12, 1..6.
            If y1 = y2 AndAlso m1 <= m2 Then
-               conPeriods = perioden.Where(Function(itm) (itm.Jahr = y1 AndAlso itm.Monat >= m1 AndAlso itm.Monat <= m2)).OrderBy(Function(itm) itm.Jahr).ThenBy(Function(itm) itm.Monat).ToList()
+               yearPeriods = perioden.Where(Function(itm) (itm.Jahr = y1 AndAlso itm.Monat >= m1 AndAlso itm.Monat <= m2)).OrderBy(Function(itm) itm.Jahr).ThenBy(Function(itm) itm.Monat).ToList()
            Else
-               conPeriods = perioden.Where(Function(itm) (itm.Jahr = y1 AndAlso itm.Monat >= m1) OrElse (itm.Jahr = y2 AndAlso itm.Monat <= m2)).OrderBy(Function(itm) itm.Jahr).ThenBy(Function(itm) itm.Monat).ToList()
+               yearPeriods = perioden.Where(Function(itm) (itm.Jahr = y1 AndAlso itm.Monat >= m1) OrElse (itm.Jahr = y2 AndAlso itm.Monat <= m2)).OrderBy(Function(itm) itm.Jahr).ThenBy(Function(itm) itm.Monat).ToList()
            End If
 
            Dim currentSort = budgets.Sort
@@ -183,8 +183,8 @@ Public Class QueryDenormalizer
                If accId <> bval.Row.Id Then
                    accId = bval.Row.Id
                    columnIdx = 0
-                   For Each per In conPeriods
-                       ' columnIdx is the 1-based position in conPeriods, so with the example
+                   For Each per In yearPeriods
+                       ' columnIdx is the 1-based position in yearPeriods, so with the example
                        ' above column 1 is month 7. The period order must match the budget
                        ' columns.
                        columnIdx += 1
