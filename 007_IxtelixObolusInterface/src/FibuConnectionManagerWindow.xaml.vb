@@ -57,7 +57,7 @@ Public Class FibuConnectionManagerWindow
       Me.control.control_nrKreis.Visibility = System.Windows.Visibility.Collapsed
 
       'ControllEvents
-      AddHandler Me.control.dgFibuConnection.SelectionChanged, AddressOf Me.OnGjahrSelectionChanged
+      AddHandler Me.control.dgFibuConnection.SelectionChanged, AddressOf Me.OnConnectionSelectionChanged
       AddHandler Me.control.control_verdichtung.SelectedOptionChanged, AddressOf Me.OnVerdichtedOptionChanged
 
       AddHandler Me.control.btn_new.Click, AddressOf Me.ClickedAppend
@@ -85,7 +85,7 @@ Public Class FibuConnectionManagerWindow
       System.Windows.Window.GetWindow(Me).Close()
    End Sub
 
-   Private Sub OnGjahrSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Controls.SelectionChangedEventArgs)
+   Private Sub OnConnectionSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Controls.SelectionChangedEventArgs)
       Me.currItem = TryCast((Me.control.dgFibuConnection.SelectedItem), Api.FibuConnection)
       Me.EnableButtons((Me.currItem IsNot Nothing))
    End Sub

@@ -201,14 +201,14 @@ Public Class DataType
         End If
     End Sub
 
-    Private Sub cbxPeriod_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboPeriod.Enter
+    Private Sub cboPeriod_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboPeriod.Enter
         ' The index is remembered on entry so a No or Cancel answer below can restore it. Setting
         ' SelectedIndex in code does not raise SelectionChangeCommitted, so the restore does not
         ' come back here.
         currentPeriod = cboPeriod.SelectedIndex
     End Sub
 
-    Private Sub cbxPeriod_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboPeriod.SelectionChangeCommitted
+    Private Sub cboPeriod_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboPeriod.SelectionChangeCommitted
         ' The selected index plus one is cast straight to Periodicity, which relies on each enum
         ' value equalling its position in GetValues. The combo only lists positions 1 to 4, so
         ' list index 0 maps to position 1.
@@ -279,17 +279,17 @@ Public Class DataType
         Dim pfPeriods As New List(Of CboItem)
 
         'Liste der Periodizitäten im ComboBox zusammenstellen
-        Dim pfPeriodizities() As Periodicity = CType([Enum].GetValues(GetType(Periodicity)), Periodicity())
-        Dim pfPeriodzitiesLabels() As String = Ixtelix.Core.HelperFunctions.GetEnumDescriptions(GetType(Periodicity))
-        For i As Integer = 0 To pfPeriodizities.Length - 1
+        Dim pfPeriodicities() As Periodicity = CType([Enum].GetValues(GetType(Periodicity)), Periodicity())
+        Dim pfPeriodicityLabels() As String = Ixtelix.Core.HelperFunctions.GetEnumDescriptions(GetType(Periodicity))
+        For i As Integer = 0 To pfPeriodicities.Length - 1
             ' Each pass resizes the description array to i + 1 entries and overwrites entry i with
             ' the translated label. At the end it has one label per enum value.
-            ReDim Preserve pfPeriodzitiesLabels(i)
-            pfPeriodzitiesLabels(i) = EnumTranslation.GetPeriodicityLabel(pfPeriodizities(i))
+            ReDim Preserve pfPeriodicityLabels(i)
+            pfPeriodicityLabels(i) = EnumTranslation.GetPeriodicityLabel(pfPeriodicities(i))
         Next
         ' Only enum positions 1 to 4 are offered, so Periodicity needs at least five members.
         For i As Integer = 1 To 4
-            pfPeriods.Add(New CboItem(pfPeriodizities(i), pfPeriodzitiesLabels(i)))
+            pfPeriods.Add(New CboItem(pfPeriodicities(i), pfPeriodicityLabels(i)))
         Next
         ' DataSource, DisplayMember and ValueMember are set before the SelectedValue binding so
         ' Period can be matched against the item values.
