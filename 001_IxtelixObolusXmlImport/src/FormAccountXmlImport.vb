@@ -117,7 +117,7 @@ Public Class FormAccountXmlImport
         hr = 0
         min = 0
         sec = 0
-        ' The counters are reset before the timer starts, so the first tick shows 0 min : 1 sek.
+        ' The counters are reset before the timer starts, so the first tick shows 0 Std : 0 min : 1 sek.
         Me.TimerXmlImportAccount.Enabled = True
         Me.TimerXmlImportAccount.Start()
 
@@ -298,23 +298,24 @@ Public Class FormAccountXmlImport
         ' Work Time
         sec += 1
 
-        ' Rollover runs through ElseIf, so hours advance one tick after minutes reach 60. Example:
-        ' at 59 min 59 sek the next tick shows 60 min : 0 sek, and the tick after that sets min 0
-        ' and hr 1.
+        ' Seconds carry into minutes and minutes into hours on the same tick. Example: at
+        ' 0 Std : 59 min : 59 sek the next tick shows 1 Std : 0 min : 0 sek.
         If sec = 60 Then
             sec = 0
             min += 1
-        ElseIf (min = 60) Then
+        End If
+        If (min = 60) Then
             min = 0
             hr += 1
-        ElseIf hr = 24 Then
+        End If
+        If hr = 24 Then
             hr = 0
             min = 0
             sec = 0
         End If
 
         ' Result time
-        ResultTime = String.Format("{1} min : {2} sek", hr, min, sec)
+        ResultTime = String.Format("{0} Std : {1} min : {2} sek", hr, min, sec)
         Utils.SetLabelValue(lbTimeAccount, ResultTime)
 
     End Sub
@@ -473,9 +474,7 @@ Public Class FormAccountXmlImport
             Exit Try
         End Try
 
-        If CancelToken.IsCancellationRequested = False Then
-            result = True
-        Else
+        If CancelToken Is Nothing OrElse CancelToken.IsCancellationRequested Then
             result = False
         End If
 
