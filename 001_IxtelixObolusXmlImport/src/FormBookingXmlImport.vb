@@ -234,15 +234,17 @@ Public Class FormBookingXmlImport
         sec = sec + 1
 
 
-        ' One carry is applied per tick, in this order. From 0:59:59 the display shows 0 Std : 60
-        ' min : 0 sek, and on the next tick 1 Std : 0 min : 1 sek.
+        ' Carries are applied on the same tick, in this order. From 0:59:59 the display shows
+        ' 1 Std : 0 min : 0 sek.
         If sec = 60 Then
             sec = 0
             min = min + 1
-        ElseIf min = 60 Then
+        End If
+        If min = 60 Then
             min = 0
             hr = hr + 1
-        ElseIf hr = 24 Then
+        End If
+        If hr = 24 Then
             hr = 0
             min = 0
             sec = 0
@@ -320,7 +322,13 @@ Public Class FormBookingXmlImport
             strLogFile = TxtLogFileBooking.Text
             ' Deletes an existing log file so each import starts a new log.
             If Not String.IsNullOrWhiteSpace(strLogFile) AndAlso IO.File.Exists(strLogFile) Then
-                IO.File.Delete(strLogFile)
+                Try
+                    IO.File.Delete(strLogFile)
+                Catch ex As Exception
+                    Utils.MessageError(ex.Message.ToString())
+                    result = False
+                    Exit Sub
+                End Try
             End If
         Else
             ' An empty string means no log file and is passed on to Logs and the parser.
