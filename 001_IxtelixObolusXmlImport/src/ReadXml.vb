@@ -62,6 +62,7 @@ Public Class ReadXml
     Public Sub AddComponentsBooking(formBookingXmlImport As FormBookingXmlImport, path As String, pathLogFile As String, progressBarXml As ProgressBar, lbStepBooking As Label, lbProgress As Label, timerXmlImport As System.Windows.Forms.Timer, lbTime As Label)
         ' Set before loading so that a load failure is written to this run's log file.
         Me.pathLogFile = pathLogFile
+        Me.Counter = 0
         Me.xmlNodeListBooking = XmlFileToNodeListBooking(path)
         Me.MaxBooking = Me.xmlNodeListBooking.Count
         Me.myProgressBarXml = progressBarXml
@@ -85,8 +86,9 @@ Public Class ReadXml
     Public Function XmlFileToNodeListBooking(xmlPath As String) As XmlNodeList
         Try
             Dim xmlDoc As XmlDocument = New XmlDocument()
-            Dim xmlFS As FileStream = New FileStream(xmlPath, FileMode.Open, FileAccess.Read)
-            xmlDoc.Load(xmlFS)
+            Using xmlFS As FileStream = New FileStream(xmlPath, FileMode.Open, FileAccess.Read)
+                xmlDoc.Load(xmlFS)
+            End Using
             Return xmlDoc.GetElementsByTagName("Entry")
         Catch ex As Exception
             AddLogCatch(Me.pathLogFile, "XmlFileToNodeListBooking", ex, Me.GetType.Name)
@@ -98,6 +100,9 @@ Public Class ReadXml
 #Region "Import Account"
     Public Sub AddComponentsAccount(formAccountXmlImport As FormAccountXmlImport, pathKart As String, pathKst As String, pathLog As String, progressBarXml As ProgressBar, lbStepBooking As Label, lbProgress As Label, timerXmlImport As System.Windows.Forms.Timer, ckUpdateNames As CheckBox, lbTimeAccount As Label)
         Me.Counter = 0
+        Me.MaxAccount = 0
+        Me.xmlNodeListAccountKart = Nothing
+        Me.xmlNodeListAccountKst = Nothing
         Me.pathLogFile = pathLog
 
         If Not String.IsNullOrEmpty(pathKart) Then
@@ -148,8 +153,9 @@ Public Class ReadXml
     Public Function XmlDocumentAccountKart(pathKart As String) As XmlDocument
         Try
             Dim xmlDocument As XmlDocument = New XmlDocument()
-            Dim xmlFS As FileStream = New FileStream(pathKart, FileMode.Open, FileAccess.Read)
-            xmlDocument.Load(xmlFS)
+            Using xmlFS As FileStream = New FileStream(pathKart, FileMode.Open, FileAccess.Read)
+                xmlDocument.Load(xmlFS)
+            End Using
 
             Return xmlDocument
         Catch ex As Exception
@@ -160,8 +166,9 @@ Public Class ReadXml
     Public Function XmlDocumentAccountKst(pathKst As String) As XmlDocument
         Try
             Dim xmlDocument As XmlDocument = New XmlDocument()
-            Dim xmlFS As FileStream = New FileStream(pathKst, FileMode.Open, FileAccess.Read)
-            xmlDocument.Load(xmlFS)
+            Using xmlFS As FileStream = New FileStream(pathKst, FileMode.Open, FileAccess.Read)
+                xmlDocument.Load(xmlFS)
+            End Using
 
             Return xmlDocument
         Catch ex As Exception
