@@ -56,6 +56,8 @@ Public Class XmlImportFormManager
 
     Public Event ImportBookingClick As ImportBookingClick
 
+    Public Event ImportClick As ImportBookingClick
+
     Public Event ImportAccountClick As ImportAccountClick
 
     Public Delegate Sub FormClosedEventHandler()
@@ -91,6 +93,12 @@ Public Class XmlImportFormManager
         Utils.SetWaitCursor()
         Me.App.Bookings.Requery()
 
+        If _formBookingXmlImport Is Nothing = False Then
+            RemoveHandler _formBookingXmlImport.XmlImportBookingClick, AddressOf OnImportBookingClick
+            RemoveHandler _formBookingXmlImport.FormClosed, AddressOf OnFormClosed
+            _formBookingXmlImport.Dispose()
+        End If
+
         _formBookingXmlImport = New FormBookingXmlImport()
         _formBookingXmlImport.Application = Me.App
 
@@ -111,6 +119,12 @@ Public Class XmlImportFormManager
     Public Function StartImportAccounts(handle As Integer) As Boolean Implements IXmlImportFormManager.StartImportAccounts
         Utils.SetWaitCursor()
         Me.App.Accounts.Requery(True)
+
+        If _formAccountXmlImport Is Nothing = False Then
+            RemoveHandler _formAccountXmlImport.XmlImportAccountClick, AddressOf OnImportAccountClick
+            RemoveHandler _formAccountXmlImport.FormClosed, AddressOf OnFormClosed
+            _formAccountXmlImport.Dispose()
+        End If
 
         _formAccountXmlImport = New FormAccountXmlImport()
         _formAccountXmlImport.Application = Me.App
@@ -168,10 +182,12 @@ Public Class XmlImportFormManager
 
     Protected Friend Overridable Sub OnImportBookingClick(formHandle As Integer)
         RaiseEvent ImportBookingClick(formHandle)
+        RaiseEvent ImportClick(formHandle)
     End Sub
 
     Protected Friend Overridable Sub OnImportAccountClick(formHandle As Integer)
         RaiseEvent ImportAccountClick(formHandle)
+        RaiseEvent ImportClick(formHandle)
     End Sub
 
     ''' <summary>
