@@ -52,14 +52,15 @@ Friend Class CostCenterImport
     End Property
 
     Public Overrides Function ToString() As String
-        Dim result As String = Me.CostCenter.ToString()
+        Dim result As String = String.Empty
         If (Not Me.CostCenter Is Nothing) Then
+            result = Me.CostCenter.ToString()
             result &= " - Id=" + Me.CostCenter.ID.ToString(System.Globalization.CultureInfo.CurrentCulture)
         End If
         If (Not Me.CostCenter Is Nothing) Then
             result &= " , GrpId=" + Me.GroupId.ToString(System.Globalization.CultureInfo.CurrentCulture)
+            result &= " , ParentId=" + Me.ParentId.ToString(System.Globalization.CultureInfo.CurrentCulture)
         End If
-        result &= " , ParentId=" + Me.ParentId.ToString(System.Globalization.CultureInfo.CurrentCulture)
         Return result
     End Function
 
