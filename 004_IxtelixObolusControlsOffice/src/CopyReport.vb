@@ -63,7 +63,9 @@ Public Class CopyReport
                             MessageBoxIcon.Error)
             Exit Sub
         End If
-        If String.Equals(txtFileName.Text, Me.oldFileName, StringComparison.OrdinalIgnoreCase) Then
+        If String.Equals(txtFileName.Text, Me.oldFileName, StringComparison.OrdinalIgnoreCase) OrElse
+                (Not txtFileName.Text.EndsWith(extension, StringComparison.OrdinalIgnoreCase) AndAlso
+                 String.Equals(txtFileName.Text & extension, Me.oldFileName, StringComparison.OrdinalIgnoreCase)) Then
             MessageBox.Show(ResMngr.Get("ErrorFileName"),
                             ResMngr.Get("ErrorFileNameTitle"),
                             MessageBoxButtons.OK,
