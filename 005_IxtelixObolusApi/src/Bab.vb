@@ -946,7 +946,7 @@ Public Class Bab
                     End If
                 Next
             Case Periodicity.Year
-                RetVal &= IIf((P Or value) = value, "1", "0").ToString
+                RetVal &= IIf((Periods.Year Or value) = value, "1", "0").ToString
             Case Else
                 RetVal &= StrDup(18, "0"c)
         End Select
@@ -1031,12 +1031,12 @@ Public Class Bab
     End Function
 
     Public Shared Operator =(objA As Bab, objB As Bab) As Boolean
-        If objA Is Nothing Then Return False
+        If objA Is Nothing Then Return objB Is Nothing
         Return objA.Equals(objB)
     End Operator
 
     Public Shared Operator <>(objA As Bab, objB As Bab) As Boolean
-        If objA Is Nothing Then Return False
+        If objA Is Nothing Then Return objB IsNot Nothing
         Return Not objA.Equals(objB)
     End Operator
 
