@@ -1152,8 +1152,8 @@ Public Class BabDataValue
 
     ''' <summary>
     ''' Derives Type from the node's subtype when Type is empty. A distribution node always
-    ''' overwrites it. A total node overwrites it unless Type is already "uml", compared without
-    ''' regard to case.
+    ''' overwrites it. A total node overwrites it unless Type is already "uml", any other node
+    ''' unless Type is "uml" or "tot", compared without regard to case.
     ''' </summary>
     Private Sub SetType(ByVal node As DesignNode)
         If Type Is Nothing OrElse String.IsNullOrEmpty(Type) Then
@@ -1168,8 +1168,6 @@ Public Class BabDataValue
                     End If
                 Case Else
                     If Type.ToUpperInvariant <> "uml".ToUpperInvariant Then
-                        Me.Type = DesignNode.ConvertSubType(node.SubType)
-                    Else
                         If Type.ToUpperInvariant <> "tot".ToUpperInvariant Then
                             Me.Type = DesignNode.ConvertSubType(node.SubType)
                         End If
@@ -1246,7 +1244,7 @@ Public Class BabDataValue
     End Function
 
     Public Overrides Function GetHashCode() As Integer
-        Return (BabId.ToString(System.Globalization.CultureInfo.InvariantCulture) + RowId + ColumnId).GetHashCode
+        Return (BabId.ToString(System.Globalization.CultureInfo.InvariantCulture) + RowId.ToUpperInvariant + ColumnId.ToUpperInvariant).GetHashCode
     End Function
 
     ''' <summary>
@@ -1297,7 +1295,7 @@ Public Class BabDataValue
 
     Public Shared Operator =(ByVal objA As BabDataValue, objB As BabDataValue) As Boolean
         If objA Is Nothing Then
-            Return False
+            Return objB Is Nothing
         End If
 
         Return objA.Equals(objB)
@@ -1305,7 +1303,7 @@ Public Class BabDataValue
 
     Public Shared Operator <>(ByVal objA As BabDataValue, objB As BabDataValue) As Boolean
         If objA Is Nothing Then
-            Return False
+            Return objB IsNot Nothing
         End If
 
         Return objA.Equals(objB) = False
