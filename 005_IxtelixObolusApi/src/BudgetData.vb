@@ -71,7 +71,7 @@ Public Class BudgetData
     ' For example, account "4000" with period values of 100 under column "8110" and 250 under
     ' column "8120" gives 350.
     Return (From itm As BudgetDataValue In Me
-            Where itm.Row.Id = accId
+            Where itm.Row IsNot Nothing AndAlso itm.Row.Id = accId
             Select itm(period)).Sum()
   End Function
 
@@ -515,8 +515,8 @@ Public Class BudgetDataDetail
   Public Overrides Function GetHashCode() As Integer
     ' Only DesignId, RowId and ColumnId feed the hash, so all period and name variants of one
     ' cell share a hash. For example, DesignId 3, RowId "4000" and ColumnId "8110" hash the
-    ' string "340008110".
-    Return (DesignId.ToString(CultureInfo.InvariantCulture) & RowId & ColumnId).GetHashCode()
+    ' string "340008110", with case ignored as in Equals.
+    Return StringComparer.OrdinalIgnoreCase.GetHashCode(DesignId.ToString(CultureInfo.InvariantCulture) & RowId & ColumnId)
   End Function
 
   ''' <summary>
@@ -549,9 +549,9 @@ Public Class BudgetDataDetail
   ''' Determines whether two Budget Detail objects have the same value.
   ''' </summary>
   Public Shared Operator =(objA As BudgetDataDetail, objB As BudgetDataDetail) As Boolean
-    ' When the left operand is Nothing this returns False, even if the right operand is also
+    ' When the left operand is Nothing this returns True only if the right operand is also
     ' Nothing.
-    If objA Is Nothing Then Return False
+    If objA Is Nothing Then Return objB Is Nothing
     Return objA.Equals(objB)
   End Operator
 
@@ -559,9 +559,9 @@ Public Class BudgetDataDetail
   ''' Determines whether two Budget Detail objects have different values.
   ''' </summary>
   Public Shared Operator <>(objA As BudgetDataDetail, objB As BudgetDataDetail) As Boolean
-    ' When the left operand is Nothing this also returns False, so = and <> can both be False
-    ' for the same pair.
-    If objA Is Nothing Then Return False
+    ' When the left operand is Nothing this returns True unless the right operand is also
+    ' Nothing.
+    If objA Is Nothing Then Return objB IsNot Nothing
     Return Not objA.Equals(objB)
   End Operator
 
