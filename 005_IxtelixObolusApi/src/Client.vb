@@ -213,7 +213,7 @@ Public Shared Overloads Function Equals(a As Object, b As Object) As Boolean
 End Function
 
 Public Overrides Function GetHashCode() As Integer
-    Return Name.ToUpperInvariant.GetHashCode
+    Return Id.GetHashCode
 End Function
 
 
@@ -233,12 +233,12 @@ End Function '
 
 
 Public Shared Operator =(ByVal objA As Client, objB As Client) As Boolean
-    If (objA Is Nothing) Then Return False
+    If (objA Is Nothing) Then Return (objB Is Nothing)
     Return objA.Equals(objB)
 End Operator '
 
 Public Shared Operator <>(ByVal objA As Client, objB As Client) As Boolean
-    If (objA Is Nothing) Then Return False
+    If (objA Is Nothing) Then Return (objB IsNot Nothing)
     Return Not objA.Equals(objB)
 End Operator '
 
