@@ -210,10 +210,11 @@ Public Class Design
 				Throw New ArgumentNullException(NameOf(view))
 			End If
 
-			If Me.GetRelObject(Of DesignNodes)("NodesFromView") Is Nothing Then
-				Me.SetRelObject("NodesFromView", New DesignNodes(Me.Manager, Me, "ParentId = '0'", view, False))
+			Dim cacheKey As String = "NodesFromView_" & view.Id
+			If Me.GetRelObject(Of DesignNodes)(cacheKey) Is Nothing Then
+				Me.SetRelObject(cacheKey, New DesignNodes(Me.Manager, Me, "ParentId = '0'", view, False))
 			End If
-			Return Me.GetRelObject(Of DesignNodes)("NodesFromView")
+			Return Me.GetRelObject(Of DesignNodes)(cacheKey)
 		End Get
 	End Property
 
@@ -226,10 +227,11 @@ Public Class Design
 				Throw New ArgumentNullException(NameOf(view))
 			End If
 
-			If Me.GetRelObject(Of DesignNodes)("NodesFromViewHidden") Is Nothing Then
-				Me.SetRelObject("NodesFromViewHidden", New DesignNodes(Me.Manager, Me, "ParentId = '0'", view, True))
+			Dim cacheKey As String = "NodesFromViewHidden_" & view.Id
+			If Me.GetRelObject(Of DesignNodes)(cacheKey) Is Nothing Then
+				Me.SetRelObject(cacheKey, New DesignNodes(Me.Manager, Me, "ParentId = '0'", view, True))
 			End If
-			Return Me.GetRelObject(Of DesignNodes)("NodesFromViewHidden")
+			Return Me.GetRelObject(Of DesignNodes)(cacheKey)
 		End Get
 	End Property
 
@@ -1003,7 +1005,7 @@ Public Class Design
 	''' </summary>
 	Public Shared Operator =(objA As Design, objB As Design) As Boolean
 		If (objA Is Nothing) Then
-			Return False
+			Return objB Is Nothing
 		Else
 			Return objA.Equals(objB)
 		End If
@@ -1011,7 +1013,7 @@ Public Class Design
 
 	Public Shared Operator <>(objA As Design, objB As Design) As Boolean
 		If (objA Is Nothing) Then
-			Return False
+			Return objB IsNot Nothing
 		Else
 			Return Not objA.Equals(objB)
 		End If
