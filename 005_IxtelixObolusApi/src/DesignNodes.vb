@@ -529,7 +529,7 @@ Public Class DesignNodes
       If Not String.IsNullOrWhiteSpace(ft) Then ft = ft & " OR "
       ft = ft & "Type = " & DesignNode.ConvertType(type).ToString()
     Next
-    If Not String.IsNullOrWhiteSpace(fo) Then ft = fo & " AND (" & ft & ")"
+    If Not String.IsNullOrWhiteSpace(fo) Then ft = fo & " AND (" & ft & ")" Else ft = "(" & ft & ")"
 
     If _view Is Nothing Then
       If _parentNode Is Nothing Then
