@@ -126,9 +126,9 @@ Public Class Designs
     ''' </remarks>
     Private Sub IDesigns_Add(design As Design) Implements IDesigns.Add
 
-        ' COM clients calling IDesigns.Add come here and reach MyBase.Add directly, so they
-        ' skip the Nothing check and the base tree building of the public Add overload.
-        MyBase.Add(design)
+        ' COM clients calling IDesigns.Add come here and go through the public Add overload,
+        ' so they get its Nothing check and base tree building.
+        Me.Add(design)
 
     End Sub
 
