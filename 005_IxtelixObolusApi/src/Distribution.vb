@@ -161,7 +161,7 @@ Public Class Distribution
     End Property
 
     ''' <summary>
-    ''' Any nonzero formula type counts as horizontal, Discharge included.
+    ''' GroupTotal and Both count as horizontal; Discharge alone does not.
     ''' </summary>
     Public Property GroupFormulaHorizontal As Boolean
         Get
