@@ -455,7 +455,7 @@ Public Class PFEntry
   End Function
 
   Public Overrides Function GetHashCode() As Integer
-    Return (Key.GetHashCode())
+    Return PeriodValue.GetHashCode() Xor StringComparer.OrdinalIgnoreCase.GetHashCode(If(AccountId, "")) Xor StringComparer.OrdinalIgnoreCase.GetHashCode(If(PFTypeId, ""))
   End Function
 
   ''' <summary>
