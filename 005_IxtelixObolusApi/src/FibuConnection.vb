@@ -321,17 +321,18 @@ Public Class FibuConnection
             If b Is Nothing Then Return 0
             Return -1
         Else
+            If b Is Nothing Then Return 1
             Return String.Compare(a.ConnectionInfo, b.ConnectionInfo)
         End If
     End Function
 
     Public Shared Operator =(objA As FibuConnection, objB As FibuConnection) As Boolean
-        If objA Is Nothing Then Return False
+        If objA Is Nothing Then Return objB Is Nothing
         Return objA.Equals(objB)
     End Operator
 
     Public Shared Operator <>(objA As FibuConnection, objB As FibuConnection) As Boolean
-        If objA Is Nothing Then Return False
+        If objA Is Nothing Then Return objB IsNot Nothing
         Return Not objA.Equals(objB)
     End Operator
 
