@@ -146,10 +146,12 @@ Friend Class PFTAccount
     End Property
 
     ''' <summary>
-    ''' Not cached: every call looks up PFTypeId as a type key.
+    ''' Not cached: every call looks up a numeric PFTypeId as a type id, anything else as a type
+    ''' key.
     ''' </summary>
     Public ReadOnly Property PFType As PFType
         Get
+            If IsNumeric(PFTypeId) Then Return Manager.PFTypes.ItemById(CInt(PFTypeId))
             Return Manager.PFTypes.ItemByKey(PFTypeId)
         End Get
     End Property
@@ -271,11 +273,13 @@ Friend Class PFTAccount
     End Function
 
     ''' <summary>
-    ''' Hashes the Key without regard to case. A link with an empty Key hashes like any other
-    ''' empty key.
+    ''' Hashes the resolved account's Id, or the raw AccountId, without regard to case, so
+    ''' links that compare equal hash alike.
     ''' </summary>
     Public Overrides Function GetHashCode() As Integer
-        Return Key.ToUpperInvariant.GetHashCode
+        Dim acc As Account = Account
+        If acc IsNot Nothing Then Return If(acc.Id, "").ToUpperInvariant.GetHashCode
+        Return AccountId.ToUpperInvariant.GetHashCode
     End Function
 
     ''' <summary>
@@ -295,19 +299,18 @@ Friend Class PFTAccount
     End Function
 
     ''' <summary>
-    ''' A Nothing left operand always yields False, even when the right one is Nothing too.
+    ''' For a Nothing left operand, True exactly when the right operand is Nothing too.
     ''' </summary>
     Public Shared Operator =(ByVal objA As PFTAccount, ByVal objB As PFTAccount) As Boolean
-        If objA Is Nothing Then Return False
+        If objA Is Nothing Then Return objB Is Nothing
         Return objA.Equals(objB)
     End Operator
 
     ''' <summary>
-    ''' Also False for a Nothing left operand, so Nothing = x and Nothing &lt;&gt; x are both
-    ''' False.
+    ''' For a Nothing left operand, True exactly when the right operand is not Nothing.
     ''' </summary>
     Public Shared Operator <>(ByVal objA As PFTAccount, ByVal objB As PFTAccount) As Boolean
-        If objA Is Nothing Then Return False
+        If objA Is Nothing Then Return objB IsNot Nothing
         Return Not objA.Equals(objB)
     End Operator
 
