@@ -87,12 +87,13 @@ Friend Class PFTAccounts
   End Sub
 
   ''' <summary>
-  ''' Only the account Id is compared, ignoring case. The type of the row is not checked.
+  ''' Only the account Id is compared, ignoring case. The type of the row is not checked, and rows
+  ''' whose Account does not resolve are skipped.
   ''' </summary>
   Friend Function Exists(ByVal typeAccount As PFTypeAccount) As Boolean
     If typeAccount Is Nothing Then Return False
     For Each pfta In Me
-      If typeAccount.Id.Equals(pfta.Account.Id, StringComparison.OrdinalIgnoreCase) Then
+      If pfta.Account IsNot Nothing AndAlso typeAccount.Id.Equals(pfta.Account.Id, StringComparison.OrdinalIgnoreCase) Then
         Return True
       End If
     Next
