@@ -64,6 +64,7 @@ Public Module PeriodsExtensions
 
         ' Perion muss ein Element haben.
         If period.ToArray.Length > 1 Then Throw New ArgumentException("Mehr als eine Periode ist nicht elaubt.", NameOf(period))
+        If period = Periods.None Then Return 0
 
         ' Each Substring skips the member-name prefix: "Month07" gives 7, "Quarter3" gives 3
         ' and "Semester2" gives 2.
@@ -115,11 +116,11 @@ Public Module PeriodsExtensions
                 ' The first element's prefix becomes the reference, and every later element
                 ' must share it, ignoring case. Quarter1 Or Quarter3 passes; a name with
                 ' another prefix fails.
-                refItem = item.ToString().Substring(0, Len(group))
+                refItem = Left(item.ToString(), Len(group))
                 Continue For
             End If
 
-            result = refItem.ToUpperInvariant = item.ToString().Substring(0, Len(group)).ToUpperInvariant
+            result = refItem.ToUpperInvariant = Left(item.ToString(), Len(group)).ToUpperInvariant
             If result = False Then Return result
 
         Next
