@@ -115,19 +115,19 @@ Public Class TotalFormula
     End Function
 
     ''' <summary>
-    ''' When the left operand is Nothing, both = and &lt;&gt; return False, even when the right
-    ''' operand is Nothing too.
+    ''' When the left operand is Nothing, = returns True only when the right operand is Nothing
+    ''' too, and &lt;&gt; returns the opposite.
     ''' </summary>
     Public Shared Operator =(ByVal objA As TotalFormula, ByVal objB As TotalFormula) As Boolean
         If objA Is Nothing Then
-            Return False
+            Return objB Is Nothing
         End If
         Return objA.Equals(objB)
     End Operator
 
     Public Shared Operator <>(ByVal objA As TotalFormula, ByVal objB As TotalFormula) As Boolean
         If objA Is Nothing Then
-            Return False
+            Return objB IsNot Nothing
         End If
         Return Not objA.Equals(objB)
     End Operator
