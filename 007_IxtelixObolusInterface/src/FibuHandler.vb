@@ -336,6 +336,8 @@ Public Class FibuHandler
 
 		Dim delBookings = Denormalizer.GetDelBuchungen(_app.Bookings, mutDateFrom, mutDateTo)
 		If delBookings Is Nothing Then
+			_app.Bookings.RaiseListChangedEvents = True
+			_app.Bookings.Refresh()
 			PreInterface.BasicUtility.DeactivateWaitCursor()
 			Return Nothing
 		End If
