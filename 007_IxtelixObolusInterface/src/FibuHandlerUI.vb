@@ -28,7 +28,10 @@ Public Class FibuHandlerUI
 		App.Accounts.Requery()
 		Dim statusKst As Integer() = ImportKostenstellen()
 		' Accounts are not imported when the cost centre import returns Nothing.
-		If statusKst Is Nothing Then Exit Sub
+		If statusKst Is Nothing Then
+			PreInterface.BasicUtility.DeactivateWaitCursor()
+			Exit Sub
+		End If
 
 		Dim statusKto As Integer() = ImportKontos()
 
