@@ -154,7 +154,9 @@ Public Class QueryDenormalizer
                Return
            End If
            Dim kontoList As New List(Of NAccount)(kontos.Value)
-           Dim perioden As New List(Of NPeriod)(GetPerioden())
+           Dim periodenRes = GetPerioden()
+           If periodenRes Is Nothing Then Return
+           Dim perioden As New List(Of NPeriod)(periodenRes)
            Dim nbudgets As New List(Of NBudget)
            Dim y1, m1, y2, m2 As Integer
            m1 = budgets.BY.Beginning.Month
