@@ -291,12 +291,13 @@ Public Class AccountData : Inherits ExtendedUserControl
   ''' <param name="e">The <see cref="EventArgs"></see>.</param>
   Private Sub cmdDelete_Click(sender As Object, e As EventArgs) Handles cmdDelete.Click
     If GetLabelsMessages.GetMsg(GetLabelsMessages.DeleteItem, txtID.Text) = DialogResult.Yes Then
+      Dim deletedAccount As Account = CurrentAccount
       Try
-        Accounts.Remove(CurrentAccount)
+        Accounts.Remove(deletedAccount)
         Accounts.Save(False)
 
       Catch ex As Exception
-        GetLabelsMessages.GetMsg(GetLabelsMessages.ErrorMessages.DeleteAccount, CurrentAccount.ToString & ": " & ex.Message)
+        GetLabelsMessages.GetMsg(GetLabelsMessages.ErrorMessages.DeleteAccount, deletedAccount.ToString & ": " & ex.Message)
         Exit Sub
       End Try
       EndEdit()
@@ -380,8 +381,9 @@ Public Class AccountData : Inherits ExtendedUserControl
       If CurrentAccount Is Nothing Then Exit Sub
       If CurrentAccount.IsNew = False And _edit = False Then Exit Sub
 
-      CurrentAccount.Method = Nothing ' Immer zurücksetzen, da stets nur eines von beiden möglich ist
       If rbMethod.Checked Then
+        ' Method und Standardkonto teilen sich MethodId: nur ein Standardkonto wird zurückgesetzt, eine Methode bleibt
+        If CurrentAccount.DefaultAccount IsNot Nothing Then CurrentAccount.DefaultAccount = Nothing
         cboMethod.Enabled = True
         cboKstKtr.Enabled = False
       End If
@@ -392,8 +394,9 @@ Public Class AccountData : Inherits ExtendedUserControl
     If Not ViewOnly Then
       If CurrentAccount Is Nothing Then Exit Sub
       If CurrentAccount.IsNew = False And _edit = False Then Exit Sub
-      CurrentAccount.Method = Nothing ' Immer zurücksetzen, da stets nur eines von beiden möglich ist
       If rbKstKtr.Checked Then
+        ' Method und Standardkonto teilen sich MethodId: nur eine Methode wird zurückgesetzt, ein Standardkonto bleibt
+        If CurrentAccount.Method IsNot Nothing Then CurrentAccount.Method = Nothing
         cboMethod.Enabled = False
         cboKstKtr.Enabled = True
       End If
