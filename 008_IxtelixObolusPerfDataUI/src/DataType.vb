@@ -178,7 +178,7 @@ Public Class DataType
             GetLabelsMessages.GetMsg(11)
             txtLimit.Clear()
             txtLimit.Focus()
-        ElseIf txtLimit.Text <> "" Then
+        ElseIf txtLimit.Text <> "" AndAlso txtLowerLimit.Text <> "" Then
             If CInt(txtLimit.Text) < CInt(txtLowerLimit.Text) Then
                 GetLabelsMessages.GetMsg(12)
                 ' For example, a lower limit of 10 and an upper limit of 5 set the upper limit to
