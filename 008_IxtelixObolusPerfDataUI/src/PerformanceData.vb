@@ -91,6 +91,8 @@ Public Class PerformanceData : Inherits ExtendedUserControl
                 CurrentType.SaveTableWithEntriesForDataGridView()
             End If
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
+            System.Windows.Forms.Application.UseWaitCursor = False
             Throw
         End Try
 
@@ -287,11 +289,11 @@ Public Class PerformanceData : Inherits ExtendedUserControl
                 RaiseEvent DeleteAllValuesFromRow(dgvEntries.CurrentCell.RowIndex)
                 Exit Sub
             End If
-        ElseIf e.KeyCode = Keys.Delete Then
+        ElseIf e.KeyCode = Keys.Delete AndAlso dgvEntries.CurrentCell.ColumnIndex >= 3 AndAlso Not Me.ViewOnly Then
             ' If cell in value-column erase it
             dgvEntries.CurrentCell.Value = DBNull.Value
             Exit Sub
-        ElseIf e.KeyCode = Keys.Back Then
+        ElseIf e.KeyCode = Keys.Back AndAlso dgvEntries.CurrentCell.ColumnIndex >= 3 AndAlso Not Me.ViewOnly Then
             ' If cell back and delete value
             dgvEntries.CurrentCell.Value = DBNull.Value
             dgvEntries.BeginEdit(False)
