@@ -117,7 +117,7 @@ Partial Friend Class BaseCtrlDiffDefinition
             Dim errs As String = Nothing
             For Each dfnItm In DiffDefinitions
                 If Not String.IsNullOrWhiteSpace(dfnItm.Error) Then
-                    errs = dfnItm.Error & Environment.NewLine
+                    errs = errs & dfnItm.Error & Environment.NewLine
                 End If
             Next
             ' This is Nothing when no definition has an error.
@@ -437,11 +437,11 @@ Partial Friend Class BaseCtrlDiffDefinition
         For i As Integer = 0 To diffCol.Count - 1
             ' Cells 4 and 5 are From and To, in the order the designer adds the columns. Row i
             ' is paired with the i-th active definition.
-            If Not String.IsNullOrWhiteSpace(CStr(dgvDiff.Rows(0).Cells(4).EditedFormattedValue)) AndAlso _
+            If Not String.IsNullOrWhiteSpace(CStr(dgvDiff.Rows(i).Cells(4).EditedFormattedValue)) AndAlso _
                 Not String.IsNullOrWhiteSpace(diffCol(i).ColumnFromName) AndAlso _
                 Not CStr(dgvDiff.Rows(i).Cells(4).EditedFormattedValue).Contains(diffCol(i).ColumnFromName) Then _
             dgvDiff.Rows(i).Cells(4).Value = Nothing
-            If Not String.IsNullOrWhiteSpace(CStr(dgvDiff.Rows(0).Cells(5).EditedFormattedValue)) AndAlso _
+            If Not String.IsNullOrWhiteSpace(CStr(dgvDiff.Rows(i).Cells(5).EditedFormattedValue)) AndAlso _
                 Not String.IsNullOrWhiteSpace(diffCol(i).ColumnToName) AndAlso _
                 Not CStr(dgvDiff.Rows(i).Cells(5).EditedFormattedValue).Contains(diffCol(i).ColumnToName) Then _
             dgvDiff.Rows(i).Cells(5).Value = Nothing
