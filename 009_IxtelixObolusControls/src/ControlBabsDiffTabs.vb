@@ -468,7 +468,7 @@ Imports System.Resources
             ctrlBabsDiff.SelectedBabs = ctrlBabsList.SelectedBabs
         Else
             ' This runs for every tab index other than 1, including the first tab.
-            Dim iMaxCheckedItems As Integer = MaxCheckedItems
+            Dim iMaxCheckedItems As Integer = ctrlBabsDiff.MaxCheckedItems
             ' A limit of 0 is treated as unlimited and replaced here by a ceiling of 100.
             If iMaxCheckedItems = 0 Then iMaxCheckedItems = 100
             ' Differences and selected items share one budget. For example, with a limit of 0 (so
