@@ -304,7 +304,8 @@ Public Class ControlClients
             Me.OnValidating(args)
             If args.Cancel Then
                 ' A cancelled validation returns focus to the active child and skips Validated.
-                If Me.ActiveControl IsNot Nothing Then Me.ActiveControl.Focus() : Exit Sub
+                If Me.ActiveControl IsNot Nothing Then Me.ActiveControl.Focus()
+                Exit Sub
             End If
             Me.OnValidated(e)
         End If
