@@ -166,12 +166,14 @@ Partial Public Class ControlDesNodesFromTo
                         Continue For
                     End If
                     ' A lone root item has no parent Design of its own, so the Design is taken
-                    ' from the first node in the list that has a parent.
+                    ' from the first node in the list that has a parent, or Nothing is returned when
+                    ' none has one.
                     For j As Integer = 0 To ctrlDesNodesFrom.DesignNodes.Count - 1
                         If ctrlDesNodesFrom.DesignNodes(j).ParentNode IsNot Nothing Then
                             Return New Ixtelix.Obolus.Api.DesignNodes(OboApp, ctrlDesNodesFrom.DesignNodes(j).ParentNode.Design, items)
                         End If
                     Next
+                    Return Nothing
                 End If
                 Return New Ixtelix.Obolus.Api.DesignNodes(OboApp, items(index).ParentNode.Design, items)
             Next
