@@ -378,10 +378,10 @@ ProgId("Obolus.ControlDesignViews")>
             If Me.CausesValidation Then
                 Dim cea As New System.ComponentModel.CancelEventArgs
                 Me.OnValidating(cea)
-                If cea.Cancel AndAlso Me.ActiveControl IsNot Nothing Then
+                If cea.Cancel Then
                     ' On cancel, focus returns to the active child so the user stays in the
                     ' control.
-                    Me.ActiveControl.Focus()
+                    If Me.ActiveControl IsNot Nothing Then Me.ActiveControl.Focus()
                 Else
                     Me.OnValidated(e)
                 End If
