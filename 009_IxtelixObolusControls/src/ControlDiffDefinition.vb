@@ -28,6 +28,7 @@ Friend Class ControlDiffDefinition
             If value Is Nothing Then
                 Me._colListCbo.Clear()
                 Me.DiffDefinitions.Clear()
+                _selectedDesignNodes = Nothing
                 Exit Property
             End If
             _selectedDesignNodes = value
