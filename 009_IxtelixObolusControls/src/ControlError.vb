@@ -43,9 +43,9 @@ Public Class ControlError
         Set
             _ex = Value
             ' Reads back through the property, so _ex must be stored first. ToString gives the
-            ' type, message, inner exceptions and stack trace. Assigning Nothing throws here,
-            ' after _ex is already cleared.
-            txtError.Text = Exception.ToString()
+            ' type, message, inner exceptions and stack trace. Assigning Nothing clears the
+            ' text.
+            txtError.Text = If(Exception Is Nothing, String.Empty, Exception.ToString())
         End Set
     End Property
     <Browsable(True)>
