@@ -192,6 +192,7 @@ Public Class ControlPeriods
         ' other modes.
         Select Case _ctrlPeriodsMaskType
             Case Global.Ixtelix.Obolus.Controls.CtrlPeriodsMaskType.FromToComboboxes
+                CheckboxPanel.BringToFront()
                 FromToPanel.BringToFront()
                 FromToPanel.Visible = True
                 PeriodFromComboBox.DisplayMember = "Name"
@@ -547,6 +548,16 @@ Public Class ControlPeriods
 
         RaiseEvent SelectedPeriodsChanged()
     End Sub
+
+    ''' <summary>
+    ''' The space key toggles the highlighted row without changing the selected index. The list
+    ''' is only in use in checkbox mode.
+    ''' </summary>
+    Private Sub PeriodsListBox_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles lstPeriods.KeyUp
+        If e.KeyCode = Keys.Space AndAlso _ctrlPeriodsMaskType = CtrlPeriodsMaskType.Checkboxes Then
+            lstPeriods_SelectedIndexChanged(sender, e)
+        End If
+    End Sub
 #End Region
 
 #End Region
@@ -565,7 +576,7 @@ Public Class ControlPeriods
                                    ByVal period As Api.Periods) As Date
 
         ' Uses only the lowest set bit, since the loop returns on the first match. Bits 0 to 17
-        ' start i months after beginDate, bit 18+k starts 4k months after, bit 24+k starts 6k
+        ' start i months after beginDate, bit 18+k starts 3k months after, bit 24+k starts 6k
         ' months after, and bit 27 starts at beginDate. The result moves to day 1 of its month but
         ' never falls before beginDate: with beginDate on the 15th, bit 0 gives beginDate itself
         ' and bit 1 gives the 1st of the next month. With no bit set, beginDate is returned.
@@ -578,7 +589,7 @@ Public Class ControlPeriods
                   Case 0 To 17 'From mesi singoli
                     refDate = beginDate.AddMonths(i)
                   Case 18 To 23 'From Trimestre
-                    refDate = beginDate.AddMonths((i - 18) * 4)
+                    refDate = beginDate.AddMonths((i - 18) * 3)
                   Case 24 To 26 'Semestre
                     refDate = beginDate.AddMonths((i - 24) * 6)
                   Case 27 'Anno
@@ -612,9 +623,9 @@ Public Class ControlPeriods
                                     ByVal endDate As Date) As Date
 
         ' Uses only the highest set bit. The last month of that period lies i months after
-        ' beginDate for bits 0 to 17, 4k+3 months after for bit 18+k, 6k+5 months after for bit
+        ' beginDate for bits 0 to 17, 3k+2 months after for bit 18+k, 6k+5 months after for bit
         ' 24+k, and 11 months after for bit 27. The result is the last day of that month. For
-        ' example, bit 19 ends 7 months after beginDate and bit 25 ends 11 months after.
+        ' example, bit 19 ends 5 months after beginDate and bit 25 ends 11 months after.
         Dim refDate As Date
         Dim maxInd As Integer = -1
 
@@ -631,7 +642,7 @@ Public Class ControlPeriods
             Case 0 To 17 'From mesi singoli
                 refDate = beginDate.AddMonths(maxInd)
             Case 18 To 23 'From Trimestre
-                refDate = beginDate.AddMonths((maxInd - 18) * 4 + 3)
+                refDate = beginDate.AddMonths((maxInd - 18) * 3 + 2)
             Case 24 To 26 'Semestre
                 refDate = beginDate.AddMonths((maxInd - 24) * 6 + 5)
             Case 27 'Anno
