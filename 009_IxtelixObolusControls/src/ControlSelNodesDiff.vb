@@ -146,6 +146,7 @@ Public Class ControlSelNodesDiff
 #Region " Game Properties "
 
     Dim _designNodes As DesignNodes
+    Dim _unfilteredDesignNodes As DesignNodes
     <Browsable(False), Localizable(False), Bindable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden),
     SRDescription(GetType(ResMngr), "ControlSelNodesDiffDesignNodesDescription")>
     Public Property DesignNodes() As DesignNodes
@@ -161,6 +162,7 @@ Public Class ControlSelNodesDiff
                 Return
             End If
 
+            _unfilteredDesignNodes = value
             If String.IsNullOrWhiteSpace(Filter) Then
                 _designNodes = value
             Else
@@ -184,10 +186,9 @@ Public Class ControlSelNodesDiff
         End Get
         Set(ByVal value As String)
             _filter = value
-            ' Re-assigning DesignNodes to itself re-runs the filter and rebuilds the rows. It
-            ' filters the already filtered set, so nodes dropped by an earlier filter do not come
-            ' back.
-            If DesignNodes IsNot Nothing Then DesignNodes = DesignNodes
+            ' Re-assigning the last unfiltered set re-runs the filter and rebuilds the rows, so
+            ' nodes dropped by an earlier filter can come back.
+            If _unfilteredDesignNodes IsNot Nothing Then DesignNodes = _unfilteredDesignNodes
         End Set
     End Property
 
@@ -440,9 +441,9 @@ Public Class ControlSelNodesDiff
             Return _liveSearchEnabled
         End Get
         Set(value As Boolean)
-            ' The value is passed as hideRow, so True hides the search row and False shows it at
-            ' 24 px.
-            RemoveRow(tlbLiveSearch, TableLayoutPanel3, value, 24)
+            ' The negated value is passed as hideRow, so True shows the search row at 24 px and
+            ' False hides it.
+            RemoveRow(tlbLiveSearch, TableLayoutPanel3, Not value, 24)
             _liveSearchEnabled = value
         End Set
     End Property
@@ -576,7 +577,7 @@ Public Class ControlSelNodesDiff
     End Sub
 
     Private Sub cmdMoveUp_Click(sender As Object, e As EventArgs) Handles cmdMoveUp.Click
-        If dgvDesignNodes.SelectedRows(0).Index < 0 Then
+        If dgvDesignNodes.SelectedRows.Count = 0 OrElse dgvDesignNodes.SelectedRows(0).Index < 0 Then
             Return
         End If
 
@@ -597,7 +598,7 @@ Public Class ControlSelNodesDiff
     End Sub
 
     Private Sub cmdMoveDown_Click(sender As Object, e As EventArgs) Handles cmdMoveDown.Click
-        If dgvDesignNodes.SelectedRows(0).Index < 0 Then
+        If dgvDesignNodes.SelectedRows.Count = 0 OrElse dgvDesignNodes.SelectedRows(0).Index < 0 Then
             Return
         End If
 
@@ -838,10 +839,13 @@ Public Class ControlSelNodesDiff
         Else
             'Put back the checked items in first rows
             Dim orderedList As New BindingList(Of DesignNodeViewModel)(_colList.OrderBy(Function(itm) Not itm.Selected).ToList)
-            ' After any search, the grid is bound to a sorted copy instead of _colList. Moves then
-            ' reorder only that copy, while SelectedDesignNodes and DocProperty read _colList
-            ' order.
-            dgvDesignNodes.DataSource = orderedList
+            ' _colList itself is reordered and bound again, so moves reorder the list that
+            ' SelectedDesignNodes and DocProperty read.
+            _colList.Clear()
+            For Each itm As DesignNodeViewModel In orderedList
+                _colList.Add(itm)
+            Next
+            dgvDesignNodes.DataSource = _colList
         End If
 
     End Sub
