@@ -118,7 +118,9 @@ Public Class ControlUpdate
         If _checkboxes.ContainsKey(name) Then
             MainPanel.Controls.Remove(_checkboxes.Item(name))
             _checkboxes.Remove(name)
-            MainPanel.RowStyles.Item(0).Height = 0
+            If _checkboxes.Count = 0 Then
+                MainPanel.RowStyles.Item(0).Height = 0
+            End If
             Me.Height -= 20
             MainPanel.Update()
         End If
