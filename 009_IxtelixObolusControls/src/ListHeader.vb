@@ -76,17 +76,19 @@ Friend Class ListHeader
 
         ' An angle of 90 degrees runs the gradient from top to bottom, from the lighter colour
         ' to the darker one.
-        Dim linear As LinearGradientBrush = New LinearGradientBrush(New Rectangle(0, 0, Width, Height), System.Drawing.Color.FromArgb(219, 217, 200), System.Drawing.Color.FromArgb(196, 193, 176), CSng(90))
-        e.Graphics.FillRectangle(linear, New Rectangle(0, 0, Width, Height))
+        Using linear As LinearGradientBrush = New LinearGradientBrush(New Rectangle(0, 0, Width, Height), System.Drawing.Color.FromArgb(219, 217, 200), System.Drawing.Color.FromArgb(196, 193, 176), CSng(90))
+            e.Graphics.FillRectangle(linear, New Rectangle(0, 0, Width, Height))
+        End Using
 
         ' The text starts 4 pixels right of the icon; with the icon at X 9 and 10 pixels wide,
         ' that puts it at X 23.
         Dim pictureWidth As Integer = pictureBox1.Location.X + pictureBox1.Width
         Dim layoutArea As RectangleF = New RectangleF(CSng(pictureWidth + 4), 0, CSng((Width - pictureWidth)), CSng(Height))
-        Dim formatString As StringFormat = New StringFormat()
-        formatString.Alignment = StringAlignment.Near
-        formatString.LineAlignment = StringAlignment.Center
-        e.Graphics.DrawString(Text, Font, New SolidBrush(ForeColor), layoutArea, formatString)
+        Using formatString As StringFormat = New StringFormat(), textBrush As SolidBrush = New SolidBrush(ForeColor)
+            formatString.Alignment = StringAlignment.Near
+            formatString.LineAlignment = StringAlignment.Center
+            e.Graphics.DrawString(Text, Font, textBrush, layoutArea, formatString)
+        End Using
 
     End Sub
 
