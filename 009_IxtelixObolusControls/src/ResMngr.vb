@@ -44,9 +44,9 @@ Friend Module ResMngr
 
     Public Function Format(ByVal resourceName As String, ByVal ParamArray args() As Object) As String
         Dim resourceFormat As String = [Get](resourceName)
-        ' With no argument array the text is returned as stored, so braces in it are not treated
+        ' With no arguments the text is returned as stored, so braces in it are not treated
         ' as placeholders.
-        If args Is Nothing Then
+        If args Is Nothing OrElse args.Length = 0 Then
             Return resourceFormat
         Else
             For i As Integer = 0 To args.Length - 1
