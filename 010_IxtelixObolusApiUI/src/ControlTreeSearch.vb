@@ -65,13 +65,13 @@ Public Class ControlTreeSearch
         ' roots never match, and Start needs TreeView set with at least one root.
         Search(TextBox1.Text, TreeView.Nodes(0).Nodes)
 
-        If ResultNodes.Count > 0 Then
-            If previousSelectedNode IsNot Nothing Then
-                ' The old highlight goes back to the tree's background colour, not the node's own
-                ' earlier colour.
-                previousSelectedNode.BackColor = TreeView.BackColor
-            End If
+        If previousSelectedNode IsNot Nothing Then
+            ' The old highlight goes back to the tree's background colour, not the node's own
+            ' earlier colour.
+            previousSelectedNode.BackColor = TreeView.BackColor
+        End If
 
+        If ResultNodes.Count > 0 Then
             TreeView.SelectedNode = ResultNodes(SelectedIndex)
             TreeView.SelectedNode.BackColor = SystemColors.Highlight
             previousSelectedNode = TreeView.SelectedNode
