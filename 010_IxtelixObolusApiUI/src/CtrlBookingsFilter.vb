@@ -171,7 +171,7 @@ Public Class CtrlBookingsFilter
         Try
             ' Unlike Search, which passes False, this also puts ResBookings into the grid.
             FilterManager.Instance.Filter(CurrentFilter, True)
-            If Not FilterManager.Instance.ResBookings Is Nothing Then FilterManager.Instance.CurrentDgv.DataSource = FilterManager.Instance.ResBookings
+            If Not FilterManager.Instance.ResBookings Is Nothing AndAlso Not FilterManager.Instance.CurrentDgv Is Nothing Then FilterManager.Instance.CurrentDgv.DataSource = FilterManager.Instance.ResBookings
         Finally
             OnCountUpdate()
             FindForm.Enabled = True
