@@ -244,9 +244,9 @@ Public Class CtrlDummyBookings
                 OnEnter(New EventArgs())
             End If
         ElseIf m.Msg = WM_DESTROY Then
-            ' Dispose runs at most once on window destruction; the guard keeps it from re-entering
-            ' when disposal itself destroys the window.
-            If (Not IsDisposed AndAlso Not Disposing) Then
+            ' Dispose runs at most once on window destruction, and not when the handle is only
+            ' re-created; the guard keeps it from re-entering when disposal itself destroys the window.
+            If (Not IsDisposed AndAlso Not Disposing AndAlso Not RecreatingHandle) Then
                 MyBase.Dispose()
             End If
         End If
