@@ -72,6 +72,9 @@ Public Class CtrlFillList
                     Exit For
                 End If
             Next
+            If itemtext Is Nothing Then
+                ListBox1.SelectedItem = Nothing
+            End If
         End If
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Tab Then
             ' Enter or Tab completes only when a match was found. Otherwise the typed text stays.
