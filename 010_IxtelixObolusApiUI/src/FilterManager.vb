@@ -76,14 +76,14 @@ Friend NotInheritable Class FilterManager
                     ' The accepted formats allow one- or two-digit day and month with a
                     ' four-digit year, separated by dots.
                     If Date.TryParseExact(tb.Text, formats, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dcd) Then
-                        Me.dateFrom = Date.Parse(tb.Text)
+                        Me.dateFrom = dcd
                     End If
                     If tb.Text = "" Then
                         Me.dateFrom = Nothing
                     End If
                 Case "txtDateTo"
                     If Date.TryParseExact(tb.Text, formats, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dcd) Then
-                        Me.dateTo = Date.Parse(tb.Text)
+                        Me.dateTo = dcd
                     End If
                     If tb.Text = "" Then
                         Me.dateTo = Nothing
@@ -243,14 +243,14 @@ Friend NotInheritable Class FilterManager
                 End If
 
                 If Date.TryParseExact(filter.DateFrom, formats, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dcd) Then
-                    dateFrom = Date.Parse(filter.DateFrom)
+                    dateFrom = dcd
                 End If
                 If filter.DateFrom = "" Then
                     dateFrom = Nothing
                 End If
 
                 If Date.TryParseExact(filter.DateTo, formats, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dcd) Then
-                    dateTo = Date.Parse(filter.DateTo)
+                    dateTo = dcd
                 End If
                 If filter.DateTo = "" Then
                     dateTo = Nothing
