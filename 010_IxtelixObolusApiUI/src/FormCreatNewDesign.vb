@@ -55,9 +55,18 @@ Public Class FormCreatNewDesign
             Exit Sub
         End If
 
+        Dim umlagezeile As Integer
+        Try
+            umlagezeile = CInt(txtUmlagezeile.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Bitte geben sie eine gültige Umlagezeile an.", "Eingabe erforderlich", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            txtUmlagezeile.Focus()
+            Exit Sub
+        End Try
+
         ' NewName and Umlagezeile are set only on OK; after Cancel they stay Nothing and 0.
         _newname = txtDesignation.Text
-        _umlagezeile = CInt(txtUmlagezeile.Text)
+        _umlagezeile = umlagezeile
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
@@ -70,7 +79,8 @@ Public Class FormCreatNewDesign
         For Each item As String In strValue
             cboBerechnung.Items.Add(item)
         Next
-        ' These defaults let the dialog pass its checks unless the user clears a field.
+        ' These defaults let the dialog pass its checks unless the user clears a field or enters a
+        ' row that is not a number.
         cboBerechnung.Text = "Monat"
         txtUmlagezeile.Text = "5"
         nudKonto.Value = 2
