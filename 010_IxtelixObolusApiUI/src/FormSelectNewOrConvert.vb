@@ -51,8 +51,8 @@ Public Class FormSelectNewOrConvert
     End Sub
 
     Public Sub cmdOk_Click(sender As Object, e As EventArgs) Handles cmdOk.Click
-        ' The name check runs before the option is read, so it applies to both choices.
-        If String.IsNullOrWhiteSpace(txtDesignName.Text) Then
+        ' The name check applies only when a new design is created.
+        If rbNew.Checked AndAlso String.IsNullOrWhiteSpace(txtDesignName.Text) Then
             MessageBox.Show(Me, "Sie müssen einen Namen eingeben!")
             txtDesignName.Focus()
             Exit Sub
