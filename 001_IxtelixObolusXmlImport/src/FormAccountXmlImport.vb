@@ -402,7 +402,13 @@ Public Class FormAccountXmlImport
             accountLogFile = Me.TxtLogFileAccount.Text
             If Not String.IsNullOrWhiteSpace(accountLogFile) Then
                 If File.Exists(accountLogFile) Then
-                    File.Delete(accountLogFile)
+                    Try
+                        File.Delete(accountLogFile)
+                    Catch ex As Exception
+                        Utils.MessageError(ex.Message.ToString())
+                        result = False
+                        Exit Sub
+                    End Try
                 End If
             End If
         Else
