@@ -192,6 +192,8 @@ Public Class PFType
                 Dim list As New List(Of PFTypeAccount)
 
                 For Each link As PFTAccount In PFTypeAccounts
+                    ' A link whose account no longer resolves is skipped, as PFTAccounts.Exists does.
+                    If link.Account Is Nothing Then Continue For
                     Dim pftA As New PFTypeAccount(link.Account, Manager, link)
                     pftA.SetPFType(Me)
                     list.Add(pftA)
