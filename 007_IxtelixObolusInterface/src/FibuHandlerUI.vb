@@ -34,6 +34,10 @@ Public Class FibuHandlerUI
 		End If
 
 		Dim statusKto As Integer() = ImportKontos()
+		If statusKto Is Nothing Then
+			PreInterface.BasicUtility.DeactivateWaitCursor()
+			Exit Sub
+		End If
 
 		Dim message As String
 
