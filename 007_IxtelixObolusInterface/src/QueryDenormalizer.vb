@@ -182,6 +182,8 @@ Public Class QueryDenormalizer
            Dim accId As String = ""
            Dim columnIdx As Integer
            For Each bval In budgets
+               ' A value whose row is no longer in the design is skipped, as GetAccountValue does.
+               If bval.Row Is Nothing Then Continue For
                If accId <> bval.Row.Id Then
                    accId = bval.Row.Id
                    columnIdx = 0
