@@ -520,10 +520,9 @@ Private Sub ctrlTab_SelectedIndexChanged(sender As Object, e As EventArgs) Handl
     ' changes on the selector reach it only when this tab is selected again.
     ctrlDiffDefinition.SelectedDesignNodes = ctrlSelNodesDiff.SelectedDesignNodes
   Else
-    ' MaxCheckedItems reads back the selector's own limit, which is the value overwritten below.
-    ' Each pass through this branch therefore starts from whatever the previous pass left on the
-    ' selector, not from the value last set through MaxCheckedItems.
-    checkedItemsLimit = MaxCheckedItems
+    ' The definition control keeps the value last set through MaxCheckedItems; only the
+    ' selector's copy is lowered below, so each pass starts from the same overall limit.
+    checkedItemsLimit = ctrlDiffDefinition.MaxCheckedItems
 
     ' A limit of 0 is taken as 100 before the subtraction.
     If checkedItemsLimit = 0 Then
