@@ -240,10 +240,9 @@ Partial Public Class ControlBabs
             If CausesValidation Then
                 Dim ce As New CancelEventArgs
                 OnValidating(ce)
-                ' With no active control, a cancel cannot send the focus back, so Validated is
-                ' raised even though validation was cancelled.
-                If ce.Cancel AndAlso ActiveControl IsNot Nothing Then
-                    ActiveControl.Focus()
+                ' A cancel sends the focus back to the active control, if any, and skips Validated.
+                If ce.Cancel Then
+                    If ActiveControl IsNot Nothing Then ActiveControl.Focus()
                 Else
                     ' Validated gets the sub control's original EventArgs, not the
                     ' CancelEventArgs.

@@ -694,11 +694,10 @@ Imports System.Resources
             If CausesValidation Then
                 Dim ev As CancelEventArgs = New CancelEventArgs
                 OnValidating(ev)
-                ' When validation is cancelled, focus goes back to the active child and Validated
-                ' is not raised. If there is no active child, Validated is raised even though the
-                ' validation was cancelled.
-                If ev.Cancel AndAlso Not (ActiveControl Is Nothing) Then
-                    ActiveControl.Focus()
+                ' When validation is cancelled, focus goes back to the active child, if any, and
+                ' Validated is not raised.
+                If ev.Cancel Then
+                    If Not (ActiveControl Is Nothing) Then ActiveControl.Focus()
                 Else
                     OnValidated(e)
                 End If

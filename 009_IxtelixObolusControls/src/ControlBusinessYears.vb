@@ -238,8 +238,8 @@ Public Class ControlBusinessYears
             If CausesValidation Then
                 Dim ce As New CancelEventArgs
                 OnValidating(ce)
-                If ce.Cancel AndAlso ActiveControl IsNot Nothing Then
-                    ActiveControl.Focus()
+                If ce.Cancel Then
+                    If ActiveControl IsNot Nothing Then ActiveControl.Focus()
                 Else
                     OnValidated(e)
                 End If

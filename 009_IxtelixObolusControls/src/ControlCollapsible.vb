@@ -277,8 +277,8 @@ Partial Public Class ControlCollapsible
                 Me.OnValidating(value)
 
                 ' Set the focus back to the last active control (if any) if the validators didn't succeed
-                If (value.Cancel AndAlso Not (ActiveControl Is Nothing)) Then
-                    ActiveControl.Focus()
+                If value.Cancel Then
+                    If Not (ActiveControl Is Nothing) Then ActiveControl.Focus()
                     Return
                 Else
                     Me.OnValidated(e)

@@ -435,8 +435,8 @@ Partial Public Class ControlDesNodesFromTo
                 OnValidating(args)
 
                 ' Bail out now if validation was canceled
-                If args.Cancel AndAlso Not ActiveControl Is Nothing Then
-                    ActiveControl.Focus()
+                If args.Cancel Then
+                    If Not ActiveControl Is Nothing Then ActiveControl.Focus()
                     Exit Sub
                 End If
 

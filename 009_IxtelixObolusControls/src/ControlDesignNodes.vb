@@ -485,8 +485,8 @@ DispatchToBase:
             Me.OnValidating(args)
 
             ' A cancelled validation returns focus to the active child and skips Validated.
-            If (args.Cancel AndAlso Me.ActiveControl IsNot Nothing) Then
-                Me.ActiveControl.Focus()
+            If args.Cancel Then
+                If Me.ActiveControl IsNot Nothing Then Me.ActiveControl.Focus()
                 Return
             End If
 

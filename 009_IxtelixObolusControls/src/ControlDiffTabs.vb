@@ -726,10 +726,10 @@ Friend Sub ValidationHandler(sender As Object, e As EventArgs)
     If Me.CausesValidation Then
       Dim cea As New System.ComponentModel.CancelEventArgs()
       Me.OnValidating(cea)
-      ' On cancel, focus goes back to the last active child. If there is none, Validated is
-      ' raised even though Validating was cancelled.
-      If cea.Cancel AndAlso Me.ActiveControl IsNot Nothing Then
-        Me.ActiveControl.Focus()
+      ' On cancel, focus goes back to the last active child, if any, and Validated is not
+      ' raised.
+      If cea.Cancel Then
+        If Me.ActiveControl IsNot Nothing Then Me.ActiveControl.Focus()
       Else
         Me.OnValidated(e)
       End If

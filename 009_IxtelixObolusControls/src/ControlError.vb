@@ -270,10 +270,10 @@ Public Class ControlError
                 Dim ce As New CancelEventArgs
                 OnValidating(ce)
 
-                ' A cancelled validation moves focus back to the active child. With no active
-                ' child, OnValidated still runs despite the cancel.
-                If ce.Cancel AndAlso Me.ActiveControl IsNot Nothing Then
-                    Me.ActiveControl.Focus()
+                ' A cancelled validation moves focus back to the active child, if any, and skips
+                ' OnValidated.
+                If ce.Cancel Then
+                    If Me.ActiveControl IsNot Nothing Then Me.ActiveControl.Focus()
                 Else
                     OnValidated(e)
                 End If

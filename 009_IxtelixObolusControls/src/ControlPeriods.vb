@@ -863,8 +863,8 @@ Public Class ControlPeriods
 
                 ' If validation failed, reset the focus. This may or may be not visible depending on how
                 ' we got here, but will not steal focus.
-                If ea.Cancel AndAlso Me.ActiveControl IsNot Nothing Then
-                    Me.ActiveControl.Focus()
+                If ea.Cancel Then
+                    If Me.ActiveControl IsNot Nothing Then Me.ActiveControl.Focus()
                     ' Returning here skips OnValidated, so Validated fires only when validation
                     ' was not cancelled.
                     Return

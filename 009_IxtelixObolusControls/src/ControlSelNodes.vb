@@ -490,8 +490,8 @@ Partial Public Class ControlSelNodes
             If CausesValidation Then
                 Dim args As New System.ComponentModel.CancelEventArgs()
                 MyBase.OnValidating(args)
-                If args.Cancel AndAlso ActiveControl IsNot Nothing Then
-                    ActiveControl.Focus()
+                If args.Cancel Then
+                    If ActiveControl IsNot Nothing Then ActiveControl.Focus()
                 Else
                     MyBase.OnValidated(e)
                 End If

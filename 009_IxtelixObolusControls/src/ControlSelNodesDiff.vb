@@ -1078,8 +1078,8 @@ Public Class ControlSelNodesDiff
                 Dim ev = New CancelEventArgs
                 OnValidating(ev)
                 ' When validation is cancelled, focus goes back to the active child.
-                If ev.Cancel AndAlso Not ActiveControl Is Nothing Then
-                    ActiveControl.Focus()
+                If ev.Cancel Then
+                    If Not ActiveControl Is Nothing Then ActiveControl.Focus()
                 Else
                     OnValidated(e)
                 End If

@@ -397,8 +397,8 @@ Public Class ControlUpdate
                 OnValidating(ev)
                 ' A cancelled validation sends focus back to the active child, and Validated is
                 ' then not raised.
-                If ev.Cancel = True AndAlso (Not (Me.ActiveControl Is Nothing)) Then
-                    Me.ActiveControl.Focus()
+                If ev.Cancel = True Then
+                    If (Not (Me.ActiveControl Is Nothing)) Then Me.ActiveControl.Focus()
                 Else
                     Me.OnValidated(e)
                 End If

@@ -275,8 +275,8 @@ Public Class CtrlDummyBookings
 
         ' A cancelled validation sends focus back to the active child instead of raising
         ' Validated.
-        If args.Cancel AndAlso Not ActiveControl Is Nothing Then
-            ActiveControl.Focus()
+        If args.Cancel Then
+            If Not ActiveControl Is Nothing Then ActiveControl.Focus()
         Else
             OnValidated(e)
         End If
