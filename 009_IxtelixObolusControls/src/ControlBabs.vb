@@ -206,7 +206,7 @@ Partial Public Class ControlBabs
             Case WM_DESTROY
                 ' The host can destroy the window without disposing the control, so dispose here.
                 ' The guard stops a second dispose while disposal is already running or finished.
-                If Not IsDisposed AndAlso Not Disposing Then
+                If Not IsDisposed AndAlso Not Disposing AndAlso Not RecreatingHandle Then
                     MyBase.Dispose()
                 End If
         End Select

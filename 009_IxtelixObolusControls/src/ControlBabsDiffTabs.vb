@@ -669,7 +669,7 @@ Imports System.Resources
         End If
         ' On WM_DESTROY the control disposes itself when the host destroys its window. The
         ' checks stop a second Dispose while it is already disposed or disposing.
-        If (m.Msg = ActiveXControlHelpers.WM_DESTROY AndAlso Not (IsDisposed OrElse Disposing)) Then
+        If (m.Msg = ActiveXControlHelpers.WM_DESTROY AndAlso Not (IsDisposed OrElse Disposing) AndAlso Not RecreatingHandle) Then
             Dispose()
         End If
 

@@ -219,7 +219,7 @@ Public Class ControlBusinessYears
             If Not ContainsFocus Then
                 OnEnter(New EventArgs)
             End If
-        ElseIf m.Msg = WM_DESTROY AndAlso Not IsDisposed AndAlso Not Disposing Then
+        ElseIf m.Msg = WM_DESTROY AndAlso Not IsDisposed AndAlso Not Disposing AndAlso Not RecreatingHandle Then
             Dispose()
         End If
         MyBase.WndProc(m)

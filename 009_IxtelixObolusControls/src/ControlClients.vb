@@ -273,7 +273,7 @@ Public Class ControlClients
             If Not Me.ContainsFocus Then
                 Me.OnEnter(New EventArgs())
             End If
-        ElseIf m.Msg = WM_DESTROY AndAlso Not Me.IsDisposed AndAlso Not Me.Disposing Then
+        ElseIf m.Msg = WM_DESTROY AndAlso Not Me.IsDisposed AndAlso Not Me.Disposing AndAlso Not RecreatingHandle Then
             MyBase.Dispose()
         End If
 

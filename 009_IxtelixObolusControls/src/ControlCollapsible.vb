@@ -241,7 +241,7 @@ Partial Public Class ControlCollapsible
                 If m.Msg = ActiveXControlHelpers.WM_DESTROY Then
 
                     ' Trying to prevent access violations by explicitly disposing the control when the underlying window is being destroyed
-                    If (Not IsDisposed AndAlso Not Disposing) Then
+                    If (Not IsDisposed AndAlso Not Disposing AndAlso Not RecreatingHandle) Then
                         Dispose()
                     End If
                 End If

@@ -406,7 +406,7 @@ Partial Public Class ControlDesNodesFromTo
                 ' Disposes when the host destroys the window. The guard skips this when disposal
                 ' is already under way, because Dispose itself destroys the handle.
                 If m.Msg = ActiveXControlHelpers.WM_DESTROY Then
-                    If Not Me.IsDisposed AndAlso Not Me.Disposing Then
+                    If Not Me.IsDisposed AndAlso Not Me.Disposing AndAlso Not RecreatingHandle Then
                         MyBase.Dispose()
                     End If
                 End If

@@ -455,7 +455,7 @@ Partial Public Class ControlDesignNodes
             End If
         ElseIf m.Msg = ActiveXControlHelpers.WM_DESTROY Then
             ' WM_DESTROY
-            If (Not Me.IsDisposed AndAlso Not Me.Disposing) Then
+            If (Not Me.IsDisposed AndAlso Not Me.Disposing AndAlso Not RecreatingHandle) Then
                 ' When the host destroys the window, the control is disposed unless disposal is
                 ' already underway.
                 Me.Dispose()

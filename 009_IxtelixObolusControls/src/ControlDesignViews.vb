@@ -347,7 +347,7 @@ ProgId("Obolus.ControlDesignViews")>
             'IOleInPlaceSite::OnUIDeactivate prior to Dispose, but Word and
             'Access implementation of OnUIDeactivate results in memory access
             'violation.
-            If (Not Me.IsDisposed) AndAlso (Not Me.Disposing) Then
+            If (Not Me.IsDisposed) AndAlso (Not Me.Disposing) AndAlso Not RecreatingHandle Then
                 ' The IsDisposed and Disposing checks stop a second dispose when WM_DESTROY
                 ' arrives while Dispose is already running.
                 MyBase.Dispose()

@@ -695,7 +695,7 @@ Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
   ElseIf m.Msg = WM_DESTROY Then
     ' Guarded so that a destroy arriving while the control is already disposed or being disposed
     ' does not call Dispose a second time.
-    If Me.IsDisposed = False AndAlso Me.Disposing = False Then
+    If Me.IsDisposed = False AndAlso Me.Disposing = False AndAlso Me.RecreatingHandle = False Then
       Me.Dispose()
     End If
   End If

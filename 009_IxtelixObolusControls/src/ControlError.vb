@@ -238,7 +238,7 @@ Public Class ControlError
         ElseIf m.Msg = ActiveXControlHelpers.WM_DESTROY Then
             ' WM_DESTROY disposes the control once when the host destroys the window, and these
             ' checks stop a second dispose during disposal.
-            If Not Me.IsDisposed AndAlso Not Disposing Then
+            If Not Me.IsDisposed AndAlso Not Disposing AndAlso Not RecreatingHandle Then
                 MyBase.Dispose()
             End If
         End If

@@ -828,7 +828,7 @@ Public Class ControlPeriods
             Else
                 ' In general, we should not do this, but avoid some crashes when the parent is a
                 ' Windows Form/container with a UserControl that attempts to draw.
-                If m.Msg = ActiveXControlHelpers.WM_DESTROY AndAlso IsDisposed = False AndAlso Disposing = False Then
+                If m.Msg = ActiveXControlHelpers.WM_DESTROY AndAlso IsDisposed = False AndAlso Disposing = False AndAlso RecreatingHandle = False Then
                     MyBase.Dispose()
                 End If
             End If

@@ -469,7 +469,7 @@ Partial Public Class ControlSelNodes
             End If
         ElseIf m.Msg = ActiveXControlHelpers.WM_DESTROY Then
             ' The guards keep Dispose from running twice or from inside an ongoing dispose.
-            If Not IsDisposed AndAlso Not Disposing Then
+            If Not IsDisposed AndAlso Not Disposing AndAlso Not RecreatingHandle Then
                 Dispose()
             End If
         End If

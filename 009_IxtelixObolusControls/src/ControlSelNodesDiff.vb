@@ -1035,7 +1035,7 @@ Public Class ControlSelNodesDiff
         ElseIf m.Msg = WM_DESTROY Then
             ' A host may destroy the window without disposing the control. The guard prevents
             ' disposing twice.
-            If Not Me.IsDisposed AndAlso Not Me.Disposing Then
+            If Not Me.IsDisposed AndAlso Not Me.Disposing AndAlso Not RecreatingHandle Then
                 MyBase.Dispose()
             End If
         End If

@@ -373,7 +373,7 @@ Public Class ControlUpdate
         ElseIf (m.Msg = ActiveXControlHelpers.WM_DESTROY) Then
             ' On WM_DESTROY the control disposes itself. The guard stops a second dispose when
             ' destruction comes from Dispose itself.
-            If Not (Me.IsDisposed OrElse Me.Disposing) Then
+            If Not (Me.IsDisposed OrElse Me.Disposing) AndAlso Not RecreatingHandle Then
                 MyBase.Dispose()
             End If
         End If
