@@ -299,6 +299,15 @@ Partial Public Class ControlSelNodes
     End Sub
 
 
+    ''' <summary>
+    ''' The space key toggles the highlighted row without changing the selected index.
+    ''' </summary>
+    Private Sub lstDesignNodes_KeyUp(sender As Object, e As KeyEventArgs) Handles lstDesignNodes.KeyUp
+        If e.KeyCode = Keys.Space Then
+            lstDesignNodes_SelectedIndexChanged(sender, e)
+        End If
+    End Sub
+
     Private Sub lstDesignNodes_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstDesignNodes.SelectedIndexChanged
 
         If lstDesignNodes.CheckedItems.Count = 0 Then
