@@ -57,6 +57,7 @@ Partial Public Class ControlDesignNodes
             If value Is Nothing Then
                 cboDesignNodes.DataSource = Nothing
             Else
+                _unfilteredDesignNodes = value
                 If String.IsNullOrWhiteSpace(Filter) Then
                     _designNodes = value
                 Else
@@ -75,6 +76,7 @@ Partial Public Class ControlDesignNodes
 
     Private _list As New List(Of TreeItem)
     Private _designNodes As DesignNodes
+    Private _unfilteredDesignNodes As DesignNodes
 
     <Browsable(False)>
     <Localizable(False)>
@@ -151,10 +153,10 @@ Partial Public Class ControlDesignNodes
         End Get
         Set
             _filter = Value
-            If DesignNodes IsNot Nothing Then
-                ' Reassigning runs the DesignNodes setter again, which applies the new filter and
-                ' rebuilds the list.
-                DesignNodes = DesignNodes
+            If _unfilteredDesignNodes IsNot Nothing Then
+                ' Reassigning the last unfiltered set runs the DesignNodes setter again, which
+                ' applies the new filter and rebuilds the list.
+                DesignNodes = _unfilteredDesignNodes
             End If
         End Set
     End Property
