@@ -1119,22 +1119,22 @@ Public Class Booking
     End Function
 
     ''' <summary>
-    ''' A Nothing left operand always gives False, even when the right one is Nothing too.
+    ''' A Nothing left operand gives True only when the right one is Nothing too.
     ''' </summary>
     Public Shared Operator =(objA As Booking, objB As Booking) As Boolean
         If objA Is Nothing Then
-            Return False
+            Return objB Is Nothing
         End If
 
         Return objA.Equals(objB)
     End Operator
 
     ''' <summary>
-    ''' A Nothing left operand gives False here as well.
+    ''' A Nothing left operand gives the opposite of =.
     ''' </summary>
     Public Shared Operator <>(objA As Booking, objB As Booking) As Boolean
         If objA Is Nothing Then
-            Return False
+            Return objB IsNot Nothing
         End If
 
         Return Not objA.Equals(objB)

@@ -1429,15 +1429,15 @@ Public Class BudgetDataValue
   End Function
 
   ''' <summary>
-  ''' Nothing on the left gives False for both = and &lt;&gt;. The check uses Is, so it does not
-  ''' call the operator again.
+  ''' Nothing on the left equals only Nothing. The check uses Is, so it does not call the
+  ''' operator again.
   ''' </summary>
   Public Shared Operator =(ByVal objA As BudgetDataValue, ByVal objB As BudgetDataValue) As Boolean
-    If objA Is Nothing Then Return False
+    If objA Is Nothing Then Return objB Is Nothing
     Return objA.Equals(objB)
   End Operator ' =
   Public Shared Operator <>(ByVal objA As BudgetDataValue, ByVal objB As BudgetDataValue) As Boolean
-    If objA Is Nothing Then Return False
+    If objA Is Nothing Then Return objB IsNot Nothing
     Return Not objA.Equals(objB)
   End Operator ' <>
 

@@ -336,13 +336,13 @@ Imports Ixtelix.Obolus.Dal
        End Function
 	Public Shared Operator =(ByVal objA As CostCenterManager, ByVal objB As CostCenterManager) As Boolean
 		If objA Is Nothing Then
-			Return False
+			Return objB Is Nothing
 		End If
 		Return objA.Equals(objB)
 	End Operator
 	Public Shared Operator <>(ByVal objA As CostCenterManager, ByVal objB As CostCenterManager) As Boolean
 		If objA Is Nothing Then
-			Return False
+			Return objB IsNot Nothing
 		End If
 		Return Not objA.Equals(objB)
 	End Operator

@@ -1463,12 +1463,12 @@ Public Class DesignNode
 	End Function
 
 	''' <summary>
-	''' If the left operand is Nothing, both = and &lt;&gt; return False, even when the right
-	''' one is Nothing too. Checks for Nothing need Is or IsNot.
+	''' If the left operand is Nothing, = returns True only when the right one is Nothing too,
+	''' and &lt;&gt; returns the opposite.
 	''' </summary>
 	Public Overloads Shared Operator =(objA As DesignNode, objB As DesignNode) As Boolean
 		If objA Is Nothing Then
-			Return False
+			Return objB Is Nothing
 		End If
 
 		Return objA.Equals(objB)
@@ -1476,7 +1476,7 @@ Public Class DesignNode
 
 	Public Overloads Shared Operator <>(objA As DesignNode, objB As DesignNode) As Boolean
 		If objA Is Nothing Then
-			Return False
+			Return objB IsNot Nothing
 		End If
 
 		Return Not objA.Equals(objB)

@@ -242,14 +242,13 @@ Public Class DesignView
     End Function
 
     Public Shared Operator =(ByVal objA As DesignView, ByVal objB As DesignView) As Boolean
-        ' Both = and <> return False whenever the left side is Nothing, so null checks need Is
-        ' Nothing.
-        If objA Is Nothing Then Return False
+        ' A Nothing left side equals only Nothing.
+        If objA Is Nothing Then Return objB Is Nothing
         Return objA.Equals(objB)
     End Operator
 
     Public Shared Operator <>(ByVal objA As DesignView, ByVal objB As DesignView) As Boolean
-        If objA Is Nothing Then Return False
+        If objA Is Nothing Then Return objB IsNot Nothing
         Return Not objA.Equals(objB)
     End Operator
 

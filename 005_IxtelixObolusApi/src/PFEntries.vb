@@ -486,19 +486,18 @@ Public Class PFEntry
   End Function
 
   ''' <summary>
-  ''' Nothing = Nothing is False, and Nothing &lt;&gt; x is also False. Test for Nothing with Is,
-  ''' not with these operators.
+  ''' Nothing = Nothing is True, and Nothing &lt;&gt; x is True for any x that is not Nothing.
   ''' </summary>
   Public Shared Operator =(ByVal objA As PFEntry, ByVal objB As PFEntry) As Boolean
     If objA Is Nothing Then
-      Return False
+      Return objB Is Nothing
     Else
       Return objA.Equals(objB)
     End If
   End Operator
 
   Public Shared Operator <>(ByVal objA As PFEntry, ByVal objB As PFEntry) As Boolean
-    If objA Is Nothing Then Return False
+    If objA Is Nothing Then Return objB IsNot Nothing
     Return Not objA.Equals(objB)
   End Operator
 

@@ -706,7 +706,7 @@ Public Class PFType
 
     Public Shared Operator =(ByVal objA As PFType, ByVal objB As PFType) As Boolean
         If objA Is Nothing Then
-            Return False
+            Return objB Is Nothing
         Else
             Return objA.Equals(objB)
         End If
@@ -714,7 +714,7 @@ Public Class PFType
 
     Public Shared Operator <>(ByVal objA As PFType, ByVal objB As PFType) As Boolean
         If objA Is Nothing Then
-            Return False
+            Return objB IsNot Nothing
         Else
             Return Not objA.Equals(objB)
         End If

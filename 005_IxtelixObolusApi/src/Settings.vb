@@ -395,23 +395,21 @@ Public Class Setting
 	End Function
 
 	''' <summary>
-	''' A Nothing left operand always gives False, even against Nothing. Use Is Nothing to test
-	''' for a missing row.
+	''' A Nothing left operand gives True only against Nothing.
 	''' </summary>
 	Public Shared Operator =(objA As Setting, objB As Setting) As Boolean
 		If objA Is Nothing Then
-			Return False
+			Return objB Is Nothing
 		End If
 		Return objA.Equals(objB)
 	End Operator
 
 	''' <summary>
-	''' With a Nothing left operand this also returns False, so = and &lt;&gt; can both be
-	''' False.
+	''' With a Nothing left operand this returns the opposite of =.
 	''' </summary>
 	Public Shared Operator <>(objA As Setting, objB As Setting) As Boolean
 		If objA Is Nothing Then
-			Return False
+			Return objB IsNot Nothing
 		End If
 		Return Not objA.Equals(objB)
 	End Operator

@@ -540,7 +540,7 @@ Public Class TotalDefinition
     ''' <remarks></remarks>
     Public Overloads Shared Operator =(ByVal objA As TotalDefinition, ByVal objB As TotalDefinition) As [Boolean]
         If objA Is Nothing Then
-            Return False
+            Return objB Is Nothing
         End If
         Return objA.Equals(objB)
     End Operator
@@ -554,7 +554,7 @@ Public Class TotalDefinition
     ''' <remarks></remarks>
     Public Overloads Shared Operator <>(ByVal objA As TotalDefinition, ByVal objB As TotalDefinition) As [Boolean]
         If objA Is Nothing Then
-            Return False
+            Return objB IsNot Nothing
         End If
         Return Not objA.Equals(objB)
     End Operator
