@@ -1098,7 +1098,7 @@ Public Class Booking
     End Function
 
     Public Overrides Function GetHashCode() As Integer
-        Return Description.ToUpperInvariant().GetHashCode()
+        Return Id.GetHashCode()
     End Function
 
     ''' <summary>

@@ -1401,8 +1401,8 @@ Public Class BudgetDataValue
   End Function ' Equals
 
   Public Overrides Function GetHashCode() As Integer
-    ' Combines DesignId in invariant form with RowId and ColumnId as stored.
-    Return (Me.DesignId.ToString(CultureInfo.InvariantCulture) & Me.RowId & Me.ColumnId).GetHashCode()
+    ' Combines DesignId in invariant form with RowId and ColumnId, with case ignored as in Equals.
+    Return StringComparer.OrdinalIgnoreCase.GetHashCode(Me.DesignId.ToString(CultureInfo.InvariantCulture) & Me.RowId & Me.ColumnId)
   End Function ' GetHashCode
 
   ''' <summary>

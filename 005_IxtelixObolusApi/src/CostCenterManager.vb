@@ -317,7 +317,7 @@ Imports Ixtelix.Obolus.Dal
        End Function
 
        Public Overrides Function GetHashCode() As Integer
-           Return Me.Name.ToUpperInvariant().GetHashCode()
+           Return Me.Id.GetHashCode()
        End Function
 	Public Shared Shadows Function Compare(ByVal a As CostCenterManager, ByVal b As CostCenterManager) As Integer
 		' Nothing sorts before any instance, and two Nothing values compare as equal.
