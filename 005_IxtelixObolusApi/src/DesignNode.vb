@@ -737,15 +737,15 @@ Public Class DesignNode
 		Get
 			If designView Is Nothing Then Throw New ArgumentNullException("view")
 
-			' The collection is cached under a fixed name, not per view. After the first call,
-			' every later call returns that cached collection, whatever view is passed.
-			If GetRelObject(Of DesignNodes)("NodesFromView") Is Nothing Then
+			' The collection is cached per view, as in Design.NodesFromView.
+			Dim cacheKey As String = "NodesFromView_" & designView.Id
+			If GetRelObject(Of DesignNodes)(cacheKey) Is Nothing Then
 				' Single quotes in the id are doubled for the row filter. For example, id a'b
 				' gives ParentId = 'a''b'.
-				SetRelObject("NodesFromView", New DesignNodes(Manager, Me.Design, Me, "ParentId = '" & Replace(Me.Id, "'", "''") & "'", designView, False))
+				SetRelObject(cacheKey, New DesignNodes(Manager, Me.Design, Me, "ParentId = '" & Replace(Me.Id, "'", "''") & "'", designView, False))
 			End If
 
-			Return GetRelObject(Of DesignNodes)("NodesFromView")
+			Return GetRelObject(Of DesignNodes)(cacheKey)
 		End Get
 	End Property
 
@@ -753,11 +753,12 @@ Public Class DesignNode
 		Get
 			If designView Is Nothing Then Throw New ArgumentNullException("view")
 
-			If GetRelObject(Of DesignNodes)("NodesFromViewHidden") Is Nothing Then
-				SetRelObject("NodesFromViewHidden", New DesignNodes(Manager, Me.Design, Me, "ParentId = '" & Replace(Me.Id, "'", "''") & "'", designView, True))
+			Dim cacheKey As String = "NodesFromViewHidden_" & designView.Id
+			If GetRelObject(Of DesignNodes)(cacheKey) Is Nothing Then
+				SetRelObject(cacheKey, New DesignNodes(Manager, Me.Design, Me, "ParentId = '" & Replace(Me.Id, "'", "''") & "'", designView, True))
 			End If
 
-			Return GetRelObject(Of DesignNodes)("NodesFromViewHidden")
+			Return GetRelObject(Of DesignNodes)(cacheKey)
 		End Get
 	End Property
 
