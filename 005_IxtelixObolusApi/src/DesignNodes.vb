@@ -85,7 +85,8 @@ Public Class DesignNodes
 #Region "IDesignNodes/DesignNodes"
 
   Private Sub IDesignNodes_Add(designNode As DesignNode) Implements IDesignNodes.Add
-    MyBase.Add(designNode)
+    ' COM clients go through the public Add, with its checks and node setup, as in Designs.
+    Me.Add(designNode)
   End Sub
 
   Private Sub IDesignNodes_Remove(designNode As DesignNode) Implements IDesignNodes.Remove
