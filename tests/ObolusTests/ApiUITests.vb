@@ -105,6 +105,14 @@ Public Class ApiUITests
         Find(Of Button)(buttons, "cmdSearch").PerformClick()
         FilterManager.Instance.CurrentDgv = undistributed
         FilterManager.Instance.Bookings = app.Bookings
+        ' A date is read day first, as the filter checks it, also where the culture reads month first.
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        buttons.CtrlFilter1.CurrentFilter.DateTo = "02.03.2024"
+        Find(Of Button)(buttons.CtrlFilter1, "cmdSelect").PerformClick()
+        Threading.Thread.CurrentThread.CurrentCulture = culture
+        Assert.Equal(2, undistributed.SelectedRows.Count)
+        buttons.CtrlFilter1.CurrentFilter.DateTo = ""
         buttons.CtrlFilter1.CurrentFilter.CostTypeFrom = "4000"
         Find(Of Button)(buttons.CtrlFilter1, "cmdSelect").PerformClick()
         Assert.Equal({"Import 7 4000"}, undistributed.SelectedRows.Cast(Of DataGridViewRow)().Select(Function(r) CType(r.DataBoundItem, Booking).BookingText))
@@ -353,8 +361,12 @@ Public Class ApiUITests
         End Using
         Using dialog As New FormSelectNewOrConvert()
             dialog.Show()
-            dialog.DesignName = "Plan"
             Find(Of RadioButton)(dialog, "rbTougether").Checked = True
+            ' Merging needs no name.
+            dialog.DesignName = ""
+            Play(Sub() dialog.cmdOk_Click(dialog, EventArgs.Empty))
+            Assert.Equal(DialogResult.OK, dialog.DialogResult)
+            dialog.DesignName = "Plan"
             dialog.cmdOk_Click(dialog, EventArgs.Empty)
             Assert.Equal((DialogResult.OK, 2, "Plan"), (dialog.DialogResult, dialog.SelectedResult, dialog.DesignName))
         End Using

@@ -51,6 +51,7 @@ Public Class ControlsOfficeTests
         Dim attempts = New Queue(Of String())({
             New String() {"Budget", "Budget.xltx"},
             New String() {"Budget Kopie", "BUDGET.XLTX"},
+            New String() {"Budget Kopie", "budget"},
             New String() {"Budget Kopie", "Budget2"}})
         Dim rejected = 0
         Using dialog As New CopyReport With {.DisplayName = "Budget", .FileName = "Budget.xltx"}
@@ -79,7 +80,7 @@ Public Class ControlsOfficeTests
             Dim result = dialog.ShowDialog()
             timer.Dispose()
 
-            Assert.Equal(2, rejected)
+            Assert.Equal(3, rejected)
             Assert.Equal(DialogResult.OK, result)
             Assert.Equal("Budget Kopie", dialog.DisplayName)
             Assert.Equal("Budget2.xltx", dialog.FileName)

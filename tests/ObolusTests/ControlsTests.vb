@@ -120,6 +120,12 @@ Public Class ControlsTests
                                           c.DesignNodes = columns
                                           Assert.Equal(Ids(columns).Split(" "c).Take(2), Ids(c.SelectedDesignNodes).Split(" "c))
                                           Assert.Equal("Abw", c.DiffCollection(0).Caption)
+                                          ' Each return to the selection tab leaves room for the one difference, and no less.
+                                          c.MaxCheckedItems = 5
+                                          For Each index In {1, 0, 1, 0}
+                                              Find(Of TabControl)(c, "ctrlTab").SelectedIndex = index
+                                          Next
+                                          Assert.Equal(4, c.MaxCheckedItems)
                                           saved = c.DocProperty
                                           savedDiff = c.DiffDocProperty
                                       End Sub)
@@ -171,6 +177,9 @@ Public Class ControlsTests
                                              Assert.Equal(c.DesignNodes(1).Id, c.SelectedDesignNode.Id)
                                              c.SelectedDesignNode = Nothing
                                              Assert.Null(c.SelectedDesignNode)
+                                             ' A new filter starts again from all the nodes given.
+                                             c.Filter = "Id <> ""tot1"""
+                                             Assert.Contains("kar", Ids(c.DesignNodes).Split(" "c))
                                          End Sub)
     End Sub
 
@@ -217,7 +226,17 @@ Public Class ControlsTests
                                          Assert.Equal(Periods.Month02 Or Periods.Month03 Or Periods.Month04, c.SelectedPeriods)
                                          Assert.Equal(Periods.Month02, c.FirstSelectedPeriod)
                                          Assert.Equal(Periods.Month04, c.LastSelectedPeriod)
+                                         ' The space key ticks a row without changing the selected index; the list counts only in checkbox mode.
+                                         Dim list = Find(Of CheckedListBox)(c, "lstPeriods")
+                                         Raise(list, "OnKeyUp", New KeyEventArgs(Keys.Space))
+                                         Assert.Equal(Periods.Month02 Or Periods.Month03 Or Periods.Month04, c.SelectedPeriods)
+                                         c.Init(calculated, Periods.Month02, CtrlPeriodsMaskType.Checkboxes)
+                                         list.SetItemChecked(0, True)
+                                         Raise(list, "OnKeyUp", New KeyEventArgs(Keys.Space))
+                                         Assert.Equal(Periods.Month01 Or Periods.Month02, c.SelectedPeriods)
                                      End Sub)
+        Assert.Equal(#7/1/2025#, ControlPeriods.GetPeriodBegin(#4/1/2025#, Periods.Quarter2))
+        Assert.Equal(#9/30/2025#, ControlPeriods.GetPeriodEnd(#4/1/2025#, Periods.Quarter2))
     End Sub
 
     <Fact>

@@ -215,6 +215,7 @@ Public Class DesignBabTests
         Assert.Equal(1200.0, read.ItemByRowCol("4000", "100").BudgetDataDetails.Find(Periodicity.Year, 1, "Standard").Amount)
         ' the periods must be of one kind and lie in the business year
         Assert.Throws(Of ArgumentException)(Function() read.ItemByRowCol("4000", "100")(Periods.Month01 Or Periods.Quarter1))
+        Assert.Throws(Of ArgumentException)(Function() read.ItemByRowCol("4000", "100")(Periods.Month01 Or Periods.Semester1))
         Assert.Throws(Of ArgumentException)(Function() read.ItemByRowCol("4000", "100")(Periods.Month13))
     End Sub
 
@@ -298,6 +299,31 @@ Public Class DesignBabTests
         Assert.True(d.FindNodeById("LZ1").Format.Bold)
         Assert.False(d.FindNodeById("LS1").Format.Bold)
         Assert.Equal("Arial", d.FindNodeById("LS1").Format.FontType)
+    End Sub
+
+    <Fact>
+    Public Sub AYearlyBabIsCalculatedForTheYearOnlyWhenTheYearIsSet()
+        Dim bab = NewDesign(NewYear(), "BAB", DesignType.BabDesign).Babs.AddNew()
+        bab.Periodicity = Periodicity.Year
+        bab.CalculatedPeriods = Periods.Month01
+        Assert.Equal(Periods.None, bab.CalculatedPeriods)
+        bab.CalculatedPeriods = Periods.Year
+        Assert.Equal(Periods.Year, bab.CalculatedPeriods)
+    End Sub
+
+    <Fact>
+    Public Sub TypeLinksResolveTheirTypeAndALinkToADeletedAccountIsSkipped()
+        Dim app = NewYear()
+        NewPFType(app, Periodicity.Quarterly, "100", "200")
+        Dim read = Reopen(app)
+        Dim pfType = read.PFTypes.FindByName("Stunden")
+        Assert.All(pfType.PFTypeAccounts.Cast(Of PFTAccount)(), Sub(link) Assert.Equal("Stunden", link.PFType?.Name))
+
+        Assert.True(read.Accounts.ItemById("100").Delete())
+        Assert.True(read.Accounts.Save(False))
+        pfType.AllAccountsForAssignment.Cast(Of PFTypeAccount)().Single(Function(a) a.Id = "900").IsPFTypeAssigned = True
+        Assert.True(read.PFTypes.Save())
+        Assert.Equal("200 900", String.Join(" ", pfType.Accounts.Cast(Of Account)().Select(Function(a) a.Id).OrderBy(Function(id) id)))
     End Sub
 
     <Fact>

@@ -94,6 +94,12 @@ Public Class PerfDataTests
     <Fact>
     Public Sub AccountIsRenamedInTheDetailsPanel()
         Dim app = NewApplication()
+        Dim method = app.Methods.AddNew()
+        method.Id = "M1" : method.Name = "Fläche" : method.Type = MethodTypes.MetWithTimeFrame
+        method.Account1 = app.Accounts.ItemById("100")
+        Assert.True(app.Methods.Save())
+        app.Accounts.ItemById("500").Method = method
+        Assert.True(app.Accounts.Save(False))
         Using form = NewAccountInformations(app)
             form.SelectAccountById = "500"
             form.Show()
@@ -108,6 +114,8 @@ Public Class PerfDataTests
         End Using
         app.Accounts.Requery()
         Assert.Equal("Produkt B", app.Accounts.ItemById("500").Name)
+        ' Edit re-checks the account's method option, which must keep the stored method.
+        Assert.Equal("M1", app.Accounts.ItemById("500").MethodId)
     End Sub
 
     <Fact>
@@ -209,6 +217,25 @@ Public Class PerfDataTests
         app.Accounts.Requery()
         Assert.Equal("Produkt C", app.Accounts.ItemById("600").Name)
         Assert.Equal("Verwaltung", app.Accounts.ItemById("100").Name)
+    End Sub
+
+    <Fact>
+    Public Sub DeleteKeyInViewOnlyModeLeavesTheValue()
+        Dim app = NewApplication()
+        Dim pfType = app.PFTypes.FindByName("Mitarbeiter")
+        pfType.DataTableForEntries.Rows(0)(2) = 3.0
+        Assert.True(pfType.SaveTableWithEntriesForDataGridView())
+        Using form = NewAccountInformations(app)
+            form.ViewOnly = True
+            form.TabControl1.SelectTab("tbPerfData")
+            form.Show()
+            Dim grid = form.PerformanceData1.dgvEntries
+            grid.CurrentCell = grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) Not IsDBNull(r.Cells(3).Value)).Cells(3)
+            Raise(grid, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+            form.TabControl1.SelectTab("tbAccountDetails")
+        End Using
+        pfType.PFEntries.Requery()
+        Assert.Equal(1, pfType.PFEntries.Count)
     End Sub
 
     <Fact>

@@ -148,6 +148,26 @@ Public Class XmlImportTests
     End Sub
 
     <Fact>
+    Public Sub UnreadableFilesFailTheImportAndKeepTheBookings()
+        Dim app = TestDatabase.NewYear2024()
+        Dim broken = Path.Combine(Path.GetTempPath(), "obolus-xml-" & Guid.NewGuid().ToString("N") & ".xml")
+        Using manager As New XmlImportFormManager With {.App = app}
+            Assert.True(ImportAccounts(manager, Path.Combine(SampleFolder, "accounts.xml"), False))
+            Assert.True(ImportBookings(manager, Path.Combine(SampleFolder, "bookings.xml"), Nothing, New List(Of String)))
+
+            ' Fewer than three Transaction elements: the account import throws and must not report success.
+            File.WriteAllText(broken, "<AccountExport><Transaction /><Transaction /></AccountExport>")
+            Assert.False(ImportAccounts(manager, broken, False))
+            Assert.False(manager.TaskResult.IsSuccessfully)
+
+            File.WriteAllText(broken, "<Export><Entry>")
+            Assert.False(ImportBookings(manager, broken, Nothing, New List(Of String)))
+            app.Bookings.Requery()
+            Assert.Equal(4, app.Bookings.Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MissingFileIsReportedAndClosingWithoutImportReturnsFalse()
         Dim app = TestDatabase.NewYear2024()
         Using manager As New XmlImportFormManager With {.App = app}
