@@ -730,15 +730,11 @@ Public Class BusinessYear
             Return False
         End If
 
-        Dim v0 As DateTime = Me.Beginning
-        Dim v1 As DateTime = objBusinessYear.Beginning
-        If v0 <> v1 Then
+        If Me.Beginning <> objBusinessYear.Beginning Then
             Return False
         End If
 
-        Dim w0 As DateTime = Me.Ending
-        Dim w1 As DateTime = objBusinessYear.Ending
-        Return (w0 = w1)
+        Return Me.Ending = objBusinessYear.Ending
     End Function
 
     Public Overloads Shared Function Equals(ByVal a As Object, ByVal b As Object) As Boolean
@@ -751,15 +747,11 @@ Public Class BusinessYear
             Return False
         End If
 
-        Dim v0 As DateTime = objA.Beginning
-        Dim v1 As DateTime = objB.Beginning
-        If v0 <> v1 Then
+        If objA.Beginning <> objB.Beginning Then
             Return False
         End If
 
-        Dim w0 As DateTime = objA.Ending
-        Dim w1 As DateTime = objB.Ending
-        Return (w0 = w1)
+        Return objA.Ending = objB.Ending
     End Function
 
     Public Overrides Function GetHashCode() As Integer
@@ -784,19 +776,15 @@ Public Class BusinessYear
             Return -1
         End If
 
-        Dim v0 As DateTime = a.Beginning
-        Dim v1 As DateTime = b.Beginning
-        If v0 > v1 Then
+        If a.Beginning > b.Beginning Then
             Return 1
-        ElseIf v0 < v1 Then
+        ElseIf a.Beginning < b.Beginning Then
             Return -1
         End If
 
-        Dim w0 As DateTime = a.Ending
-        Dim w1 As DateTime = b.Ending
-        If w0 > w1 Then
+        If a.Ending > b.Ending Then
             Return 1
-        ElseIf w0 < w1 Then
+        ElseIf a.Ending < b.Ending Then
             Return -1
         End If
         Return 0
