@@ -49,7 +49,7 @@ Friend NotInheritable Class FilterManager
             ' do not stack on an already reduced list.
             FilteredBookings = Bookings
 
-            Dim dcd As Date
+            Dim parsedDate As Date
             Dim iValue As Long
             Dim dValue As Double
             Dim formats() As String = {"d.MM.yyyy", "dd.MM.yyyy", "dd.M.yyyy", "d.M.yyyy"}
@@ -75,15 +75,15 @@ Friend NotInheritable Class FilterManager
                 Case "txtDateFrom"
                     ' The accepted formats allow one- or two-digit day and month with a
                     ' four-digit year, separated by dots.
-                    If Date.TryParseExact(tb.Text, formats, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dcd) Then
-                        Me.dateFrom = dcd
+                    If Date.TryParseExact(tb.Text, formats, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, parsedDate) Then
+                        Me.dateFrom = parsedDate
                     End If
                     If tb.Text = "" Then
                         Me.dateFrom = Nothing
                     End If
                 Case "txtDateTo"
-                    If Date.TryParseExact(tb.Text, formats, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dcd) Then
-                        Me.dateTo = dcd
+                    If Date.TryParseExact(tb.Text, formats, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, parsedDate) Then
+                        Me.dateTo = parsedDate
                     End If
                     If tb.Text = "" Then
                         Me.dateTo = Nothing
@@ -223,7 +223,7 @@ Friend NotInheritable Class FilterManager
             ' previous content. FilteredBookings still holds the distribution and type subset.
             If filter.HasFilterParams Then
 
-                Dim dcd As Date
+                Dim parsedDate As Date
                 Dim iValue As Long
                 Dim dValue As Double
                 Dim formats() As String = {"d.MM.yyyy", "dd.MM.yyyy", "dd.M.yyyy", "d.M.yyyy"}
@@ -242,15 +242,15 @@ Friend NotInheritable Class FilterManager
                     documentTo = Nothing
                 End If
 
-                If Date.TryParseExact(filter.DateFrom, formats, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dcd) Then
-                    dateFrom = dcd
+                If Date.TryParseExact(filter.DateFrom, formats, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, parsedDate) Then
+                    dateFrom = parsedDate
                 End If
                 If filter.DateFrom = "" Then
                     dateFrom = Nothing
                 End If
 
-                If Date.TryParseExact(filter.DateTo, formats, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dcd) Then
-                    dateTo = dcd
+                If Date.TryParseExact(filter.DateTo, formats, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, parsedDate) Then
+                    dateTo = parsedDate
                 End If
                 If filter.DateTo = "" Then
                     dateTo = Nothing
