@@ -838,7 +838,7 @@ Public Class ControlSelNodesDiff
 
         Else
             'Put back the checked items in first rows
-            Dim orderedList As New BindingList(Of DesignNodeViewModel)(_colList.OrderBy(Function(itm) Not itm.Selected).ToList)
+            Dim orderedList = _colList.OrderBy(Function(itm) Not itm.Selected).ToList
             ' _colList itself is reordered and bound again, so moves reorder the list that
             ' SelectedDesignNodes and DocProperty read.
             _colList.Clear()
