@@ -403,7 +403,7 @@ Module DesignCommands
         For Each cell As BudgetDataValue In d.BudgetData
             Dim line = $"{cell.Row.Id}/{cell.Column.Id}:"
             For Each periodicity As Periodicity In {Periodicity.Monthly, Periodicity.Quarterly, Periodicity.Semester, Periodicity.Year}
-                line &= " | " & String.Join(" ", year.GetAvailablePeriodsAsList(periodicity).Select(Function(p) FormatValue(cell(p))))
+                line &= " | " & String.Join(" ", year.GetAvailablePeriodsAsList(periodicity).Where(Function(p) [Enum].IsDefined(GetType(Periods), p)).Select(Function(p) FormatValue(cell(p))))
             Next
             Console.WriteLine(line)
             For Each detail As BudgetDataDetail In cell.BudgetDataDetails

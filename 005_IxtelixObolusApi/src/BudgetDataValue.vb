@@ -296,62 +296,63 @@ Public Class BudgetDataValue
   ''' </summary>
   Private Sub Refresh(ByVal period As Periods)
     Dim sum As Double
+    ' Sums and the year take only the months the business year has; without a Design all 18
+    ' months count. In a year of 13 months, Quarter5 and Semester3 sum Month13 alone.
+    Dim availablePeriods As Periods = If(Me.Design Is Nothing, Periods.Month01 Or Periods.Month02 Or Periods.Month03 Or Periods.Month04 Or Periods.Month05 Or Periods.Month06 Or Periods.Month07 Or Periods.Month08 Or Periods.Month09 Or Periods.Month10 Or Periods.Month11 Or Periods.Month12 Or Periods.Month13 Or Periods.Month14 Or Periods.Month15 Or Periods.Month16 Or Periods.Month17 Or Periods.Month18, Me.Design.Manager.SelectedBusinessYear.GetAvailablePeriods(Periodicity.Monthly))
     Select Case period
       Case Periods.Month01, Periods.Month02, Periods.Month03
-        sum = Me.Value(Periods.Month01 Or Periods.Month02 Or Periods.Month03)
+        sum = Me.Value((Periods.Month01 Or Periods.Month02 Or Periods.Month03) And availablePeriods)
         Me.SetValue(Periods.Quarter1.ToString(), sum)
-        sum = Me.Value(Periods.Month01 Or Periods.Month02 Or Periods.Month03 Or
-                       Periods.Month04 Or Periods.Month05 Or Periods.Month06)
+        sum = Me.Value((Periods.Month01 Or Periods.Month02 Or Periods.Month03 Or
+                       Periods.Month04 Or Periods.Month05 Or Periods.Month06) And availablePeriods)
         Me.SetValue(Periods.Semester1.ToString, sum)
       Case Periods.Month04, Periods.Month05, Periods.Month06
-        sum = Me.Value(Periods.Month04 Or Periods.Month05 Or Periods.Month06)
+        sum = Me.Value((Periods.Month04 Or Periods.Month05 Or Periods.Month06) And availablePeriods)
         Me.SetValue(Periods.Quarter2.ToString(), sum)
-        sum = Me.Value(Periods.Month01 Or Periods.Month02 Or Periods.Month03 Or
-                       Periods.Month04 Or Periods.Month05 Or Periods.Month06)
+        sum = Me.Value((Periods.Month01 Or Periods.Month02 Or Periods.Month03 Or
+                       Periods.Month04 Or Periods.Month05 Or Periods.Month06) And availablePeriods)
         Me.SetValue(Periods.Semester1.ToString, sum)
       Case Periods.Month07, Periods.Month08, Periods.Month09
-        sum = Me.Value(Periods.Month07 Or Periods.Month08 Or Periods.Month09)
+        sum = Me.Value((Periods.Month07 Or Periods.Month08 Or Periods.Month09) And availablePeriods)
         Me.SetValue(Periods.Quarter3.ToString(), sum)
-        sum = Me.Value(Periods.Month07 Or Periods.Month08 Or Periods.Month09 Or
-                       Periods.Month10 Or Periods.Month11 Or Periods.Month12)
+        sum = Me.Value((Periods.Month07 Or Periods.Month08 Or Periods.Month09 Or
+                       Periods.Month10 Or Periods.Month11 Or Periods.Month12) And availablePeriods)
         Me.SetValue(Periods.Semester2.ToString, sum)
       Case Periods.Month10, Periods.Month11, Periods.Month12
-        sum = Me.Value(Periods.Month10 Or Periods.Month11 Or Periods.Month12)
+        sum = Me.Value((Periods.Month10 Or Periods.Month11 Or Periods.Month12) And availablePeriods)
         Me.SetValue(Periods.Quarter4.ToString(), sum)
-        sum = Me.Value(Periods.Month07 Or Periods.Month08 Or Periods.Month09 Or
-                       Periods.Month10 Or Periods.Month11 Or Periods.Month12)
+        sum = Me.Value((Periods.Month07 Or Periods.Month08 Or Periods.Month09 Or
+                       Periods.Month10 Or Periods.Month11 Or Periods.Month12) And availablePeriods)
         Me.SetValue(Periods.Semester2.ToString, sum)
       Case Periods.Month13, Periods.Month14, Periods.Month15
-        sum = Me.Value(Periods.Month13 Or Periods.Month14 Or Periods.Month15)
+        sum = Me.Value((Periods.Month13 Or Periods.Month14 Or Periods.Month15) And availablePeriods)
         Me.SetValue(Periods.Quarter5.ToString(), sum)
-        sum = Me.Value(Periods.Month13 Or Periods.Month14 Or Periods.Month15 Or
-                       Periods.Month16 Or Periods.Month17 Or Periods.Month18)
+        sum = Me.Value((Periods.Month13 Or Periods.Month14 Or Periods.Month15 Or
+                       Periods.Month16 Or Periods.Month17 Or Periods.Month18) And availablePeriods)
         Me.SetValue(Periods.Semester3.ToString, sum)
       Case Periods.Month16, Periods.Month17, Periods.Month18
-        sum = Me.Value(Periods.Month16 Or Periods.Month17 Or Periods.Month18)
+        sum = Me.Value((Periods.Month16 Or Periods.Month17 Or Periods.Month18) And availablePeriods)
         Me.SetValue(Periods.Quarter6.ToString(), sum)
-        sum = Me.Value(Periods.Month13 Or Periods.Month14 Or Periods.Month15 Or
-                       Periods.Month16 Or Periods.Month17 Or Periods.Month18)
+        sum = Me.Value((Periods.Month13 Or Periods.Month14 Or Periods.Month15 Or
+                       Periods.Month16 Or Periods.Month17 Or Periods.Month18) And availablePeriods)
         Me.SetValue(Periods.Semester3.ToString, sum)
 
       Case Periods.Quarter1, Periods.Quarter2
-        sum = Me.Value(Periods.Month01 Or Periods.Month02 Or Periods.Month03 Or
-                       Periods.Month04 Or Periods.Month05 Or Periods.Month06)
+        sum = Me.Value((Periods.Month01 Or Periods.Month02 Or Periods.Month03 Or
+                       Periods.Month04 Or Periods.Month05 Or Periods.Month06) And availablePeriods)
         Me.SetValue(Periods.Semester1.ToString, sum)
       Case Periods.Quarter3, Periods.Quarter4
-        sum = Me.Value(Periods.Month07 Or Periods.Month08 Or Periods.Month09 Or
-                       Periods.Month10 Or Periods.Month11 Or Periods.Month12)
+        sum = Me.Value((Periods.Month07 Or Periods.Month08 Or Periods.Month09 Or
+                       Periods.Month10 Or Periods.Month11 Or Periods.Month12) And availablePeriods)
         Me.SetValue(Periods.Semester2.ToString, sum)
       Case Periods.Quarter5, Periods.Quarter6
-        sum = Me.Value(Periods.Month13 Or Periods.Month14 Or Periods.Month15 Or
-                       Periods.Month16 Or Periods.Month17 Or Periods.Month18)
+        sum = Me.Value((Periods.Month13 Or Periods.Month14 Or Periods.Month15 Or
+                       Periods.Month16 Or Periods.Month17 Or Periods.Month18) And availablePeriods)
         Me.SetValue(Periods.Semester3.ToString(), sum)
 
     End Select
 
     If period <> Periods.Year Then
-      ' Without a Design all 18 months count toward the year.
-      Dim availablePeriods As Periods = If(Me.Design Is Nothing, Periods.Month01 Or Periods.Month02 Or Periods.Month03 Or Periods.Month04 Or Periods.Month05 Or Periods.Month06 Or Periods.Month07 Or Periods.Month08 Or Periods.Month09 Or Periods.Month10 Or Periods.Month11 Or Periods.Month12 Or Periods.Month13 Or Periods.Month14 Or Periods.Month15 Or Periods.Month16 Or Periods.Month17 Or Periods.Month18, Me.Design.Manager.SelectedBusinessYear.GetAvailablePeriods(Periodicity.Monthly))
       Me.SetValue(Periods.Year.ToString(), Me.Value(availablePeriods))
     End If
   End Sub
@@ -395,13 +396,13 @@ Public Class BudgetDataValue
       Dim countOfPeriods As Integer = Me.Design.Manager.SelectedBusinessYear.GetAvailableMaxPeriodNumber(period.GetPeriodicity)
       Select Case period.GetPeriodicity
         Case Periodicity.Semester
-          ' Only the last available semester can differ from 6. With 15 months there are 3
-          ' semesters, 3 * 6 - 15 = 3, and Semester3 returns 3.
+          ' Only the last available semester can differ from 6. With 13 months there are 3
+          ' semesters, 3 * 6 - 13 = 5 months are missing, and Semester3 returns 6 - 5 = 1.
           Dim monthDiff As Integer = countOfPeriods * 6 - maxNumber
           If monthDiff = 0 Then
             Return 6
           ElseIf PeriodicityExtensions.GetPeriodByNumber(Periodicity.Semester, countOfPeriods) = period Then
-            Return monthDiff
+            Return 6 - monthDiff
           Else
             Return 6
           End If
@@ -411,7 +412,7 @@ Public Class BudgetDataValue
           If monthDiff = 0 Then
             Return 3
           ElseIf PeriodicityExtensions.GetPeriodByNumber(Periodicity.Quarterly, countOfPeriods) = period Then
-            Return monthDiff
+            Return 3 - monthDiff
           Else
             Return 3
           End If

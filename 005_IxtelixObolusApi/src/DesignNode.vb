@@ -615,12 +615,9 @@ Public Class DesignNode
 			Dim viewNumber As Integer
 			If _view Is Nothing Then
 				If _viewArr Is Nothing Then
-					' With no view and no array loaded yet, a one-bit array is made and filled
-					' with the opposite of the new value. The unchanged check below therefore
-					' never stops the first set. SetViews then rebuilds ViewsString from this
-					' single bit only.
-					_viewArr = New BitArray(1)
-					_viewArr(0) = Not value
+					' With no view and no array loaded yet, the array is read from ViewsString,
+					' so SetViews keeps the flags of the other views.
+					_viewArr = GetViews()
 				End If
 				viewNumber = 1
 			Else

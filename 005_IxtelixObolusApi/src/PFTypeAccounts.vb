@@ -81,8 +81,8 @@ Public Class PFTypeAccounts
     End Property
 
     ''' <summary>
-    ''' Does not check for an account already in the list. The new item gets a link but is not
-    ''' bound through SetPFType.
+    ''' Does not check for an account already in the list. The new item is bound through SetPFType,
+    ''' and its link joins the PFType's links, which the PFType saves.
     ''' </summary>
     Public Sub Add(account As Account) Implements IPFTypeAccounts.Add
 
@@ -93,6 +93,8 @@ Public Class PFTypeAccounts
         Try
             Dim link As New PFTAccount(Manager, _pfType, account)
             Dim pfTypeAccount As New PFTypeAccount(account, MyBase.Manager, link)
+            pfTypeAccount.SetPFType(_pfType)
+            _pfType.PFTypeAccounts.Add(link)
 
             MyBase.Items.Add(pfTypeAccount)
         Catch ex As Exception

@@ -147,6 +147,7 @@ Public Class TotalDefinition
         End Get
         Set(ByVal value As String)
             SetRowValue("DesignNodeId", value)
+            _designNode = Nothing
         End Set
     End Property
 
@@ -208,7 +209,7 @@ Public Class TotalDefinition
     Public ReadOnly Property Design() As Design
         Get
             Try
-                If MyBase.Manager Is Nothing Then
+                If MyBase.Manager Is Nothing OrElse TotalNode Is Nothing Then
                     Return Nothing
                 End If
 

@@ -130,11 +130,23 @@ Public Class DesignBabTests
         Dim hidden = view.Rows.First(Function(n) n.Id = "3000")
         hidden.Visible = False
         Assert.True(hidden.Save(False))
+        ' Visible set without a view stands for view 1 and keeps the flags of the other views.
+        Dim plain As New DesignNode() With {.ViewsString = "110"}
+        plain.Visible = True
+        Assert.Equal("110", plain.ViewsString)
 
         Dim read = Reopen(app).Designs.ItemById(d.Id)
         Dim readTotal = CType(read.FindNodeById("TK").Object, Total)
         Assert.Equal("+4000 -3000", String.Join(" ", readTotal.Definitions.Cast(Of TotalDefinition)().Select(Function(t) t.OperatorShort & t.DesignNodeId)))
         Assert.Equal("[4000]-[3000]", readTotal.Formula.Formula)
+        Dim definition = readTotal.Definitions.Cast(Of TotalDefinition)().First()
+        Assert.Equal("4000", definition.DesignNode.Id)
+        definition.DesignNodeId = "3000"
+        Assert.Equal("3000", definition.DesignNode.Id)
+        ' a total id that names no node gives no design, and the hash still works
+        definition.TotalId = "XX"
+        Assert.Null(definition.Design)
+        definition.GetHashCode()
         Assert.True(read.FindNodeById("4000").Format.Bold)
         Assert.Equal(6, read.FindNodeById("4000").Format.BackColorId)
         Assert.True(String.IsNullOrEmpty(read.FindNodeById("3000").Format.FontType))
@@ -217,6 +229,20 @@ Public Class DesignBabTests
         Assert.Throws(Of ArgumentException)(Function() read.ItemByRowCol("4000", "100")(Periods.Month01 Or Periods.Quarter1))
         Assert.Throws(Of ArgumentException)(Function() read.ItemByRowCol("4000", "100")(Periods.Month01 Or Periods.Semester1))
         Assert.Throws(Of ArgumentException)(Function() read.ItemByRowCol("4000", "100")(Periods.Month13))
+
+        ' In a year of 13 months the last semester and the last quarter hold its one last month.
+        Dim year As BusinessYear = app.AddNewBusinessYear()
+        year.Beginning = New Date(2025, 1, 1)
+        year.Ending = New Date(2026, 1, 31)
+        Assert.True(app.SaveBusinessYears())
+        app.SetBusinessYear(year.Id)
+        Dim longYear = NewDesign(app, "Budget 13", DesignType.BudgetDesign).BudgetData.AddNew()
+        longYear.Row = longYear.Design.FindNodeById("4000")
+        longYear.Column = longYear.Design.FindNodeById("100")
+        longYear(Periods.Semester3) = 60
+        Assert.Equal(60.0, longYear(Periods.Month13))
+        longYear(Periods.Quarter5) = 30
+        Assert.Equal(30.0, longYear(Periods.Month13))
     End Sub
 
     <Fact>
@@ -324,6 +350,17 @@ Public Class DesignBabTests
         pfType.AllAccountsForAssignment.Cast(Of PFTypeAccount)().Single(Function(a) a.Id = "900").IsPFTypeAssigned = True
         Assert.True(read.PFTypes.Save())
         Assert.Equal("200 900", String.Join(" ", pfType.Accounts.Cast(Of Account)().Select(Function(a) a.Id).OrderBy(Function(id) id)))
+    End Sub
+
+    <Fact>
+    Public Sub AnAccountAddedToATypeIsStoredWithItAndCanBeUnassigned()
+        Dim app = NewYear()
+        Dim pfType = NewPFType(app, Periodicity.Quarterly, "100")
+        pfType.Accounts.Add(app.Accounts.ItemById("200"))
+        Assert.True(app.PFTypes.Save())
+        Assert.Equal("100 200", String.Join(" ", Reopen(app).PFTypes.FindByName("Stunden").Accounts.Cast(Of Account)().Select(Function(a) a.Id).OrderBy(Function(id) id)))
+        pfType.Accounts.ItemById("200").IsPFTypeAssigned = False
+        Assert.Equal(1, pfType.PFTypeAccounts.Count)
     End Sub
 
     <Fact>
