@@ -426,17 +426,20 @@ Public MustInherit Class SimpleLoggerBase
         ' the file.
         OnTextWrited(logEntry)
 
-        logs.Enqueue(logEntry)
-        ' The event is reset after every enqueue so that WaitUntilFileIsWritten blocks until
-        ' SaveLog has emptied the queue and set it again.
-        writeFinishedEvent.Reset()
+        ' The lock keeps a drain from ending between the enqueue and the flag check below.
+        SyncLock syncObject
+            logs.Enqueue(logEntry)
+            ' The event is reset after every enqueue so that WaitUntilFileIsWritten blocks until
+            ' SaveLog has emptied the queue and set it again.
+            writeFinishedEvent.Reset()
 
-        ' Only the caller that flips writeInProgress from 0 to 1 starts a drain, so at most
-        ' one SaveLog runs at a time. Later callers only enqueue, and the running drain picks
-        ' their entries up.
-        If Interlocked.CompareExchange(writeInProgress, 1, 0) = 0 Then
-            Task.Run(New Action(AddressOf SaveLog))
-        End If
+            ' Only the caller that flips writeInProgress from 0 to 1 starts a drain, so at most
+            ' one SaveLog runs at a time. Later callers only enqueue, and the running drain picks
+            ' their entries up.
+            If Interlocked.CompareExchange(writeInProgress, 1, 0) = 0 Then
+                Task.Run(New Action(AddressOf SaveLog))
+            End If
+        End SyncLock
     End Sub
     Private Sub IncrementLogLevelCount(logLevel As LogLevel)
         Select Case logLevel
@@ -495,32 +498,37 @@ Public MustInherit Class SimpleLoggerBase
             ' remains when caching is off or the cache is empty.
             If Me.CachingLogEntriesForSummary = False Then Return False
             If Me.LogEntriesCache.Count = 0 Then Return False
+            ' The summary reads a copy, taken under the lock, as other threads keep logging.
+            Dim cachedEntries As List(Of LogEntry)
+            SyncLock syncObject
+                cachedEntries = LogEntriesCache.ToList()
+            End SyncLock
             Using sr = New StreamWriter(FullPathSummary, True, System.Text.Encoding.UTF8)
                 sr.WriteLine("Protokoll Zusammenfassung - " & Date.Now.ToString("G"))
                 ' Groups are always written fatal, error, warning, info, debug, trace,
                 ' whatever order the flags have. Nothing entries are skipped.
                 If smryLogLevel.HasFlag(LogLevel.FATAL) = True Then
-                    Dim fatals As List(Of LogEntry) = LogEntriesCache.Where(Function(itm) itm IsNot Nothing AndAlso itm.LogLevel = LogLevel.FATAL).ToList
+                    Dim fatals As List(Of LogEntry) = cachedEntries.Where(Function(itm) itm IsNot Nothing AndAlso itm.LogLevel = LogLevel.FATAL).ToList
                     WriteSummary(sr, LogLevel.FATAL, fatals)
                 End If
                 If smryLogLevel.HasFlag(LogLevel.ERROR) = True Then
-                    Dim errors As List(Of LogEntry) = LogEntriesCache.Where(Function(itm) itm IsNot Nothing AndAlso itm.LogLevel = LogLevel.ERROR).ToList
+                    Dim errors As List(Of LogEntry) = cachedEntries.Where(Function(itm) itm IsNot Nothing AndAlso itm.LogLevel = LogLevel.ERROR).ToList
                     WriteSummary(sr, LogLevel.ERROR, errors)
                 End If
                 If smryLogLevel.HasFlag(LogLevel.WARNING) = True Then
-                    Dim warnings As List(Of LogEntry) = LogEntriesCache.Where(Function(itm) itm IsNot Nothing AndAlso itm.LogLevel = LogLevel.WARNING).ToList
+                    Dim warnings As List(Of LogEntry) = cachedEntries.Where(Function(itm) itm IsNot Nothing AndAlso itm.LogLevel = LogLevel.WARNING).ToList
                     WriteSummary(sr, LogLevel.WARNING, warnings)
                 End If
                 If smryLogLevel.HasFlag(LogLevel.INFO) = True Then
-                    Dim infos As List(Of LogEntry) = LogEntriesCache.Where(Function(itm) itm IsNot Nothing AndAlso itm.LogLevel = LogLevel.INFO).ToList
+                    Dim infos As List(Of LogEntry) = cachedEntries.Where(Function(itm) itm IsNot Nothing AndAlso itm.LogLevel = LogLevel.INFO).ToList
                     WriteSummary(sr, LogLevel.INFO, infos)
                 End If
                 If smryLogLevel.HasFlag(LogLevel.DEBUG) = True Then
-                    Dim debugs As List(Of LogEntry) = LogEntriesCache.Where(Function(itm) itm IsNot Nothing AndAlso itm.LogLevel = LogLevel.DEBUG).ToList
+                    Dim debugs As List(Of LogEntry) = cachedEntries.Where(Function(itm) itm IsNot Nothing AndAlso itm.LogLevel = LogLevel.DEBUG).ToList
                     WriteSummary(sr, LogLevel.DEBUG, debugs)
                 End If
                 If smryLogLevel.HasFlag(LogLevel.TRACE) = True Then
-                    Dim traces As List(Of LogEntry) = LogEntriesCache.Where(Function(itm) itm IsNot Nothing AndAlso itm.LogLevel = LogLevel.TRACE).ToList
+                    Dim traces As List(Of LogEntry) = cachedEntries.Where(Function(itm) itm IsNot Nothing AndAlso itm.LogLevel = LogLevel.TRACE).ToList
                     WriteSummary(sr, LogLevel.TRACE, traces)
                 End If
             End Using
@@ -580,14 +588,24 @@ Public MustInherit Class SimpleLoggerBase
                     While dequeued
                         Dim dequeuedEntry As LogEntry = Nothing
                         dequeued = logs.TryDequeue(dequeuedEntry)
-                        If dequeued = True Then Call WriteEntryToLog(dequeuedEntry)
+                        Try
+                            If dequeued = True Then Call WriteEntryToLog(dequeuedEntry)
+                        Catch ex As InvalidOperationException
+                            ' A failed write loses only its own entry; the drain goes on.
+                        End Try
                     End While
                 End If
             End Sub)
-        ' The flag is cleared only after the queue is empty, so the next WriteLogEntry starts
-        ' a new drain.
-        Interlocked.Exchange(writeInProgress, 0)
-        writeFinishedEvent.Set()
+        ' The flag is cleared only once the queue is empty, under the lock WriteLogEntry takes,
+        ' so an entry queued meanwhile is drained by a new pass and never left behind.
+        SyncLock syncObject
+            If logs.IsEmpty Then
+                Interlocked.Exchange(writeInProgress, 0)
+                writeFinishedEvent.Set()
+            Else
+                Task.Run(New Action(AddressOf SaveLog))
+            End If
+        End SyncLock
     End Sub
 
 End Class

@@ -56,4 +56,20 @@ Public Class LoggingTests
         Directory.Delete(folder, True)
     End Sub
 
+    <Fact>
+    Public Sub AFailedWriteLosesOnlyItsEntryAndLoggingGoesOn()
+        Dim folder = Path.Combine(Path.GetTempPath(), "obolus-log-" & Guid.NewGuid().ToString("N"))
+        Using logger As New SimpleLogger()
+            logger.Path = folder
+            Directory.Delete(folder, True)
+            logger.Error("lost")
+            Assert.True(Task.Run(AddressOf logger.WaitUntilFileIsWritten).Wait(5000))
+            Directory.CreateDirectory(folder)
+            logger.Error("written")
+            logger.WaitUntilFileIsWritten()
+            Assert.Contains("written", Assert.Single(File.ReadAllLines(logger.FullPath)))
+        End Using
+        Directory.Delete(folder, True)
+    End Sub
+
 End Class
