@@ -219,10 +219,9 @@ Public Class ControlSelNodesDiff
                 If nd.Selected Then list.Add(nd.DesignNode)
             Next
 
-            ' With nothing ticked, the design comes from the first node of DesignNodes.
-            ' DesignNodes must therefore be set and non-empty, and the result may be an empty
-            ' collection.
-            Dim design = Me.DesignNodes.Item(0).Design
+            ' With nothing ticked, the design comes from the first node of DesignNodes, if any,
+            ' and the result is an empty collection.
+            Dim design = If(Me.DesignNodes IsNot Nothing AndAlso Me.DesignNodes.Count > 0, Me.DesignNodes.Item(0).Design, Nothing)
             If list.Count > 0 Then design = list(0).Design
             Return New DesignNodes(OboApp, design, list)
         End Get

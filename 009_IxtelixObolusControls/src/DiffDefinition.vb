@@ -185,6 +185,9 @@ Public Class DiffDefinition
         If Not IsCaptionUnique Then
             MyBase.SetColumnError(String.Format(_xlsResource("ValidatingUniqueCaption"), Caption), "Caption")
             res = False
+        Else
+            ' A clash that another row's rename ended drops its error here.
+            MyBase.SetColumnError("", "Caption")
         End If
 
         ' The empty-field checks run only when no clash was found. A 0 in Position, ColumnFrom
@@ -291,15 +294,17 @@ Public Class DiffDefinitions
 #Region "Private Method"
 
     Private Sub SetCaptionUnique(diffDefinition As DiffDefinition, rowIndex As Integer)
-        ' The count includes the item itself, so more than one match means a duplicate. Only
-        ' the edited row's flag changes: with captions "A" and "B", renaming the second to "A"
-        ' flags only the second row.
-        Dim numMatch As Integer = (From itm In Me Where itm.Caption = diffDefinition.Caption).Count
-        If numMatch > 1 Then
-            MyBase.Items(rowIndex).IsCaptionUnique = False
-        Else
-            MyBase.Items(rowIndex).IsCaptionUnique = True
-        End If
+        ' The count includes the item itself, so more than one match means a duplicate. Every
+        ' row's flag is set again, as a rename can end or start a clash with other rows: with
+        ' captions "A" and "B", renaming the second to "A" flags both rows.
+        For Each row In MyBase.Items
+            Dim numMatch As Integer = (From itm In Me Where itm.Caption = row.Caption).Count
+            If numMatch > 1 Then
+                row.IsCaptionUnique = False
+            Else
+                row.IsCaptionUnique = True
+            End If
+        Next
     End Sub
     Private Sub DiffDefinitions_ListChanged(sender As Object, e As ComponentModel.ListChangedEventArgs) Handles Me.ListChanged
         ' Only Caption edits on an existing row run the uniqueness check.

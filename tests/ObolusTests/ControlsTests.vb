@@ -274,6 +274,18 @@ Public Class ControlsTests
                                           Assert.Same(resource, diffs.Resource)
                                           Assert.Contains(resource("ValidatingSelectAColumnTo"), c.ErrorText)
                                       End Sub)
+        ' A caption clash flags both rows, and a rename that ends it frees both.
+        OnForm(New ControlDiffTabs(), Sub(c)
+                                          c.OboApp = app
+                                          c.DiffDocProperty = "<DF a=""true"" c=""A"" p=""1"" cf=""2"" ct=""3"" /><DF a=""true"" c=""B"" p=""1"" cf=""2"" ct=""3"" /></DiffDefinitions>"
+                                          c.DesignNodes = app.Designs(0).Columns
+                                          Dim rows = c.DiffCollection
+                                          rows(1).Caption = "A"
+                                          Assert.Equal(0, c.DiffCollection.Count)
+                                          rows(0).Caption = "C"
+                                          Assert.Equal(2, c.DiffCollection.Count)
+                                          Assert.DoesNotContain("""A""", c.ErrorText)
+                                      End Sub)
     End Sub
 
 #End Region
@@ -289,6 +301,9 @@ Public Class ControlsTests
                   "<SN s=""true"" id=""tot2"" v=""true"" /><SN s=""true"" id=""tot1"" p=""true"" /></NDS>"
         OnForm(New ControlSelNodesDiff(), Sub(c)
                                               c.OboApp = app
+                                              ' without nodes: nothing selected and the zero-nodes error
+                                              Assert.Empty(c.SelectedDesignNodes)
+                                              Assert.False(String.IsNullOrEmpty(c.ErrorText))
                                               c.DiffColumnsVisible = True
                                               c.DocProperty = doc
                                               c.DesignNodes = columns

@@ -70,10 +70,15 @@ Namespace Ixtelix.Core
 #Region "Errors"
 
         ''' <summary>
-        ''' Keeps an error text for the column, shown by bound grids through IDataErrorInfo.
+        ''' Keeps an error text for the column, shown by bound grids through IDataErrorInfo; an
+        ''' empty text clears the column's error.
         ''' </summary>
         Protected Sub SetColumnError(errorText As String, columnName As String)
-            _columnErrors(columnName) = errorText
+            If String.IsNullOrEmpty(errorText) Then
+                _columnErrors.Remove(columnName)
+            Else
+                _columnErrors(columnName) = errorText
+            End If
         End Sub
 
         ''' <summary>
