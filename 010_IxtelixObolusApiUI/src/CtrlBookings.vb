@@ -254,6 +254,8 @@ Partial Public Class CtrlBookings
             ' New data starts out filtered by the current state of the three check boxes on the
             ' button bar, not unfiltered.
             FilterManager.Instance.FilterByType(CtrlBookingsButtonsTable1.chkFibuBookings.Checked, CtrlBookingsButtonsTable1.chkAbgrenzengen.Checked, CtrlBookingsButtonsTable1.chkImportBookings.Checked)
+            Cursor.Current = Cursors.Default
+            System.Windows.Forms.Application.UseWaitCursor = False
         End If
     End Sub
 

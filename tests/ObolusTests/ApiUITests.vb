@@ -119,6 +119,8 @@ Public Class ApiUITests
 
         Find(Of Button)(buttons, "cmdDelete").PerformClick()
         Assert.Equal({"Fibu 101 3000"}, texts())
+        ' the refill after the delete leaves no wait cursor behind
+        Assert.False(System.Windows.Forms.Application.UseWaitCursor)
         Find(Of Button)(buttons, "cmdJournalize").PerformClick()
         Find(Of Button)(buttons, "cmdFibu").PerformClick()
         Dim handle = window.Handle.ToInt32()
