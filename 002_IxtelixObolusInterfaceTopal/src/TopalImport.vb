@@ -245,17 +245,17 @@ Public Class TopalImport
                                 ' the current culture, so the round trip keeps the day and
                                 ' drops the time part.
                                 Me.CreateBooking(topalTransaction.DocNum, CDate(topalTransaction.DocDate.ToShortDateString), CType(topalTransaction, TzDataRow).Cells(9).DateValue, _
-                                                    itm.PostingIndex, topalAccount.Code, itm.Text, Convert.ToSingle(itm.Amount), costCenterCode, itm.IsDebit)
+                                                    itm.PostingIndex, topalAccount.Code, itm.Text, Convert.ToDouble(itm.Amount), costCenterCode, itm.IsDebit)
 
                             Else
                                 If nextPosting Is Nothing Then
                                     costCenterCode = ""
-                                    Me.CreateBooking(topalTransaction.DocNum, CDate(topalTransaction.DocDate.ToShortDateString), CType(topalTransaction, TzDataRow).Cells(9).DateValue, itm.PostingIndex, topalAccount.Code, itm.Text, Convert.ToSingle(itm.Amount), costCenterCode, itm.IsDebit)
+                                    Me.CreateBooking(topalTransaction.DocNum, CDate(topalTransaction.DocDate.ToShortDateString), CType(topalTransaction, TzDataRow).Cells(9).DateValue, itm.PostingIndex, topalAccount.Code, itm.Text, Convert.ToDouble(itm.Amount), costCenterCode, itm.IsDebit)
 
                                 Else
                                     If nextPosting.CostCenterFID < 0 Then
                                         costCenterCode = ""
-                                        Me.CreateBooking(topalTransaction.DocNum, CDate(topalTransaction.DocDate.ToShortDateString), CType(topalTransaction, TzDataRow).Cells(9).DateValue, itm.PostingIndex, topalAccount.Code, itm.Text, Convert.ToSingle(itm.Amount), costCenterCode, itm.IsDebit)
+                                        Me.CreateBooking(topalTransaction.DocNum, CDate(topalTransaction.DocDate.ToShortDateString), CType(topalTransaction, TzDataRow).Cells(9).DateValue, itm.PostingIndex, topalAccount.Code, itm.Text, Convert.ToDouble(itm.Amount), costCenterCode, itm.IsDebit)
 
                                     End If
 
@@ -648,7 +648,7 @@ Public Class TopalImport
 
 
     Private Sub CreateBooking(ByVal docnum As Int32, ByVal docdate As Date, ByVal created As Date, ByVal pstId As Int32, ByVal tacc As String, ByVal text As String, _
-                                    ByVal amount As Single, ByVal costCenter As String, ByVal isDebit As Boolean)
+                                    ByVal amount As Double, ByVal costCenter As String, ByVal isDebit As Boolean)
 
         If Me.Application Is Nothing Then
             Throw New InvalidOperationException("Das OBOLUS Application Objekt wurde nicht gesetzt!")
@@ -1094,8 +1094,9 @@ Public Class TopalImport
         ' The cast holds because counter nodes are created with DesignNodeTypes.Total.
         Dim oboTotal = CType(oboCounter.[Object], Ixtelix.Obolus.Api.Total)
 
-        ' Every detail must name a code registered while the chart of accounts was imported.
-        ' Cost center nodes are never registered, so a detail pointing at one throws and
+        ' Every detail must name a code registered while the chart of accounts was imported,
+        ' except an inactive account, which the tree walk skipped and which is left out here
+        ' too. Cost center nodes are never registered, so a detail pointing at one throws and
         ' aborts the import.
         For Each detail As ICounterDetail In CType(toCounter, ICOATreeView).CounterDetails
             Dim node = GetOboNode(detail.COAItem.Code)
@@ -1108,7 +1109,7 @@ Public Class TopalImport
                     oboTotal.Definitions.Add(node, Ixtelix.Obolus.Api.Operator.Minus, TotalDefinitionType.TotalNormally)
 
                 End If
-            Else
+            ElseIf detail.COAItem.Account Is Nothing OrElse Not detail.COAItem.Account.IsInactiv Then
                 Throw New InvalidOperationException(String.Format("Topal Konto mit dem Code ""{0}"" konnte in OBOLUS nicht gefunden werden.", detail.COAItem.Code))
             End If
 

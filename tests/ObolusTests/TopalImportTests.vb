@@ -29,9 +29,9 @@ Public Class TopalImportTests
     Public Sub BookingsComeInWithCostTypeCostCentreAndAmounts()
         Dim topal = TopalFile({"<CostCenter ID=""11"" Code=""200"" Name=""Produktion"" />"},
             "<Transaction ID=""1"" DocNum=""7"" DocDate=""2024-03-05"" CreationDate=""2024-03-06"">",
-            "  <Posting AccountFID=""2"" Amount=""250.00"" IsDebit=""true"" Text=""Material"" />",
-            "  <Posting AccountFID=""2"" CostCenterFID=""11"" Amount=""250.00"" IsDebit=""true"" Text=""Material Produktion"" />",
-            "  <Posting AccountFID=""1"" Amount=""250.00"" IsDebit=""false"" Text=""Material"" />",
+            "  <Posting AccountFID=""2"" Amount=""123456.78"" IsDebit=""true"" Text=""Material"" />",
+            "  <Posting AccountFID=""2"" CostCenterFID=""11"" Amount=""123456.78"" IsDebit=""true"" Text=""Material Produktion"" />",
+            "  <Posting AccountFID=""1"" Amount=""123456.78"" IsDebit=""false"" Text=""Material"" />",
             "</Transaction>")
         Dim import = NewImport(topal)
         import.ImportAccountsAndCostcenter(True, 0)
@@ -44,7 +44,7 @@ Public Class TopalImportTests
         Dim booking = Assert.Single(_app.Bookings)
         Assert.Equal({"7", "4000", "200", "2"}, {booking.DocumentNrAsStr, booking.CostTypeId, booking.CostProfitCenterId, booking.DocumentIndex})
         Assert.Equal({New Date(2024, 3, 5), New Date(2024, 3, 6)}, {booking.DocumentDate, booking.CreationDate})
-        Assert.Equal(250.0, booking.Total)
+        Assert.Equal(123456.78, booking.Total)
         Assert.Equal(BalanceTypes.Debit, booking.BalanceType)
         Assert.Equal(BookingTypes.Fibu, booking.Type)
         Assert.Equal(BookingSubTypes.CostCenter, booking.SubType)
