@@ -239,7 +239,7 @@ Public Class ControlSelNodesDiff
                 If nd.DiffValue Then list.Add(nd.DesignNode)
             Next
 
-            Dim design = Me.DesignNodes.Item(0).Design
+            Dim design = If(Me.DesignNodes IsNot Nothing AndAlso Me.DesignNodes.Count > 0, Me.DesignNodes.Item(0).Design, Nothing)
             If list.Count > 0 Then design = list(0).Design
             Return New DesignNodes(OboApp, design, list)
         End Get
@@ -257,7 +257,7 @@ Public Class ControlSelNodesDiff
                 If nd.DiffPercentage Then list.Add(nd.DesignNode)
             Next
 
-            Dim design = Me.DesignNodes.Item(0).Design
+            Dim design = If(Me.DesignNodes IsNot Nothing AndAlso Me.DesignNodes.Count > 0, Me.DesignNodes.Item(0).Design, Nothing)
             If list.Count > 0 Then design = list(0).Design
             Return New DesignNodes(OboApp, design, list)
         End Get

@@ -303,6 +303,8 @@ Public Class ControlsTests
                                               c.OboApp = app
                                               ' without nodes: nothing selected and the zero-nodes error
                                               Assert.Empty(c.SelectedDesignNodes)
+                                              Assert.Empty(c.SelectedDiff)
+                                              Assert.Empty(c.SelectedDiffPerc)
                                               Assert.False(String.IsNullOrEmpty(c.ErrorText))
                                               c.DiffColumnsVisible = True
                                               c.DocProperty = doc
