@@ -293,7 +293,7 @@ Public Class DiffDefinitions
 #End Region
 #Region "Private Method"
 
-    Private Sub SetCaptionUnique(diffDefinition As DiffDefinition, rowIndex As Integer)
+    Private Sub SetCaptionUnique()
         ' The count includes the item itself, so more than one match means a duplicate. Every
         ' row's flag is set again, as a rename can end or start a clash with other rows: with
         ' captions "A" and "B", renaming the second to "A" flags both rows.
@@ -310,7 +310,7 @@ Public Class DiffDefinitions
         ' Only Caption edits on an existing row run the uniqueness check.
         If Not e.ListChangedType = System.ComponentModel.ListChangedType.ItemChanged Then Return
         If e.PropertyDescriptor.Name.Equals("Caption") Then
-            SetCaptionUnique(MyBase.Items(e.NewIndex), e.NewIndex)
+            SetCaptionUnique()
         End If
     End Sub
 #End Region
